@@ -1,0 +1,17 @@
+Imports System.IO
+
+Public Interface IOutlookManager
+
+    ''' <summary>
+    ''' The parameter is ByRef, so the item type comes back through it, as returnOutlookType does in
+    ''' GetItemFromStream.
+    ''' </summary>
+    Function GetSelectedOutlookItems(ByRef OutlookItemTypeValue As OutlookItemType) As ArrayList
+
+    Function GetSafeOutlookItem(ByVal originalOutlookItem As Object, ByVal OutlookItemTypeValue As OutlookItemType) As Object
+
+    Sub OpenItem(ByVal entryID As String)
+    Function GetSubjectLine(ByVal entryID As String) As String
+
+    Function GetItemFromStream(ByVal stream As MemoryStream, ByRef returnOutlookType As OutlookItemType) As Object
+End Interface

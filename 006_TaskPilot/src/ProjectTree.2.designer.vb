@@ -1,0 +1,57 @@
+Partial Class ProjectTree
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents picNumeric As System.Windows.Forms.PictureBox
+    Friend WithEvents PanelControl2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents PanelControl3 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents picLetter As System.Windows.Forms.PictureBox
+    Friend WithEvents picHeader As System.Windows.Forms.PictureBox
+    Friend WithEvents picNumericHighlight As System.Windows.Forms.PictureBox
+    Friend WithEvents picLetterHighlight As System.Windows.Forms.PictureBox
+    Friend WithEvents picHeaderHighlight As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdNoOutline As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents treeListIndex As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents defaultIconMenu As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents fontColorMenu As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupSystem As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents menuEditSearch As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuNewSearch As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuDeleteSearch As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuMoveRight As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuMoveLeft As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarCheckItem1 As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents BarButtonItem3 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuMoveUp As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuMoveDown As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents NameEditor As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents lblLabel1 As System.Windows.Forms.Label
+    Friend WithEvents lblLabel2 As System.Windows.Forms.Label
+    Friend WithEvents colorPropFolders As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents colorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents colorFontColorProjects As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtFontProjects As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents fontDialog1 As System.Windows.Forms.FontDialog
+    Friend WithEvents groupFolders As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents tmrTaskCounter As System.Timers.Timer
+    Friend WithEvents popupExpandAll As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupCollapseAll As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupSort As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupAlphaSort As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents popupUserSort As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents RepositoryItemTextEdit4 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents RepositoryItemTextEdit5 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents statFolderCount As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents popupDragDrop As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents BarButtonItem6 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuMove As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents menuCopy As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents optSortAlpha As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents optSortUser As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents grpOutline As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents statSort As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents grpSorting As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lblLabel5 As System.Windows.Forms.Label
+    Friend WithEvents cmdApplySorting As DevExpress.XtraEditors.SimpleButton
+End Class
