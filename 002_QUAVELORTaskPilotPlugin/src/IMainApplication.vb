@@ -10,6 +10,8 @@ Public Interface IMainApplication
 
     Sub EditCategories()
 
+    Property Loaded() As Boolean
+
     ReadOnly Property MainUI() As System.Windows.Forms.Form
 
     ReadOnly Property CurrentLookAndFeel() As TaskLookAndFeel

@@ -2,6 +2,10 @@ Imports System.IO
 
 Public Interface IOutlookManager
 
+    Sub ReleaseOutlook()
+    ReadOnly Property HasOutlook() As Boolean
+    Function GetOutlookItem(ByVal entryID As String) As Object
+
     ''' <summary>
     ''' The parameter is ByRef, so the item type comes back through it, as returnOutlookType does in
     ''' GetItemFromStream.

@@ -8,4 +8,5 @@ Public Interface ITaskExplorer
     Event DockLoaded(ByVal dock As Object)
 
     Sub RemoteItemSelected(ByVal sender As System.Windows.Forms.Control)
+    Sub SetCurrentProject(ByVal projectUID As String)
 End Interface

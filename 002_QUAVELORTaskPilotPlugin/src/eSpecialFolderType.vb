@@ -44,4 +44,7 @@ Public Enum eSpecialFolderType
     'Deleted
     Deleted = 24
 
+    'Attachments not assigned to a folder
+    Unassigned_Projects = 25
+
 End Enum

@@ -544,12 +544,12 @@ Public Class DB4
         Dim tc As TaskCollection
 
         Select Case dateType
-            Case eSpecialFolderType.CompletedTasks
+            Case eSpecialFolderType.DateRange_Completed
                 tc = GetCompletedTasks(DateTime.MinValue, DateTime.MaxValue)
-            Case eSpecialFolderType.CreatedTasks
+            Case eSpecialFolderType.DateRange_Created
                 tc = GetCreatedTasks(DateTime.MinValue, DateTime.MaxValue)
 
-            Case eSpecialFolderType.DueTasks
+            Case eSpecialFolderType.DateRange_DueDate
                 tc = GetDueTasks(DateTime.MinValue, DateTime.MaxValue, False)
         End Select
         ' No matching dateType, or no tasks, gives an empty list.
@@ -559,13 +559,13 @@ Public Class DB4
 
         For Each t As Task In tc
             Select Case dateType
-                Case eSpecialFolderType.CompletedTasks
+                Case eSpecialFolderType.DateRange_Completed
                     If Not CType(t.Completed, Date).Equals(DateTime.MinValue) Then l.Add(t.Completed)
-                Case eSpecialFolderType.CreatedTasks
+                Case eSpecialFolderType.DateRange_Created
                     ' Created is parsed from its string form, so a value that does not parse
                     ' throws here.
                     If Not t.Created Is Nothing AndAlso Date.Parse(CStr(t.Created)) <> Date.MinValue Then l.Add(Date.Parse(CStr(t.Created)))
-                Case eSpecialFolderType.DueTasks
+                Case eSpecialFolderType.DateRange_DueDate
                     If Not CType(t.DueDate, Date).Equals(DateTime.MinValue) Then l.Add(t.DueDate)
             End Select
         Next
@@ -621,7 +621,7 @@ Public Class DB4
 
     End Function
 
-    Public Function GetCategories() As CategoryCollection Implements ITaskPilotData.GetCategories
+    Public Function GetCategories() As CategoryCollection
         Dim c As New CategoryCollection
         Try
             If Closed Then
@@ -770,13 +770,13 @@ Public Class DB4
 
     End Function
 
-    Public Function GetTasks(ByVal projectUID As String) As TaskCollection Implements ITaskPilotData.GetTasks
+    Public Function GetTasks(ByVal projectUID As String) As TaskCollection
 
         Return GetTasks(projectUID, False)
 
     End Function
 
-    Public Function GetTasks(ByVal projectUID As String, ByVal Filtered As Boolean) As TaskCollection Implements ITaskPilotData.GetTasks
+    Public Function GetTasks(ByVal projectUID As String, ByVal Filtered As Boolean) As TaskCollection
         Dim c As New TaskCollection
         Try
             If Closed Then
@@ -835,7 +835,7 @@ Public Class DB4
     ''' <summary>
     ''' First task whose _UID matches, or Nothing when none does.
     ''' </summary>
-    Public Function GetTask(ByVal taskUID As String) As Task Implements ITaskPilotData.GetTask
+    Public Function GetTask(ByVal taskUID As String) As Task
         Dim tCol As New TaskCollection
         If Closed Then
             Open(FileName)
@@ -866,7 +866,7 @@ Public Class DB4
     ''' For example, a 09:00 reminder qualifies for a call at 10:00 until _ReminderShown becomes
     ''' True.
     ''' </summary>
-    Public Function GetReminderTasks(ByVal reminderDate As DateTime) As TaskCollection Implements ITaskPilotData.GetReminderTasks
+    Public Function GetReminderTasks(ByVal reminderDate As DateTime) As TaskCollection
         Dim tCol As New TaskCollection
         If Closed Then
             Open(FileName)
@@ -907,7 +907,7 @@ Public Class DB4
     ''' Works on the active workspace's in-memory tasks, not on a database query. Only unchecked
     ''' tasks with a due date are considered.
     ''' </summary>
-    Public Function GetPastDueTasks() As TaskCollection Implements ITaskPilotData.GetPastDueTasks
+    Public Function GetPastDueTasks() As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -931,7 +931,7 @@ Public Class DB4
     ''' Only the date part is compared and both ends are inclusive; a task due at 18:00 on the end
     ''' day is included. Checked tasks and tasks with no due date never qualify.
     ''' </summary>
-    Public Function GetDueTasks(ByVal startDate As DateTime, ByVal endDate As DateTime, ByVal Filtered As Boolean) As TaskCollection Implements ITaskPilotData.GetDueTasks
+    Public Function GetDueTasks(ByVal startDate As DateTime, ByVal endDate As DateTime, ByVal Filtered As Boolean) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1264,7 +1264,7 @@ Public Class DB4
     ''' Date-only, inclusive range over the active workspace; DateTime.MinValue marks a task that
     ''' has no completion date.
     ''' </summary>
-    Public Function GetCompletedTasks(ByVal startDate As DateTime, ByVal endDate As DateTime) As TaskCollection Implements ITaskPilotData.GetCompletedTasks
+    Public Function GetCompletedTasks(ByVal startDate As DateTime, ByVal endDate As DateTime) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1288,7 +1288,7 @@ Public Class DB4
     ''' Created is converted with CDate, so it must hold a value convertible to a date; tasks with
     ''' no creation value are skipped.
     ''' </summary>
-    Public Function GetCreatedTasks(ByVal startDate As DateTime, ByVal endDate As DateTime) As TaskCollection Implements ITaskPilotData.GetCreatedTasks
+    Public Function GetCreatedTasks(ByVal startDate As DateTime, ByVal endDate As DateTime) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1327,7 +1327,7 @@ Public Class DB4
     ''' Owner holds a UID and is matched exactly; tasks without an owner never match. The status and
     ''' category lookups below follow the same rule.
     ''' </summary>
-    Function GetTasksByOwner(ByVal ownerUID As String) As TaskCollection Implements ITaskPilotData.GetTasksByOwner
+    Function GetTasksByOwner(ByVal ownerUID As String) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1340,7 +1340,7 @@ Public Class DB4
         Return c
 
     End Function
-    Function GetTasksByStatus(ByVal statusUID As String) As TaskCollection Implements ITaskPilotData.GetTasksByStatus
+    Function GetTasksByStatus(ByVal statusUID As String) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1354,7 +1354,7 @@ Public Class DB4
 
     End Function
 
-    Function GetTasksByCategory(ByVal categoryUID As String) As TaskCollection Implements ITaskPilotData.GetTasksByCategory
+    Function GetTasksByCategory(ByVal categoryUID As String) As TaskCollection
         Dim c As New TaskCollection
         c.Loading = True
 
@@ -1855,23 +1855,23 @@ Public Class DB4
 
         If Not filter Is Nothing Then
             Select Case filter.FilterType
-                Case eFilterConstrainType.Equals
+                Case eFilterConstrainType.EqualTo
                     ' PrivateMemberName must be the stored field name, because Descend works on
                     ' fields, not properties.
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Equal()
-                Case eFilterConstrainType.Greater
+                Case eFilterConstrainType.GreaterThan
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Greater()
-                Case eFilterConstrainType.GreaterOrEqual
+                Case eFilterConstrainType.GreaterThanOrEqualTo
                     ' Greater().Equal() gives "greater or equal"; Smaller().Equal() below gives
                     ' "smaller or equal".
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Greater().Equal()
-                Case eFilterConstrainType.Like
+                Case eFilterConstrainType.IsLike
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).[Like]()
-                Case eFilterConstrainType.Smaller
+                Case eFilterConstrainType.LessThan
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Smaller()
-                Case eFilterConstrainType.SmallerOrEqual
+                Case eFilterConstrainType.LessThanOrEqualTo
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Smaller().Equal()
-                Case eFilterConstrainType.Not
+                Case eFilterConstrainType.NotEqualTo
                     s_Linked.Descend(filter.PrivateMemberName).Constrain(filter.Value).Not()
 
             End Select
@@ -1906,19 +1906,19 @@ Public Class DB4
         If Not filters Is Nothing Then
             For Each filterItem As FilterItem In filters
                 Select Case filterItem.FilterType
-                    Case eFilterConstrainType.Equals
+                    Case eFilterConstrainType.EqualTo
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value)
-                    Case eFilterConstrainType.Greater
+                    Case eFilterConstrainType.GreaterThan
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).Greater()
-                    Case eFilterConstrainType.GreaterOrEqual
+                    Case eFilterConstrainType.GreaterThanOrEqualTo
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).Greater().Equal()
-                    Case eFilterConstrainType.Like
+                    Case eFilterConstrainType.IsLike
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).[Like]()
-                    Case eFilterConstrainType.Smaller
+                    Case eFilterConstrainType.LessThan
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).Smaller()
-                    Case eFilterConstrainType.SmallerOrEqual
+                    Case eFilterConstrainType.LessThanOrEqualTo
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).Smaller().Equal()
-                    Case eFilterConstrainType.Not
+                    Case eFilterConstrainType.NotEqualTo
                         tmpCons = s_Linked.Descend(filterItem.PrivateMemberName).Constrain(filterItem.Value).Not()
                 End Select
                 s_Linked.Constraints.[And](tmpCons)

@@ -101,7 +101,7 @@ Public Class DocumentEditor
 
     Public Sub FolderChangedHandler(ByVal projectFolder As Project)
         ' Selecting the recycle bin leaves the current list as it is.
-        If projectFolder IsNot Nothing AndAlso (projectFolder.SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Recycle_Bin) Then
+        If projectFolder IsNot Nothing AndAlso (projectFolder.SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Deleted) Then
             Exit Sub
         End If
         If GlobalVariables.MainUI.IsClosing Then Exit Sub
@@ -118,7 +118,7 @@ Public Class DocumentEditor
         Else
             Select Case projectFolder.SpecialFoldterType
                 ' Special folders and ordinary ones alike become the base item.
-                Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.All_Documents, QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Inbox, QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned_Projects
+                Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks, QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned, QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned_Projects
                     _BaseItem = projectFolder
                 Case Else
                     _BaseItem = projectFolder
@@ -163,9 +163,9 @@ Public Class DocumentEditor
                     End If
                 ElseIf TypeOf Me._BaseItem Is SpecialProject Then
                     Select Case CType(Me._BaseItem, SpecialProject).SpecialFoldterType
-                        Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.All_Documents
+                        Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks
                             _Docs = DocumentManager.Instance.GetAllDocs
-                        Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Inbox
+                        Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned
                             _Docs = DocumentManager.Instance.GetUnassignedDocs
                         ' Unassigned_Projects and search folders keep whatever _Docs already
                         ' holds.
@@ -333,7 +333,7 @@ Public Class DocumentEditor
                 ' If we are adding to the "All Attachments" folder, make it possible to
                 ' track the parent of this and allow the tracking
                 If TypeOf (Me._BaseItem) Is IFolder Then
-                    If CType(Me._BaseItem, IFolder).SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.All_Documents Then
+                    If CType(Me._BaseItem, IFolder).SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks Then
                         ' Documents added under the All Documents folder get this fixed parent UID
                         ' instead of the folder's own UID.
                         .ParentUID = "2C2FDB4D-CBB6-4cda-A048-A7CCC9102988"

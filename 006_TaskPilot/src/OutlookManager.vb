@@ -95,7 +95,7 @@ Public Class OutlookManager
     ''Returns int of how many items were exported
     ''and set each Task's Entry ID if sync true, otherwise don't
     ''</summary>
-    Public Function ExportToOutlook(ByVal items As System.Collections.ArrayList, ByVal folder As TaskPilot.OutlookFolder, ByVal sync As Boolean) As Integer Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.ExportToOutlook
+    Public Function ExportToOutlook(ByVal items As System.Collections.ArrayList, ByVal folder As TaskPilot.OutlookFolder, ByVal sync As Boolean) As Integer
 
         Dim nmbItemsExported As Integer = 0
         Dim taskInCOM As DocumentCollection
@@ -277,7 +277,7 @@ Public Class OutlookManager
     ''' Always returns a Task. If reading the Outlook item fails part-way, the fields filled so far
     ''' are kept and the error is swallowed.
     ''' </summary>
-    Public Function GetNewTaskFromOutlookItem(ByVal outlookItem As Object, ByVal parentForm As System.Windows.Forms.Form) As TaskPilot.Task Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.GetNewTaskFromOutlookItem
+    Public Function GetNewTaskFromOutlookItem(ByVal outlookItem As Object, ByVal parentForm As System.Windows.Forms.Form) As TaskPilot.Task
         Dim tItem As New Task
 
         Try
@@ -333,36 +333,36 @@ Public Class OutlookManager
                 For Each item As AppointmentItem In OutlookApp.ActiveExplorer.Selection
                     arr.Add(item)
                 Next
-                OutlookItemTypeValue = OutlookItemType.Appointment
+                OutlookItemTypeValue = OutlookItemType.AppointmentItem
             Case OlItemType.olMailItem
                 For Each item As MailItem In OutlookApp.ActiveExplorer.Selection
                     arr.Add(item)
                 Next
-                OutlookItemTypeValue = OutlookItemType.Email
+                OutlookItemTypeValue = OutlookItemType.MailItem
             Case OlItemType.olTaskItem
                 For Each item As TaskItem In OutlookApp.ActiveExplorer.Selection
                     arr.Add(item)
                 Next
 
-                OutlookItemTypeValue = OutlookItemType.Outlook_Task
+                OutlookItemTypeValue = OutlookItemType.TaskItem
             Case OlItemType.olContactItem
                 For Each item As ContactItem In OutlookApp.ActiveExplorer.Selection
                     arr.Add(item)
 
                 Next
-                OutlookItemTypeValue = OutlookItemType.Contact
+                OutlookItemTypeValue = OutlookItemType.ContactItem
             Case OlItemType.olJournalItem
                 For Each item As JournalItem In OutlookApp.ActiveExplorer.Selection
                     arr.Add(item)
 
                 Next
 
-                OutlookItemTypeValue = OutlookItemType.Journal
+                OutlookItemTypeValue = OutlookItemType.JournalItem
         End Select
 
         Return arr
     End Function
-    Public Function GetOutlookFolder(ByVal folderType As eOutlookFolderType, ByVal caption As String, ByVal parentForm As Form) As TaskPilot.OutlookFolder Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.GetOutlookFolder
+    Public Function GetOutlookFolder(ByVal folderType As eOutlookFolderType, ByVal caption As String, ByVal parentForm As Form) As TaskPilot.OutlookFolder
         Dim selector As New OutlookFolderSelector
         selector.FolderCaption = caption
         selector.FolderType = folderType
@@ -510,7 +510,7 @@ Public Class OutlookManager
         End Get
 
     End Property
-    Public Function GetFolders(ByVal outlookItemType As eOutlookFolderType) As OutlookFolderCollection Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.GetFolders
+    Public Function GetFolders(ByVal outlookItemType As eOutlookFolderType) As OutlookFolderCollection
         Dim folderCollection As New OutlookFolderCollection
 
         Dim olNs As Microsoft.Office.Interop.Outlook.NameSpace = OutlookApp.GetNamespace("MAPI")
@@ -591,7 +591,7 @@ Public Class OutlookManager
     ''gets all outlook folders regardless of DefaultItemType
     ''and add as an outlook folder and if a task folder put a task icon in the image
     ''</summary>
-    Public ReadOnly Property Folders() As OutlookFolderCollection Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.Folders
+    Public ReadOnly Property Folders() As OutlookFolderCollection
         Get
 
             Dim folderCollection As New OutlookFolderCollection
@@ -661,7 +661,7 @@ Public Class OutlookManager
         End Try
     End Function
     Public Function GetTaskPilotOutlookItemFromRealOutlookItem(ByVal MAPIfolder As Microsoft.Office.Interop.Outlook.MAPIFolder, _
-                                                              ByVal mapiItem As Object) As OutlookItem Implements IOutlookManager.GetTaskPilotOutlookItemFromRealOutlookItem
+                                                              ByVal mapiItem As Object) As OutlookItem
       
             ' A folder passed as the item yields Nothing. The item type comes from the folder's
             ' DefaultItemType, not from the item, so an item of another type makes DirectCast
@@ -854,15 +854,15 @@ Public Class OutlookManager
     Public Function GetSafeOutlookItem(ByVal originalOutlookItem As Object, ByVal OutlookItemTypeValue As OutlookItemType) As Object Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.GetSafeOutlookItem
         Dim safeItem As Object
         Select Case OutlookItemTypeValue
-            Case OutlookItemType.Appointment
+            Case OutlookItemType.AppointmentItem
                 safeItem = CreateObject("Redemption.SafeAppointmentItem")
-            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.Contact
+            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.ContactItem
                 safeItem = CreateObject("Redemption.SafeContactItem")
-            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.Journal
+            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.JournalItem
                 safeItem = CreateObject("Redemption.SafeJournalItem")
-            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.Email
+            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.MailItem
                 safeItem = CreateObject("Redemption.SafeMailItem")
-            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.Outlook_Task
+            Case QUAVELOR.TaskPilotPlugin.OutlookItemType.TaskItem
                 safeItem = CreateObject("Redemption.SafeTaskItem")
         End Select
         If Not safeItem Is Nothing Then

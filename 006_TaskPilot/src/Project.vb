@@ -500,7 +500,7 @@ Public Class Project
     End Property
 
     Private _ISNew As Boolean
-    Public Property IsNew() As Boolean Implements IDBitem.IsNew
+    Public Property IsNew() As Boolean Implements IDBitem.IsNew, IFolder.IsNew
         Get
             Return _ISNew
         End Get

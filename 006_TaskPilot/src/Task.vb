@@ -153,7 +153,7 @@ Imports System.Drawing
             RaiseEvent DBItemSaved(Me)
         End If
     End Sub
-    Public Property IsNew() As Boolean Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.IsNew
+    Public Property IsNew() As Boolean Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.IsNew, IDBitem.IsNew
         Get
             Return _ISNew
         End Get
@@ -161,7 +161,7 @@ Imports System.Drawing
             _ISNew = Value
         End Set
     End Property
-    Public ReadOnly Property Type() As System.Type Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.ItemType
+    Public ReadOnly Property Type() As System.Type Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.ItemType, IDBitem.Type
         Get
             Return Me.GetType
         End Get
@@ -170,7 +170,7 @@ Imports System.Drawing
 #Region " Item Property Bindings "
 
     Private _UID As String
-    Public Property UID() As String Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.UID
+    Public Property UID() As String Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.UID, IDBitem.UID
         Get
             Return _UID
         End Get
@@ -459,7 +459,7 @@ Imports System.Drawing
         Me.IsNew = False
         DB4.Instance.Save(Me)
     End Sub
-    Public ReadOnly Property Changed() As Boolean
+    Public ReadOnly Property Changed() As Boolean Implements IDBitem.Changed
         Get
             Return _Changed
         End Get
@@ -758,7 +758,7 @@ Imports System.Drawing
             _IsFavorite = Value
         End Set
     End Property
-    Public Property Deleted() As Boolean
+    Public Property Deleted() As Boolean Implements IDBitem.Deleted
         Get
             Return _Deleted
         End Get
@@ -766,7 +766,7 @@ Imports System.Drawing
             _Deleted = Value
         End Set
     End Property
-    Public Property FolderUID() As String
+    Public Property FolderUID() As String Implements QUAVELOR.TaskPilotPlugin.ITaskPilotItem.FolderUID
         Get
             Return _FolderUID
         End Get

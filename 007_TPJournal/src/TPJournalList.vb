@@ -95,13 +95,13 @@ Public Class TPJournalList
 
         Else
             Select Case folder.SpecialFoldterType
-                Case eSpecialFolderType.Normal
+                Case eSpecialFolderType.None
                     ' LoadJournalItems runs before _parentUID is updated, so its skip check
                     ' compares against the previous parent.
                     LoadJournalItems(folder.ID)
                     _parentUID = folder.ID
 
-                Case eSpecialFolderType.JournalEntryView
+                Case eSpecialFolderType.PluginFolder
                     Select Case folder.ID
                         Case ALL_JOURNAL_ITEMS
                             ' Nothing means no filter, so every journal entry is fetched.
@@ -227,7 +227,7 @@ Public Class TPJournalList
             Dim _rFilter As FilterItem
             If Not folderID Is Nothing Then
                 _rFilter = New FilterItem
-                _rFilter.FilterType = eFilterConstrainType.Equal
+                _rFilter.FilterType = eFilterConstrainType.EqualTo
                 ' Matches on the private field name of JournalItem. ParentItemDeleting uses
                 ' the same name, so both depend on that field keeping it.
                 _rFilter.PrivateMemberName = "_ParentUID"
@@ -406,7 +406,7 @@ Public Class TPJournalList
     Public Sub ParentItemDeleting(ByVal key As String)
 
         Dim cf As New FilterItem
-        cf.FilterType = eFilterConstrainType.Equal
+        cf.FilterType = eFilterConstrainType.EqualTo
         cf.PrivateMemberName = "_ParentUID"
         cf.Value = key
 

@@ -12,30 +12,30 @@ Public Class LinkItem
 
     Public ReadOnly Property LinkDescription() As String
         Get
-            Select Case CType(m_eLiLinkType, QUAVELOR.TaskPilotPlugin.LinkType)
-                Case QUAVELOR.TaskPilotPlugin.LinkType.E_MESSAGE
+            Select Case CType(m_eLiLinkType, eLinkType)
+                Case eLinkType.OutlookMessage
                     Return "Outlook Msg"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.E_TASK
+                Case eLinkType.OutlookTask
                     Return "Outlook Task"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.E_APPOINTMENT
+                Case eLinkType.OutlookAppointment
                     Return "Outlook Appt"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.E_JOURNAL
+                Case eLinkType.OutlookJournal
                     Return "Outlook Journal"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.E_CONTACT
+                Case eLinkType.OutlookContact
                     Return "Outlook Contact"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.FileAttachment
+                Case eLinkType.Attachment
                     Return "Attachment"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.DocumentLibrary
+                Case eLinkType.Document
                     Return "Document"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.File
+                Case eLinkType.File
                     Return "File"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.Folder
+                Case eLinkType.Folder
                     Return "Folder"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.Internet
+                Case eLinkType.Internet
                     Return "Internet"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.None
+                Case eLinkType.None
                     Return "None"
-                Case QUAVELOR.TaskPilotPlugin.LinkType.Task
+                Case eLinkType.Task
                     Return "Task"
                 Case Else
                     Return "Unknown"

@@ -161,7 +161,7 @@ Public Class TPLinksGrid
                     popupOpen.Enabled = True
                     ' Copy and Open Folder are enabled only for file and folder links.
                     Select Case mylink.LinkType
-                        Case eLinkType.Internet, eLinkType.TPTask, eLinkType.Attachment, 4, _
+                        Case eLinkType.Internet, eLinkType.Task, eLinkType.Attachment, 4, _
                             eLinkType.OutlookTask, eLinkType.OutlookMessage
                             Me.btnOpenFolder.Enabled = False
                             Me.btnCopy.Enabled = False
@@ -406,7 +406,7 @@ Public Class TPLinksGrid
                     End Try
                 Case eLinkType.Attachment
                     LinkText = "Attachment"
-                Case eLinkType.TPTask
+                Case eLinkType.Task
                     LinkText = "Task"
                     img = Images.TaskImage
                 Case eLinkType.OutlookAppointment
@@ -880,7 +880,7 @@ Public Class TPLinksGrid
                     ' first would skip that reload whenever _CurrentFolderID already matches.
                     LoadFolderLinks(folder.ID)
                     _parentUID = folder.ID
-                Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.TreeItem
+                Case QUAVELOR.TaskPilotPlugin.eSpecialFolderType.PluginFolder
                     Select Case folder.ID
                         Case Me.LINKS_ALL_LINKS
                             LoadFolderLinks(Nothing)
@@ -1004,7 +1004,7 @@ Public Class TPLinksGrid
             ' left as Nothing.
             If folderID IsNot Nothing Then
                 fi = New QUAVELOR.TaskPilotPlugin.FilterItem
-                fi.FilterType = QUAVELOR.TaskPilotPlugin.eFilterConstrainType.TypeAndValue
+                fi.FilterType = QUAVELOR.TaskPilotPlugin.eFilterConstrainType.EqualTo
                 ' The filter names the private field of LinkItem as a string. Renaming that field
                 ' breaks this lookup and the one in ParentItemDeleting without a compile error.
                 fi.PrivateMemberName = "_ParentUID"
@@ -1087,17 +1087,17 @@ Public Class TPLinksGrid
             ' message.
             Dim TPLinksType As eLinkType = eLinkType.None
             Select Case itemType
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olTask
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.TaskItem
                     TPLinksType = eLinkType.OutlookTask
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olMessage
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.MailItem
                     TPLinksType = eLinkType.OutlookMessage
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olNote
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.NoteItem
                     MessageBox.Show("Drag and drop is not supported for this type of Outlook item. This will be implemented in a later version.", "TaskPilot Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olContact
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.ContactItem
                     TPLinksType = eLinkType.OutlookContact
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olAppointment
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.AppointmentItem
                     TPLinksType = eLinkType.OutlookAppointment
-                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.olJournal
+                Case QUAVELOR.TaskPilotPlugin.OutlookItemType.JournalItem
                     TPLinksType = eLinkType.OutlookJournal
             End Select
             If TPLinksType = eLinkType.None Then Exit Sub
@@ -1278,7 +1278,7 @@ Public Class TPLinksGrid
     ''' </summary>
     Public Sub ParentItemDeleting(ByVal key As String) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ParentItemDeleting
         Dim filter As New QUAVELOR.TaskPilotPlugin.FilterItem
-        filter.FilterType = QUAVELOR.TaskPilotPlugin.eFilterConstrainType.TypeAndValue
+        filter.FilterType = QUAVELOR.TaskPilotPlugin.eFilterConstrainType.EqualTo
         filter.PrivateMemberName = "_ParentUID"
         filter.Value = key
         Dim items() As Object = _PluginData.GetItems(GetType(LinkItem), filter)

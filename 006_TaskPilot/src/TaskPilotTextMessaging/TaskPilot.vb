@@ -170,6 +170,12 @@ End Interface
 
 Public Interface IDBitem
     Delegate Sub DBItemSavedEventHandler(ByVal item As IDBitem)
+    Event DBItemSaved As DBItemSavedEventHandler
+    ReadOnly Property Type() As System.Type
+    Property UID() As String
+    Property IsNew() As Boolean
+    ReadOnly Property Changed() As Boolean
+    Property Deleted() As Boolean
 
 End Interface
 
@@ -200,6 +206,21 @@ Public Interface IFolder
     Sub Save()
 
     Delegate Sub TaskCountChangedEventHandler(ByVal item As Project, ByVal count As Integer)
+    Event TaskCountChanged As TaskCountChangedEventHandler
+
+    Property CustomImage() As System.Drawing.Image
+    Property DefaultImage() As System.Drawing.Image
+    Property SortOrder() As eProjectSortType
+    Property SortColumn() As String
+    Property StartDate() As Date
+    Property EndDate() As Date
+    Property FullPath() As String
+    ReadOnly Property ChildTasks() As TaskCollection
+    ReadOnly Property Tasks() As TaskCollection
+    Property LastTaskSelected() As String
+    Property HasColumnLayout() As Boolean
+    Property LastAccessed() As DateTime
+    Property IsFavorite() As Boolean
 End Interface
 
 #End Region
