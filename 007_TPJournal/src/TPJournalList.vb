@@ -403,7 +403,7 @@ Public Class TPJournalList
     ''' Deletes every stored entry whose parent is the key through the data service. It does not
     ''' touch _Jitems or the timeline.
     ''' </summary>
-    Public Sub ParentItemDeleting(ByVal key As String)
+    Public Sub ParentItemDeleting(ByVal key As String) Implements ITaskPilotPlugin.ParentItemDeleting
 
         Dim cf As New FilterItem
         cf.FilterType = eFilterConstrainType.EqualTo

@@ -849,7 +849,7 @@ Public Class TPLinksGrid
     ''' <summary>
     ''' _parentUID is kept, but with _DBOpen False SetButtons disables every action.
     ''' </summary>
-    Public Sub DatabaseClosed()
+    Public Sub DatabaseClosed() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.DatabaseClosed
         _DBOpen = False
         GridControl1.DataSource = Nothing
         viewMain.LayoutChanged()
@@ -859,7 +859,7 @@ Public Class TPLinksGrid
         SetButtons()
     End Sub
 
-    Public Sub DatabaseOpened()
+    Public Sub DatabaseOpened() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.DatabaseOpened
         _DBOpen = True
         SetButtons()
     End Sub
