@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Public Class CategoryDialog
+Partial Public Class CategoryDialog
     Inherits TaskPilot.BaseForm
 
     'Form overrides dispose to clean up the component list.

@@ -374,7 +374,7 @@ Public Class Document
 
     End Property
 
-    Public Property c() As Byte()
+    Public Property FileData() As Byte()
 
         Get
             Return _Document
@@ -562,7 +562,7 @@ Public Class Document
 
             stream = New FileStream(fileName, FileMode.Create)
             bwWriter = New BinaryWriter(stream)
-            bwWriter.Write(Me.c)
+            bwWriter.Write(Me.FileData)
 
             stream.Close()
 
@@ -609,7 +609,7 @@ Public Class Document
 
             stream = New FileStream(fileName, FileMode.Create)
             bwWriter = New BinaryWriter(stream)
-            bwWriter.Write(Me.c)
+            bwWriter.Write(Me.FileData)
             stream.Close()
 
             Dim myFile As New FileInfo(fileName)
@@ -638,7 +638,7 @@ Public Class Document
 
                 stream = New FileStream(fileName, FileMode.Create)
                 bwWriter = New BinaryWriter(stream)
-                bwWriter.Write(Me.c)
+                bwWriter.Write(Me.FileData)
                 stream.Close()
 
                 Dim myFile As New FileInfo(fileName)
@@ -730,7 +730,7 @@ Public Class Document
         strFilePath &= "\" & System.IO.Path.GetFileName(Me.FileName)
         stream = New FileStream(strFilePath, FileMode.Create)
         bwWriter = New BinaryWriter(stream)
-        bwWriter.Write(Me.c)
+        bwWriter.Write(Me.FileData)
         stream.Close()
 
         Dim p As New System.Diagnostics.Process
@@ -792,7 +792,7 @@ Public Class Document
         ' Errors from this point on are not caught and reach the caller.
         stream = New FileStream(NewfileName, FileMode.Create)
         bwWriter = New BinaryWriter(stream)
-        bwWriter.Write(Me.c)
+        bwWriter.Write(Me.FileData)
         stream.Close()
 
     End Sub

@@ -58,7 +58,7 @@ Partial Public Class MainForm
         Dim dbPath As String
         Try
             Dim message As String = "Restoring database......Please Wait."
-            ShowMessage(message, CType(128, MessageBoxIcon), True)
+            Helper.ShowMessage(message, CType(128, MessageBoxIcon), True)
             ' Set before the backup and close so neither step shrinks the file while it is
             ' being swapped.
             GlobalVariables.DB_DISABLE_SHRINKING = True
@@ -83,7 +83,7 @@ Partial Public Class MainForm
             restoredFromBkup = False
             OpenDatabase(dbPath)
         Catch ex As Exception
-            HideMessage()
+            Helper.HideMessage()
             ShowMessageDialog("Unable to restore from backup. Opening last database.", "TaskPilot Info", MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
             ' restoringBackup is still True only when File.Delete threw, so the old file is
             ' still at dbPath and can be reopened as it was.
@@ -96,7 +96,7 @@ Partial Public Class MainForm
             ' Shrinking is turned off for the whole restore and is always turned back on here,
             ' whether the restore succeeded or failed.
             GlobalVariables.DB_DISABLE_SHRINKING = False
-            HideMessage()
+            Helper.HideMessage()
         End Try
     End Sub
 
@@ -132,7 +132,7 @@ Partial Public Class MainForm
 
         If optionalMessage Is Nothing Then msgBald = "Opening database......Please Wait."
 
-        ShowMessage(msgBald, CType(128, MessageBoxIcon), True)
+        Helper.ShowMessage(msgBald, CType(128, MessageBoxIcon), True)
 
         statusbarStatus.Caption = msgBald
         statusbarStatus.OwnFont = New Font(statusbarStatus.OwnFont, FontStyle.Bold)
@@ -141,7 +141,7 @@ Partial Public Class MainForm
     Private Sub OpeningDatabaseFinished()
         statusbarStatus.Caption = "Ready"
         statusbarStatus.OwnFont = New Font(statusbarStatus.OwnFont, FontStyle.Regular)
-        HideMessage()
+        Helper.HideMessage()
     End Sub
 
 #End Region

@@ -11,7 +11,7 @@ Public Class RegKey
     Private Shared encryptionIV As String = "software"
 
     Public Shared Function IsKeyValid(ByVal key As String, ByVal email As String) As Boolean
-        Dim result As String = EncryptData(email & Global.appInfo.Title & Global.appInfo.VersionMajor.ToString)
+        Dim result As String = EncryptData(email & [Global].appInfo.Title & [Global].appInfo.VersionMajor.ToString)
         Dim strResult As String = result.Replace("-", "").Replace("=", "").Replace("/", "").Replace("\", "").Replace("l", "").Replace("i", "").Replace("I", "").Replace("L", "").Replace("1", "").Replace("(", "").Replace(")", "").Replace("|", "")
         If strResult.Length >= 16 Then
             Dim strFinalResult As String = ""
