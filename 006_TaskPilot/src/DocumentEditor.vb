@@ -176,7 +176,7 @@ Public Class DocumentEditor
 
                     End Select
                 Else 'everything else (tasks, etc)
-                    _Docs = DocumentManager.Instance.GetAllDocs(CType(Me._BaseItem, BaseItem).UID)
+                    _Docs = DocumentManager.Instance.GetAllDocs(CType(Me._BaseItem, IDBitem).UID)
                 End If
             End If
             Me.GridControl1.DataSource = _Docs

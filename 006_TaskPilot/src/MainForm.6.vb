@@ -392,7 +392,7 @@ Partial Public Class MainForm
         NewDatabase()
     End Sub
     Private Sub menuProperties_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuProperties.ItemClick
-        DatabaseProperties(Me)
+        DataManager.Instance.Properties(Me)
     End Sub
     Private Sub menuBold_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuBold.ItemClick
         Application.DoEvents()

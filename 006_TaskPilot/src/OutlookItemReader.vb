@@ -109,7 +109,7 @@ Public Class OutlookItemReader
         olItem = viewOutlook.GetRow(viewOutlook.FocusedRowHandle)
 
         Select Case olItem.OutlookItemType
-            Case eOutlookType.olAppointmentItem
+            Case eOutlookFolderType.olAppointmentItem
 
         End Select
     End Sub

@@ -179,17 +179,17 @@ Public Class OutlookManager
                         End If
                         propTag = 269025538
                         propFlag = 2490371
-                        ' Low, Medium and High map to -1, 0 and 1. High and VeryHigh both become
+                        ' Low, Normal and High map to -1, 0 and 1. High and Urgent both become
                         ' 1, so the two cannot be told apart after export. None writes nothing.
                         Select Case olkTask.Priority
-                            Case eTaskPriority.None
-                            Case eTaskPriority.Low
+                            Case ePriority.None
+                            Case ePriority.Low
                                 priority = -1
                                 .Fields(propFlag) = priority
-                            Case eTaskPriority.Medium
+                            Case ePriority.Normal
                                 priority = 0
                                 .Fields(propFlag) = priority
-                            Case eTaskPriority.High, eTaskPriority.VeryHigh
+                            Case ePriority.High, ePriority.Urgent
                                 priority = 1
                                 .Fields(propFlag) = priority
                         End Select
