@@ -5,6 +5,7 @@ Public Interface IOutlookManager
     Sub ReleaseOutlook()
     ReadOnly Property HasOutlook() As Boolean
     Function GetOutlookItem(ByVal entryID As String) As Object
+    Function SaveOutlookItemsToFile(ByVal baseItem As Object, ByVal outlookItems As ArrayList, ByVal outlookType As Microsoft.Office.Interop.Outlook.OlItemType, ByVal parentForm As System.Windows.Forms.Form) As Boolean
 
     ''' <summary>
     ''' The parameter is ByRef, so the item type comes back through it, as returnOutlookType does in
