@@ -33,4 +33,10 @@ Public Interface ITaskPilotPlugin
     Sub TabLostFocus()
     Sub FolderChanged(ByVal folder As IProjectFolder)
     Sub ParentItemDeleting(ByVal key As String)
+
+    ''' <summary>
+    ''' Hands the host's bar controller and tool tips to the plug-in, so its bars look like the host's.
+    ''' </summary>
+    Sub BarManagerController(ByVal bar As DevExpress.XtraBars.BarAndDockingController, ByVal toolTip As DevExpress.Utils.ToolTipController)
+    Sub LookAndFeelChangedHandler(ByVal lookAndFeel As TaskLookAndFeel)
 End Interface

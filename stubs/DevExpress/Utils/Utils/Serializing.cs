@@ -1,0 +1,28 @@
+// Stand-in for the DevExpress core library: layout-serialization attributes (DevExpress.Utils.Serializing).
+// Stored on the members they mark; nothing reads them here.
+using System;
+
+namespace DevExpress.Utils.Serializing {
+	public enum XtraSerializationVisibility { Hidden, Visible, Content, Collection, Reference, SimpleCollection, NameCollection }
+	[Flags]
+	public enum XtraSerializationFlags { None = 0, UseAssign = 1, Cached = 2, DefaultValue = 4, AutoCreateItem = 8 }
+
+	[AttributeUsage(AttributeTargets.Property)]
+	public class XtraSerializablePropertyAttribute : Attribute {
+		public XtraSerializablePropertyAttribute() : this(XtraSerializationVisibility.Visible) { }
+		public XtraSerializablePropertyAttribute(bool useCreateItem) : this(XtraSerializationVisibility.Visible) { }
+		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility) : this(visibility, XtraSerializationFlags.None) { }
+		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility, bool useCreateItem) : this(visibility, XtraSerializationFlags.None) { }
+		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility, XtraSerializationFlags flags) { Visibility = visibility; Flags = flags; }
+		public XtraSerializablePropertyAttribute(int order) : this(XtraSerializationVisibility.Visible) { Order = order; }
+		public XtraSerializationVisibility Visibility { get; private set; }
+		public XtraSerializationFlags Flags { get; private set; }
+		public int Order { get; private set; }
+	}
+
+	[AttributeUsage(AttributeTargets.Property)]
+	public class XtraSerializablePropertyIdAttribute : Attribute {
+		public XtraSerializablePropertyIdAttribute(int id) { Id = id; }
+		public int Id { get; private set; }
+	}
+}

@@ -1,0 +1,518 @@
+// Stand-in for the DevExpress editors library: the editors' settings objects ("repository items"),
+// their collections and the registry that pairs an editor with its settings type
+// (DevExpress.XtraEditors.Repository, DevExpress.XtraEditors.Registrator).
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+using DevExpress.LookAndFeel;
+using DevExpress.Utils;
+using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Mask;
+using DevExpress.XtraEditors.Registrator;
+
+namespace DevExpress.XtraEditors.Registrator {
+	/// <summary>Pairs an editor's type name with the editor class and its settings class.</summary>
+	public class EditorClassInfo {
+		public EditorClassInfo(string name, Type editorType, Type propertiesType) { Name = name; EditorType = editorType; PropertiesType = propertiesType; }
+		public string Name { get; private set; }
+		public Type EditorType { get; private set; }
+		public Type PropertiesType { get; private set; }
+		public Image Image { get; set; }
+		public RepositoryItemBase CreateRepositoryItem() { return (RepositoryItemBase)Activator.CreateInstance(PropertiesType); }
+		public Control CreateEditor() { return (Control)Activator.CreateInstance(EditorType); }
+	}
+	public class EditorClassInfoCollection : CollectionBase {
+		public EditorClassInfo this[int index] { get { return (EditorClassInfo)List[index]; } }
+		public EditorClassInfo this[string name] { get { foreach(EditorClassInfo i in List) if(i.Name == name) return i; return null; } }
+		public int Add(EditorClassInfo info) { EditorClassInfo old = this[info.Name]; if(old != null) List.Remove(old); return List.Add(info); }
+		public bool Contains(string name) { return this[name] != null; }
+		public EditorClassInfo FindByPropertiesType(Type t) { foreach(EditorClassInfo i in List) if(i.PropertiesType == t) return i; return null; }
+	}
+	/// <summary>The registry of editors; editors that derive from the stock ones register here.</summary>
+	public class EditorRegistrationInfo {
+		static readonly EditorRegistrationInfo defaultInfo = new EditorRegistrationInfo();
+		public static EditorRegistrationInfo Default { get { return defaultInfo; } }
+		public EditorClassInfoCollection Editors { get; } = new EditorClassInfoCollection();
+	}
+	/// <summary>The repository of stand-alone settings objects, not tied to one editor.</summary>
+	public class RepositoryItemBase : Component {
+	}
+}
+
+namespace DevExpress.XtraEditors {
+	/// <summary>
+	/// What every editor offers. Each editor derives from its own Windows Forms control, so this is an
+	/// interface: EditValue, Text, the settings object and the change events.
+	/// </summary>
+	public interface BaseEdit {
+		object EditValue { get; set; }
+		string Text { get; set; }
+		Repository.RepositoryItem Properties { get; }
+		string EditorTypeName { get; }
+		bool IsModified { get; set; }
+		event EventHandler EditValueChanged;
+		event ChangingEventHandler EditValueChanging;
+	}
+}
+
+namespace DevExpress.XtraEditors.Repository {
+	/// <summary>
+	/// The settings of an editor. The editor created for it follows its changes; the editor's own
+	/// events are stored here, so an editor made by CreateEditor from a column's settings raises the
+	/// handlers attached to those settings.
+	/// </summary>
+	[ToolboxItem(false), DesignTimeVisible(false)]
+	public class RepositoryItem : RepositoryItemBase, ISupportInitialize {
+		int lockUpdate;
+		readonly EventHandlerList events = new EventHandlerList();
+		static readonly object editValueChanged = new object(), editValueChanging = new object(), propertiesChanged = new object(),
+			customDisplayText = new object(), formatEditValue = new object(), parseEditValue = new object(), invalidValue = new object();
+		public RepositoryItem() {
+			Appearance = new AppearanceObject(); AppearanceDisabled = new AppearanceObject(); AppearanceFocused = new AppearanceObject(); AppearanceReadOnly = new AppearanceObject();
+			LookAndFeel = new UserLookAndFeel(this);
+			DisplayFormat = new FormatInfo(); EditFormat = new FormatInfo();
+			AutoHeight = true; AllowFocused = true; NullText = ""; AccessibleName = ""; AccessibleDescription = "";
+			Appearance.Changed += delegate { OnPropertiesChanged(); };
+			LookAndFeel.StyleChanged += delegate { OnPropertiesChanged(); };
+		}
+		/// <summary>The editor these settings belong to, or null for stand-alone settings.</summary>
+		[Browsable(false)]
+		public Control OwnerEdit { get; protected internal set; }
+		public string Name { get; set; }
+		public object Tag { get; set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public AppearanceObject Appearance { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public AppearanceObject AppearanceDisabled { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public AppearanceObject AppearanceFocused { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public AppearanceObject AppearanceReadOnly { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public UserLookAndFeel LookAndFeel { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public FormatInfo DisplayFormat { get; private set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public FormatInfo EditFormat { get; private set; }
+		bool readOnly, autoHeight;
+		BorderStyles borderStyle;
+		public bool ReadOnly { get { return readOnly; } set { if(readOnly == value) return; readOnly = value; OnPropertiesChanged(); } }
+		public bool AutoHeight { get { return autoHeight; } set { autoHeight = value; OnPropertiesChanged(); } }
+		public BorderStyles BorderStyle { get { return borderStyle; } set { borderStyle = value; OnPropertiesChanged(); } }
+		public bool AllowFocused { get; set; }
+		public string NullText { get; set; }
+		public string AccessibleName { get; set; }
+		public string AccessibleDescription { get; set; }
+		public virtual string EditorTypeName {
+			get {
+				EditorClassInfo info = EditorRegistrationInfo.Default.Editors.FindByPropertiesType(GetType());
+				if(info != null) return info.Name;
+				string n = GetType().Name;
+				return n.StartsWith("RepositoryItem") ? n.Substring("RepositoryItem".Length) + (n == "RepositoryItemComboBox" ? "Edit" : "") : n;
+			}
+		}
+		[Browsable(false)]
+		public bool IsLockUpdate { get { return lockUpdate > 0; } }
+		protected EventHandlerList EventsList { get { return events; } }
+
+		public event EventHandler EditValueChanged { add { events.AddHandler(editValueChanged, value); } remove { events.RemoveHandler(editValueChanged, value); } }
+		public event ChangingEventHandler EditValueChanging { add { events.AddHandler(editValueChanging, value); } remove { events.RemoveHandler(editValueChanging, value); } }
+		public event EventHandler PropertiesChanged { add { events.AddHandler(propertiesChanged, value); } remove { events.RemoveHandler(propertiesChanged, value); } }
+		public event CustomDisplayTextEventHandler CustomDisplayText { add { events.AddHandler(customDisplayText, value); } remove { events.RemoveHandler(customDisplayText, value); } }
+		public event ConvertEditValueEventHandler FormatEditValue { add { events.AddHandler(formatEditValue, value); } remove { events.RemoveHandler(formatEditValue, value); } }
+		public event ConvertEditValueEventHandler ParseEditValue { add { events.AddHandler(parseEditValue, value); } remove { events.RemoveHandler(parseEditValue, value); } }
+		public event InvalidValueExceptionEventHandler InvalidValue { add { events.AddHandler(invalidValue, value); } remove { events.RemoveHandler(invalidValue, value); } }
+
+		protected internal void RaiseEvent(object key, object sender, EventArgs e) {
+			Delegate d = events[key];
+			if(d != null) d.DynamicInvoke(sender, e);
+		}
+		protected internal virtual void RaiseEditValueChanged(EventArgs e) { RaiseEvent(editValueChanged, OwnerEdit ?? (object)this, e); }
+		protected internal virtual void RaiseEditValueChanging(ChangingEventArgs e) { RaiseEvent(editValueChanging, OwnerEdit ?? (object)this, e); }
+		protected internal virtual void RaiseInvalidValue(InvalidValueExceptionEventArgs e) { RaiseEvent(invalidValue, OwnerEdit ?? (object)this, e); }
+
+		public virtual void BeginUpdate() { lockUpdate++; }
+		public virtual void EndUpdate() { if(--lockUpdate == 0) OnPropertiesChanged(); }
+		/// <summary>Designer code brackets the settings with these; changes are shown once at the end.</summary>
+		public virtual void BeginInit() { BeginUpdate(); }
+		public virtual void EndInit() { EndUpdate(); }
+		public virtual void CancelUpdate() { lockUpdate--; }
+		/// <summary>Tells the editor to show the new settings.</summary>
+		protected internal virtual void OnPropertiesChanged() {
+			if(lockUpdate > 0) return;
+			IEditorSettingsOwner owner = OwnerEdit as IEditorSettingsOwner;
+			if(owner != null) owner.ApplyProperties();
+			RaiseEvent(propertiesChanged, this, EventArgs.Empty);
+		}
+
+		/// <summary>The text shown for a value: the custom text handlers' text, or the value through DisplayFormat.</summary>
+		public virtual string GetDisplayText(object editValue) { return GetDisplayText(DisplayFormat, editValue); }
+		public virtual string GetDisplayText(FormatInfo format, object editValue) {
+			string text = editValue == null || editValue is DBNull ? NullText : format.GetDisplayText(editValue);
+			if(events[customDisplayText] != null) {
+				CustomDisplayTextEventArgs e = new CustomDisplayTextEventArgs(editValue, text);
+				RaiseEvent(customDisplayText, this, e);
+				text = e.DisplayText;
+			}
+			return text;
+		}
+		/// <summary>Copies the settings and the event handlers of another settings object.</summary>
+		public virtual void Assign(RepositoryItem item) {
+			if(item == null) return;
+			BeginUpdate();
+			try {
+				Appearance.Assign(item.Appearance); AppearanceDisabled.Assign(item.AppearanceDisabled); AppearanceFocused.Assign(item.AppearanceFocused); AppearanceReadOnly.Assign(item.AppearanceReadOnly);
+				LookAndFeel.Assign(item.LookAndFeel); DisplayFormat.Assign(item.DisplayFormat); EditFormat.Assign(item.EditFormat);
+				ReadOnly = item.ReadOnly; AutoHeight = item.AutoHeight; BorderStyle = item.BorderStyle; AllowFocused = item.AllowFocused;
+				NullText = item.NullText; Name = item.Name; Tag = item.Tag; AccessibleName = item.AccessibleName; AccessibleDescription = item.AccessibleDescription;
+				events.AddHandlers(item.events);
+			} finally { EndUpdate(); }
+		}
+		/// <summary>A new editor of this kind carrying a copy of these settings.</summary>
+		public virtual BaseEdit CreateEditor() {
+			EditorClassInfo info = EditorRegistrationInfo.Default.Editors[EditorTypeName];
+			Control c = info != null ? info.CreateEditor() : CreateDefaultEditor();
+			BaseEdit edit = c as BaseEdit;
+			if(edit != null) edit.Properties.Assign(this);
+			return edit;
+		}
+		protected virtual Control CreateDefaultEditor() { return new TextEdit(); }
+		public virtual RepositoryItem Clone() {
+			RepositoryItem item = (RepositoryItem)Activator.CreateInstance(GetType());
+			item.Assign(this);
+			return item;
+		}
+	}
+
+	/// <summary>Implemented by editors so their settings can push changes to them.</summary>
+	public interface IEditorSettingsOwner {
+		void ApplyProperties();
+	}
+
+	public class RepositoryItemTextEdit : RepositoryItem {
+		int maxLength;
+		char passwordChar;
+		CharacterCasing characterCasing;
+		public RepositoryItemTextEdit() { Mask = new MaskProperties(); }
+		public int MaxLength { get { return maxLength; } set { maxLength = value; OnPropertiesChanged(); } }
+		public char PasswordChar { get { return passwordChar; } set { passwordChar = value; OnPropertiesChanged(); } }
+		public CharacterCasing CharacterCasing { get { return characterCasing; } set { characterCasing = value; OnPropertiesChanged(); } }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public MaskProperties Mask { get; private set; }
+		public bool AllowNullInput { get; set; } = true;
+		public bool HideSelection { get; set; } = true;
+		protected override Control CreateDefaultEditor() { return new TextEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemTextEdit s = item as RepositoryItemTextEdit;
+			if(s == null) return;
+			maxLength = s.maxLength; passwordChar = s.passwordChar; characterCasing = s.characterCasing; Mask.Assign(s.Mask); AllowNullInput = s.AllowNullInput; HideSelection = s.HideSelection;
+		}
+	}
+
+	public class RepositoryItemMemoEdit : RepositoryItemTextEdit {
+		ScrollBars scrollBars = ScrollBars.Vertical;
+		bool wordWrap = true;
+		public ScrollBars ScrollBars { get { return scrollBars; } set { scrollBars = value; OnPropertiesChanged(); } }
+		public bool WordWrap { get { return wordWrap; } set { wordWrap = value; OnPropertiesChanged(); } }
+		public bool AcceptsReturn { get; set; } = true;
+		public bool AcceptsTab { get; set; }
+		protected override Control CreateDefaultEditor() { return new MemoEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemMemoEdit s = item as RepositoryItemMemoEdit;
+			if(s != null) { scrollBars = s.scrollBars; wordWrap = s.wordWrap; AcceptsReturn = s.AcceptsReturn; AcceptsTab = s.AcceptsTab; }
+		}
+	}
+
+	/// <summary>A text editor with buttons; ButtonClick and ButtonPressed are raised when one is clicked.</summary>
+	public class RepositoryItemButtonEdit : RepositoryItemTextEdit {
+		static readonly object buttonClick = new object(), buttonPressed = new object();
+		TextEditStyles textEditStyle;
+		public RepositoryItemButtonEdit() {
+			Buttons = new EditorButtonCollection();
+			Buttons.Changed += delegate { OnPropertiesChanged(); };
+			CreateDefaultButton();
+		}
+		/// <summary>The buttons an editor of this kind starts with.</summary>
+		protected virtual void CreateDefaultButton() { Buttons.Add(new EditorButton(ButtonPredefines.Ellipsis)); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public EditorButtonCollection Buttons { get; private set; }
+		public TextEditStyles TextEditStyle { get { return textEditStyle; } set { textEditStyle = value; OnPropertiesChanged(); } }
+		public event ButtonPressedEventHandler ButtonClick { add { EventsList.AddHandler(buttonClick, value); } remove { EventsList.RemoveHandler(buttonClick, value); } }
+		public event ButtonPressedEventHandler ButtonPressed { add { EventsList.AddHandler(buttonPressed, value); } remove { EventsList.RemoveHandler(buttonPressed, value); } }
+		protected internal void RaiseButtonPressed(ButtonPressedEventArgs e) { RaiseEvent(buttonPressed, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseButtonClick(ButtonPressedEventArgs e) { RaiseEvent(buttonClick, OwnerEdit ?? (object)this, e); }
+		protected override Control CreateDefaultEditor() { return new ButtonEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemButtonEdit s = item as RepositoryItemButtonEdit;
+			if(s != null) { Buttons.Assign(s.Buttons); textEditStyle = s.textEditStyle; }
+		}
+	}
+
+	/// <summary>Settings of editors with a drop-down part.</summary>
+	public class RepositoryItemPopupBase : RepositoryItemButtonEdit {
+		static readonly object popup = new object(), closeUp = new object(), queryPopUp = new object(), queryCloseUp = new object(), closed = new object();
+		protected override void CreateDefaultButton() { Buttons.Add(new EditorButton(ButtonPredefines.Combo)); }
+		public bool ShowPopupCloseButton { get; set; } = true;
+		public bool PopupSizeable { get; set; } = true;
+		public Size PopupFormSize { get; set; }
+		public Size PopupFormMinSize { get; set; }
+		public bool ShowDropDown { get; set; } = true;
+		public event EventHandler Popup { add { EventsList.AddHandler(popup, value); } remove { EventsList.RemoveHandler(popup, value); } }
+		public event CloseUpEventHandler CloseUp { add { EventsList.AddHandler(closeUp, value); } remove { EventsList.RemoveHandler(closeUp, value); } }
+		public event ClosedEventHandler Closed { add { EventsList.AddHandler(closed, value); } remove { EventsList.RemoveHandler(closed, value); } }
+		public event CancelEventHandler QueryPopUp { add { EventsList.AddHandler(queryPopUp, value); } remove { EventsList.RemoveHandler(queryPopUp, value); } }
+		public event CancelEventHandler QueryCloseUp { add { EventsList.AddHandler(queryCloseUp, value); } remove { EventsList.RemoveHandler(queryCloseUp, value); } }
+		protected internal void RaisePopup(EventArgs e) { RaiseEvent(popup, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseCloseUp(CloseUpEventArgs e) { RaiseEvent(closeUp, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseClosed(ClosedEventArgs e) { RaiseEvent(closed, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseQueryPopUp(CancelEventArgs e) { RaiseEvent(queryPopUp, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseQueryCloseUp(CancelEventArgs e) { RaiseEvent(queryCloseUp, OwnerEdit ?? (object)this, e); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemPopupBase s = item as RepositoryItemPopupBase;
+			if(s != null) { ShowPopupCloseButton = s.ShowPopupCloseButton; PopupSizeable = s.PopupSizeable; PopupFormSize = s.PopupFormSize; PopupFormMinSize = s.PopupFormMinSize; ShowDropDown = s.ShowDropDown; }
+		}
+	}
+
+	public class RepositoryItemComboBox : RepositoryItemPopupBase {
+		static readonly object selectedIndexChanged = new object(), selectedValueChanged = new object();
+		int dropDownRows = 7;
+		bool sorted;
+		public RepositoryItemComboBox() { Items = CreateItemCollection(); Items.CollectionChanged += delegate { OnPropertiesChanged(); }; }
+		protected virtual ComboBoxItemCollection CreateItemCollection() { return new ComboBoxItemCollection(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public ComboBoxItemCollection Items { get; private set; }
+		public int DropDownRows { get { return dropDownRows; } set { dropDownRows = value; OnPropertiesChanged(); } }
+		public bool Sorted { get { return sorted; } set { sorted = value; OnPropertiesChanged(); } }
+		public bool ImmediatePopup { get; set; }
+		public bool CycleOnDblClick { get; set; } = true;
+		public bool UseCtrlScroll { get; set; }
+		public event EventHandler SelectedIndexChanged { add { EventsList.AddHandler(selectedIndexChanged, value); } remove { EventsList.RemoveHandler(selectedIndexChanged, value); } }
+		public event EventHandler SelectedValueChanged { add { EventsList.AddHandler(selectedValueChanged, value); } remove { EventsList.RemoveHandler(selectedValueChanged, value); } }
+		protected internal void RaiseSelectedIndexChanged(EventArgs e) { RaiseEvent(selectedIndexChanged, OwnerEdit ?? (object)this, e); RaiseEvent(selectedValueChanged, OwnerEdit ?? (object)this, e); }
+		protected override Control CreateDefaultEditor() { return new ComboBoxEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemComboBox s = item as RepositoryItemComboBox;
+			if(s != null) { Items.Assign(s.Items); dropDownRows = s.dropDownRows; sorted = s.sorted; ImmediatePopup = s.ImmediatePopup; CycleOnDblClick = s.CycleOnDblClick; UseCtrlScroll = s.UseCtrlScroll; }
+		}
+	}
+
+	/// <summary>A combo box of ImageComboBoxItems; the edit value is the chosen item's Value.</summary>
+	public class RepositoryItemImageComboBox : RepositoryItemComboBox {
+		object smallImages, largeImages;
+		protected override ComboBoxItemCollection CreateItemCollection() { return new ImageComboBoxItemCollection(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new ImageComboBoxItemCollection Items { get { return (ImageComboBoxItemCollection)base.Items; } }
+		public object SmallImages { get { return smallImages; } set { smallImages = value; OnPropertiesChanged(); } }
+		public object LargeImages { get { return largeImages; } set { largeImages = value; OnPropertiesChanged(); } }
+		public HorzAlignment GlyphAlignment { get; set; }
+		public override string EditorTypeName { get { EditorClassInfo i = EditorRegistrationInfo.Default.Editors.FindByPropertiesType(GetType()); return i != null ? i.Name : "ImageComboBoxEdit"; } }
+		protected override Control CreateDefaultEditor() { return new ImageComboBoxEdit(); }
+		public override string GetDisplayText(FormatInfo format, object editValue) {
+			ImageComboBoxItem item = Items.GetItem(editValue);
+			return item != null ? item.Description : base.GetDisplayText(format, editValue);
+		}
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemImageComboBox s = item as RepositoryItemImageComboBox;
+			if(s != null) { smallImages = s.smallImages; largeImages = s.largeImages; GlyphAlignment = s.GlyphAlignment; }
+		}
+	}
+
+	public class RepositoryItemLookUpEditBase : RepositoryItemPopupBase {
+		public object DataSource { get; set; }
+		public string DisplayMember { get; set; } = "";
+		public string ValueMember { get; set; } = "";
+	}
+	public class RepositoryItemLookUpEdit : RepositoryItemLookUpEditBase {
+	}
+
+	public class RepositoryItemDateEdit : RepositoryItemPopupBase {
+		DateTime minValue = DateTimePicker.MinimumDateTime, maxValue = DateTimePicker.MaximumDateTime;
+		public RepositoryItemDateEdit() { DisplayFormat.FormatType = FormatType.DateTime; DisplayFormat.FormatString = "d"; EditFormat.FormatType = FormatType.DateTime; EditFormat.FormatString = "d"; }
+		public DateTime MinValue { get { return minValue; } set { minValue = value; OnPropertiesChanged(); } }
+		public DateTime MaxValue { get { return maxValue; } set { maxValue = value; OnPropertiesChanged(); } }
+		public WeekNumberRule WeekNumberRule { get; set; }
+		public bool ShowWeekNumbers { get; set; }
+		public bool ShowToday { get; set; } = true;
+		public bool ShowClear { get; set; } = true;
+		public DayOfWeek FirstDayOfWeek { get; set; } = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek;
+		protected override Control CreateDefaultEditor() { return new DateEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemDateEdit s = item as RepositoryItemDateEdit;
+			if(s != null) { minValue = s.minValue; maxValue = s.maxValue; WeekNumberRule = s.WeekNumberRule; ShowWeekNumbers = s.ShowWeekNumbers; ShowToday = s.ShowToday; ShowClear = s.ShowClear; FirstDayOfWeek = s.FirstDayOfWeek; }
+		}
+	}
+
+	public class RepositoryItemColorEdit : RepositoryItemPopupBase {
+		public bool StoreColorAsInteger { get; set; }
+		public bool ShowSystemColors { get; set; } = true;
+		public bool ShowWebColors { get; set; } = true;
+		public bool ShowCustomColors { get; set; } = true;
+		protected override Control CreateDefaultEditor() { return new ColorEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemColorEdit s = item as RepositoryItemColorEdit;
+			if(s != null) { StoreColorAsInteger = s.StoreColorAsInteger; ShowSystemColors = s.ShowSystemColors; ShowWebColors = s.ShowWebColors; ShowCustomColors = s.ShowCustomColors; }
+		}
+	}
+
+	public class RepositoryItemPopupContainerEdit : RepositoryItemPopupBase {
+		PopupContainerControl popupControl;
+		public PopupContainerControl PopupControl { get { return popupControl; } set { popupControl = value; OnPropertiesChanged(); } }
+		public bool CloseOnOuterMouseClick { get; set; } = true;
+		public bool CloseOnLostFocus { get; set; } = true;
+		protected override Control CreateDefaultEditor() { return new PopupContainerEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemPopupContainerEdit s = item as RepositoryItemPopupContainerEdit;
+			if(s != null) { popupControl = s.popupControl; CloseOnOuterMouseClick = s.CloseOnOuterMouseClick; CloseOnLostFocus = s.CloseOnLostFocus; }
+		}
+	}
+
+	public class RepositoryItemImageEdit : RepositoryItemPopupBase {
+		public PictureBoxSizeMode SizeMode { get; set; } = PictureBoxSizeMode.Zoom;
+	}
+
+	public class RepositoryItemHyperLinkEdit : RepositoryItemButtonEdit {
+		protected override void CreateDefaultButton() { }
+		public string Caption { get; set; } = "";
+		public Color LinkColor { get; set; } = Color.Blue;
+		public bool SingleClick { get; set; }
+	}
+
+	/// <summary>Settings of numeric up-down editors.</summary>
+	public class RepositoryItemBaseSpinEdit : RepositoryItemButtonEdit {
+		static readonly object spin = new object();
+		protected override void CreateDefaultButton() { }
+		public bool UseCtrlIncrement { get; set; }
+		public event SpinEventHandler Spin { add { EventsList.AddHandler(spin, value); } remove { EventsList.RemoveHandler(spin, value); } }
+		protected internal void RaiseSpin(SpinEventArgs e) { RaiseEvent(spin, OwnerEdit ?? (object)this, e); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemBaseSpinEdit s = item as RepositoryItemBaseSpinEdit;
+			if(s != null) UseCtrlIncrement = s.UseCtrlIncrement;
+		}
+	}
+
+	public class RepositoryItemSpinEdit : RepositoryItemBaseSpinEdit {
+		decimal minValue, maxValue, increment = 1;
+		bool isFloatValue = true;
+		public decimal MinValue { get { return minValue; } set { minValue = value; OnPropertiesChanged(); } }
+		public decimal MaxValue { get { return maxValue; } set { maxValue = value; OnPropertiesChanged(); } }
+		public decimal Increment { get { return increment; } set { increment = value; OnPropertiesChanged(); } }
+		public bool IsFloatValue { get { return isFloatValue; } set { isFloatValue = value; OnPropertiesChanged(); } }
+		protected override Control CreateDefaultEditor() { return new SpinEdit(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemSpinEdit s = item as RepositoryItemSpinEdit;
+			if(s != null) { minValue = s.minValue; maxValue = s.maxValue; increment = s.increment; isFloatValue = s.isFloatValue; }
+		}
+	}
+
+	public class RepositoryItemTimeEdit : RepositoryItemBaseSpinEdit {
+		public RepositoryItemTimeEdit() { DisplayFormat.FormatType = FormatType.DateTime; DisplayFormat.FormatString = "t"; EditFormat.FormatType = FormatType.DateTime; EditFormat.FormatString = "t"; }
+		protected override Control CreateDefaultEditor() { return new TimeEdit(); }
+	}
+
+	public class RepositoryItemCheckEdit : RepositoryItem {
+		string caption = "";
+		CheckStyles checkStyle;
+		int radioGroupIndex = -1;
+		Image pictureChecked, pictureUnchecked, pictureGrayed;
+		public RepositoryItemCheckEdit() { ValueChecked = true; ValueUnchecked = false; }
+		public string Caption { get { return caption; } set { caption = value ?? ""; OnPropertiesChanged(); } }
+		public CheckStyles CheckStyle { get { return checkStyle; } set { checkStyle = value; OnPropertiesChanged(); } }
+		/// <summary>Check editors of one form with the same index (0 or more) behave as radio buttons of one group.</summary>
+		public int RadioGroupIndex { get { return radioGroupIndex; } set { radioGroupIndex = value; OnPropertiesChanged(); } }
+		public Image PictureChecked { get { return pictureChecked; } set { pictureChecked = value; OnPropertiesChanged(); } }
+		public Image PictureUnchecked { get { return pictureUnchecked; } set { pictureUnchecked = value; OnPropertiesChanged(); } }
+		public Image PictureGrayed { get { return pictureGrayed; } set { pictureGrayed = value; OnPropertiesChanged(); } }
+		public bool AllowGrayed { get; set; }
+		public object ValueChecked { get; set; }
+		public object ValueUnchecked { get; set; }
+		public object ValueGrayed { get; set; }
+		public HorzAlignment GlyphAlignment { get; set; }
+		protected override Control CreateDefaultEditor() { return new CheckEdit(); }
+		public override string GetDisplayText(FormatInfo format, object editValue) { return Equals(editValue, ValueChecked) ? "Checked" : "Unchecked"; }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemCheckEdit s = item as RepositoryItemCheckEdit;
+			if(s != null) { caption = s.caption; checkStyle = s.checkStyle; radioGroupIndex = s.radioGroupIndex; pictureChecked = s.pictureChecked; pictureUnchecked = s.pictureUnchecked; pictureGrayed = s.pictureGrayed; AllowGrayed = s.AllowGrayed; ValueChecked = s.ValueChecked; ValueUnchecked = s.ValueUnchecked; ValueGrayed = s.ValueGrayed; GlyphAlignment = s.GlyphAlignment; }
+		}
+	}
+
+	public class RepositoryItemRadioGroup : RepositoryItem {
+		static readonly object selectedIndexChanged = new object();
+		public RepositoryItemRadioGroup() { Items = new RadioGroupItemCollection(); Items.CollectionChanged += delegate { OnPropertiesChanged(); }; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public RadioGroupItemCollection Items { get; private set; }
+		public int Columns { get; set; }
+		public event EventHandler SelectedIndexChanged { add { EventsList.AddHandler(selectedIndexChanged, value); } remove { EventsList.RemoveHandler(selectedIndexChanged, value); } }
+		protected internal void RaiseSelectedIndexChanged(EventArgs e) { RaiseEvent(selectedIndexChanged, OwnerEdit ?? (object)this, e); }
+		protected override Control CreateDefaultEditor() { return new RadioGroup(); }
+		public override string GetDisplayText(FormatInfo format, object editValue) {
+			int i = Items.GetItemIndexByValue(editValue);
+			return i >= 0 ? Items[i].Description : base.GetDisplayText(format, editValue);
+		}
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemRadioGroup s = item as RepositoryItemRadioGroup;
+			if(s != null) { Items.Assign(s.Items); Columns = s.Columns; }
+		}
+	}
+
+	public class RepositoryItemProgressBar : RepositoryItem {
+		int minimum, maximum = 100, step = 10;
+		public int Minimum { get { return minimum; } set { minimum = value; OnPropertiesChanged(); } }
+		public int Maximum { get { return maximum; } set { maximum = value; OnPropertiesChanged(); } }
+		public int Step { get { return step; } set { step = value; OnPropertiesChanged(); } }
+		public ProgressViewStyle ProgressViewStyle { get; set; }
+		public bool ShowTitle { get; set; }
+		public bool PercentView { get; set; } = true;
+		public Color StartColor { get; set; }
+		public Color EndColor { get; set; }
+		protected override Control CreateDefaultEditor() { return new ProgressBarControl(); }
+		public override void Assign(RepositoryItem item) {
+			base.Assign(item);
+			RepositoryItemProgressBar s = item as RepositoryItemProgressBar;
+			if(s != null) { minimum = s.minimum; maximum = s.maximum; step = s.step; ProgressViewStyle = s.ProgressViewStyle; ShowTitle = s.ShowTitle; PercentView = s.PercentView; StartColor = s.StartColor; EndColor = s.EndColor; }
+		}
+	}
+
+	/// <summary>Settings objects kept by a control for its cells or columns.</summary>
+	public class RepositoryItemCollection : CollectionBase {
+		public RepositoryItemCollection() { }
+		public RepositoryItemCollection(object owner) { Owner = owner; }
+		public object Owner { get; private set; }
+		public RepositoryItem this[int index] { get { return (RepositoryItem)List[index]; } }
+		public RepositoryItem this[string name] { get { foreach(RepositoryItem i in List) if(i.Name == name) return i; return null; } }
+		public int Add(RepositoryItem item) { return List.Contains(item) ? List.IndexOf(item) : List.Add(item); }
+		public RepositoryItem Add(string editorName) {
+			EditorClassInfo info = EditorRegistrationInfo.Default.Editors[editorName];
+			RepositoryItem item = info != null ? (RepositoryItem)info.CreateRepositoryItem() : new RepositoryItemTextEdit();
+			Add(item);
+			return item;
+		}
+		public void AddRange(RepositoryItem[] items) { foreach(RepositoryItem i in items) Add(i); }
+		public void Remove(RepositoryItem item) { List.Remove(item); }
+		public bool Contains(RepositoryItem item) { return List.Contains(item); }
+		public int IndexOf(RepositoryItem item) { return List.IndexOf(item); }
+	}
+
+	/// <summary>A component holding settings objects that several controls share.</summary>
+	public class PersistentRepository : Component {
+		public PersistentRepository() { Items = new RepositoryItemCollection(this); }
+		public PersistentRepository(IContainer container) : this() { if(container != null) container.Add(this); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public RepositoryItemCollection Items { get; private set; }
+	}
+}

@@ -1,0 +1,294 @@
+// Stand-in for the DevExpress editors library: text-based editors (TextEdit, ButtonEdit, MemoEdit) and
+// the drop-down editors built on them (PopupBaseEdit, PopupContainerEdit, PopupContainerControl, ColorEdit).
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+using DevExpress.LookAndFeel;
+using DevExpress.Utils;
+using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Registrator;
+using DevExpress.XtraEditors.Repository;
+
+namespace DevExpress.XtraEditors {
+	/// <summary>
+	/// A single-line text box. EditValue holds the value (Text while the user types); changes raise
+	/// EditValueChanging, which may cancel or replace the value, then EditValueChanged.
+	/// </summary>
+	public class TextEdit : TextBox, BaseEdit, IEditorSettingsOwner {
+		RepositoryItem properties;
+		object editValue;
+		bool settingText;
+		public TextEdit() { ApplyProperties(); }
+		public virtual string EditorTypeName { get { return "TextEdit"; } }
+		/// <summary>Settings made from the registry entry of EditorTypeName, so a derived editor gets its own settings type.</summary>
+		protected RepositoryItem PropertiesCore {
+			get {
+				if(properties == null) {
+					EditorClassInfo info = EditorRegistrationInfo.Default.Editors[EditorTypeName];
+					properties = info != null ? (RepositoryItem)info.CreateRepositoryItem() : CreateDefaultProperties();
+					properties.OwnerEdit = this;
+				}
+				return properties;
+			}
+		}
+		protected virtual RepositoryItem CreateDefaultProperties() { return new RepositoryItemTextEdit(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public RepositoryItemTextEdit Properties { get { return (RepositoryItemTextEdit)PropertiesCore; } }
+		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
+		[Browsable(false)]
+		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
+		[Browsable(false)]
+		public bool IsModified { get; set; }
+		[Bindable(true), DefaultValue(null)]
+		public virtual object EditValue {
+			get { return editValue; }
+			set { object v = value; EditorHelper.ChangeValue(PropertiesCore, editValue, ref v, ShowValue); }
+		}
+		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
+		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
+		[DefaultValue("")]
+		public string ToolTip { get { return EditorHelper.GetToolTip(this); } set { EditorHelper.SetToolTip(this, value); } }
+		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
+		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
+		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
+		protected virtual string GetDisplayText(object value) {
+			if(value == null || value is DBNull) return "";
+			return value is string ? (string)value : PropertiesCore.GetDisplayText(value);
+		}
+		/// <summary>Stores a value and shows its text without taking the text back as a new value.</summary>
+		protected virtual void ShowValue(object value) {
+			editValue = value;
+			string text = GetDisplayText(value);
+			if(base.Text == text) return;
+			settingText = true;
+			try { base.Text = text; } finally { settingText = false; }
+		}
+		/// <summary>Typed text becomes the edit value; a cancelled change puts the old text back.</summary>
+		protected override void OnTextChanged(EventArgs e) {
+			if(!settingText) {
+				object old = editValue, v = ParseText(base.Text);
+				if(!EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
+				IsModified = true;
+			}
+			base.OnTextChanged(e);
+		}
+		protected virtual object ParseText(string text) { return text; }
+		public virtual void ApplyProperties() {
+			RepositoryItemTextEdit p = PropertiesCore as RepositoryItemTextEdit;
+			if(p != null) {
+				MaxLength = p.MaxLength > 0 ? p.MaxLength : 32767;
+				if(!Multiline) PasswordChar = p.PasswordChar;
+				CharacterCasing = p.CharacterCasing;
+				HideSelection = p.HideSelection;
+			}
+			ReadOnly = PropertiesCore.ReadOnly;
+			BorderStyle = PropertiesCore.BorderStyle == BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : PropertiesCore.BorderStyle == BorderStyles.Simple ? System.Windows.Forms.BorderStyle.FixedSingle : System.Windows.Forms.BorderStyle.Fixed3D;
+			EditorHelper.ApplyAppearance(this, PropertiesCore.Appearance);
+			if(PropertiesCore.Appearance.Options.UseTextOptions) TextAlign = EditorHelper.ToHorizontal(PropertiesCore.Appearance.TextOptions.HAlignment, HorizontalAlignment.Left);
+			if(editValue != null) ShowValue(editValue);
+		}
+		public virtual void Reset() { EditValue = null; }
+		public override string ToString() { return Text; }
+	}
+
+	/// <summary>A text box with buttons; clicking one raises ButtonPressed and ButtonClick.</summary>
+	public class ButtonEdit : TextEdit {
+		EditorButtonsHost host;
+		public ButtonEdit() {
+			host = new EditorButtonsHost(this, IsDrawnByControl, OnClickButton);
+			ApplyProperties();
+		}
+		public override string EditorTypeName { get { return "ButtonEdit"; } }
+		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemButtonEdit(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new RepositoryItemButtonEdit Properties { get { return (RepositoryItemButtonEdit)PropertiesCore; } }
+		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
+		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
+		protected virtual bool IsDrawnByControl(EditorButton button) { return false; }
+		void OnClickButton(EditorButton button) { if(Enabled) OnEditorButtonClick(button); }
+		protected virtual void OnEditorButtonClick(EditorButton button) {
+			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
+			Properties.RaiseButtonPressed(e);
+			Properties.RaiseButtonClick(e);
+		}
+		public void PerformClick(EditorButton button) { if(button != null) OnEditorButtonClick(button); }
+		/// <summary>A button's shortcut key clicks it.</summary>
+		protected override void OnKeyDown(KeyEventArgs e) {
+			foreach(EditorButton b in Properties.Buttons)
+				if(b.Visible && b.Enabled && b.Shortcut.IsExist && b.Shortcut.Key == e.KeyData) { OnEditorButtonClick(b); e.Handled = true; return; }
+			base.OnKeyDown(e);
+		}
+		public override void ApplyProperties() {
+			base.ApplyProperties();
+			if(host == null) return;
+			RepositoryItemButtonEdit p = (RepositoryItemButtonEdit)PropertiesCore;
+			if(p.TextEditStyle != TextEditStyles.Standard) ReadOnly = true;
+			host.Update(p.Buttons);
+		}
+	}
+
+	/// <summary>A multi-line text box.</summary>
+	public class MemoEdit : TextEdit {
+		public MemoEdit() { Multiline = true; AcceptsReturn = true; ApplyProperties(); }
+		public override string EditorTypeName { get { return "MemoEdit"; } }
+		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemMemoEdit(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new RepositoryItemMemoEdit Properties { get { return (RepositoryItemMemoEdit)PropertiesCore; } }
+		public override void ApplyProperties() {
+			base.ApplyProperties();
+			RepositoryItemMemoEdit p = PropertiesCore as RepositoryItemMemoEdit;
+			if(p == null || !Multiline) return;
+			ScrollBars = p.ScrollBars; WordWrap = p.WordWrap; AcceptsReturn = p.AcceptsReturn; AcceptsTab = p.AcceptsTab;
+		}
+	}
+
+	/// <summary>
+	/// A button editor whose drop-down button opens a popup. QueryPopUp may cancel the opening; Popup
+	/// follows; on closing QueryCloseUp may keep it open, then CloseUp and Closed are raised.
+	/// </summary>
+	public class PopupBaseEdit : ButtonEdit {
+		ToolStripDropDown dropDown;
+		PopupCloseMode closeMode;
+		public override string EditorTypeName { get { return "PopupBaseEdit"; } }
+		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemPopupBase(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new RepositoryItemPopupBase Properties { get { return (RepositoryItemPopupBase)PropertiesCore; } }
+		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
+		public event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
+		public event ClosedEventHandler Closed { add { Properties.Closed += value; } remove { Properties.Closed -= value; } }
+		public event CancelEventHandler QueryPopUp { add { Properties.QueryPopUp += value; } remove { Properties.QueryPopUp -= value; } }
+		public event CancelEventHandler QueryCloseUp { add { Properties.QueryCloseUp += value; } remove { Properties.QueryCloseUp -= value; } }
+		[Browsable(false)]
+		public bool IsPopupOpen { get { return dropDown != null && dropDown.Visible; } }
+		static bool IsPopupButton(EditorButton b) { return b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown; }
+		protected override void OnEditorButtonClick(EditorButton button) {
+			Properties.RaiseButtonPressed(new ButtonPressedEventArgs(button));
+			if(IsPopupButton(button) && !Properties.ReadOnly) { if(IsPopupOpen) ClosePopup(); else ShowPopup(); return; }
+			Properties.RaiseButtonClick(new ButtonPressedEventArgs(button));
+		}
+		protected override void OnKeyDown(KeyEventArgs e) {
+			if((e.KeyData == (Keys.Alt | Keys.Down) || e.KeyData == Keys.F4) && !Properties.ReadOnly) { ShowPopup(); e.Handled = true; return; }
+			base.OnKeyDown(e);
+		}
+		/// <summary>The control shown in the popup; null shows nothing.</summary>
+		protected virtual Control GetPopupContent() { return null; }
+		/// <summary>The value the popup gives when it closes with acceptance.</summary>
+		protected virtual object GetPopupValue() { return EditValue; }
+		protected virtual void OnPopupClosed(Control content) { }
+		public virtual void ShowPopup() {
+			if(IsPopupOpen || !Properties.ShowDropDown || !IsHandleCreated || !Enabled) return;
+			CancelEventArgs q = new CancelEventArgs();
+			Properties.RaiseQueryPopUp(q);
+			if(q.Cancel) return;
+			Control content = GetPopupContent();
+			if(content == null) return;
+			dropDown = new ToolStripDropDown { AutoClose = true, Padding = Padding.Empty };
+			ToolStripControlHost hostItem = new ToolStripControlHost(content) { AutoSize = false, Size = content.Size, Margin = Padding.Empty, Padding = Padding.Empty };
+			dropDown.Items.Add(hostItem);
+			closeMode = PopupCloseMode.Normal;
+			dropDown.Closing += OnDropDownClosing;
+			dropDown.Closed += delegate {
+				ToolStripDropDown d = dropDown;
+				dropDown = null;
+				hostItem.Dispose();
+				OnPopupClosed(content);
+				bool accept = closeMode != PopupCloseMode.Cancel;
+				CloseUpEventArgs e = new CloseUpEventArgs(GetPopupValue(), accept, closeMode);
+				Properties.RaiseCloseUp(e);
+				if(e.AcceptValue && !Equals(e.Value, EditValue)) EditValue = e.Value;
+				Properties.RaiseClosed(new ClosedEventArgs(closeMode));
+				d.Dispose();
+			};
+			Properties.RaisePopup(EventArgs.Empty);
+			content.Visible = true;
+			dropDown.Show(this, new Point(0, Height));
+		}
+		void OnDropDownClosing(object sender, ToolStripDropDownClosingEventArgs e) {
+			if(e.CloseReason != ToolStripDropDownCloseReason.CloseCalled) closeMode = e.CloseReason == ToolStripDropDownCloseReason.Keyboard ? PopupCloseMode.Cancel : PopupCloseMode.Normal;
+			CancelEventArgs q = new CancelEventArgs();
+			Properties.RaiseQueryCloseUp(q);
+			e.Cancel = q.Cancel && closeMode != PopupCloseMode.Immediate;
+		}
+		void Close(PopupCloseMode mode) { if(!IsPopupOpen) return; closeMode = mode; dropDown.Close(ToolStripDropDownCloseReason.CloseCalled); }
+		public void ClosePopup() { Close(PopupCloseMode.Normal); }
+		public void CancelPopup() { Close(PopupCloseMode.Cancel); }
+		protected override void Dispose(bool disposing) { if(disposing && dropDown != null) dropDown.Dispose(); base.Dispose(disposing); }
+	}
+
+	/// <summary>A panel that a PopupContainerEdit shows as its popup; it goes back to its place when the popup closes.</summary>
+	public class PopupContainerControl : Panel, ISupportInitialize {
+		public void BeginInit() { SuspendLayout(); }
+		public void EndInit() { ResumeLayout(true); }
+		public PopupContainerControl() { BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle; Visible = false; }
+		[Browsable(false)]
+		public PopupContainerEdit OwnerEdit { get; internal set; }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel(null);
+	}
+
+	/// <summary>An editor whose popup is a PopupContainerControl placed elsewhere on the form.</summary>
+	public class PopupContainerEdit : PopupBaseEdit {
+		Control homeParent;
+		public override string EditorTypeName { get { return "PopupContainerEdit"; } }
+		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemPopupContainerEdit(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new RepositoryItemPopupContainerEdit Properties { get { return (RepositoryItemPopupContainerEdit)PropertiesCore; } }
+		protected override Control GetPopupContent() {
+			PopupContainerControl c = Properties.PopupControl;
+			if(c == null) return null;
+			c.OwnerEdit = this;
+			homeParent = c.Parent;
+			if(homeParent != null) homeParent.Controls.Remove(c);
+			if(c.Width < Width) c.Width = Width;
+			return c;
+		}
+		protected override void OnPopupClosed(Control content) {
+			content.Visible = false;
+			if(homeParent != null && !homeParent.IsDisposed) homeParent.Controls.Add(content);
+			homeParent = null;
+		}
+	}
+
+	/// <summary>A color editor; the drop-down button opens a color dialog and EditValue is the chosen Color.</summary>
+	public class ColorEdit : PopupBaseEdit {
+		readonly Panel swatch = new Panel { Width = 14, BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle };
+		public ColorEdit() { Controls.Add(swatch); base.EditValue = Color.Empty; PlaceSwatch(); }
+		/// <summary>The color swatch sits left of the buttons, clear of the text.</summary>
+		void PlaceSwatch() {
+			int buttons = 0;
+			foreach(Control c in Controls) if(c is Button) buttons += c.Width;
+			swatch.SetBounds(ClientSize.Width - buttons - swatch.Width - 2, 2, swatch.Width, Math.Max(4, ClientSize.Height - 4));
+		}
+		protected override void OnResize(EventArgs e) { base.OnResize(e); PlaceSwatch(); }
+		public override void ApplyProperties() { base.ApplyProperties(); if(swatch != null) PlaceSwatch(); }
+		public override string EditorTypeName { get { return "ColorEdit"; } }
+		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemColorEdit(); }
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public new RepositoryItemColorEdit Properties { get { return (RepositoryItemColorEdit)PropertiesCore; } }
+		public Color Color {
+			get { object v = EditValue; return v is Color ? (Color)v : v is int ? Color.FromArgb((int)v) : Color.Empty; }
+			set { EditValue = Properties.StoreColorAsInteger ? (object)value.ToArgb() : value; }
+		}
+		protected override string GetDisplayText(object value) {
+			Color c = value is Color ? (Color)value : value is int ? Color.FromArgb((int)value) : Color.Empty;
+			if(swatch != null) swatch.BackColor = c.IsEmpty ? SystemColors.Window : c;
+			return c.IsEmpty ? "" : c.IsNamedColor ? c.Name : c.R + ", " + c.G + ", " + c.B;
+		}
+		protected override object ParseText(string text) { return EditValue; }
+		public override void ShowPopup() {
+			CancelEventArgs q = new CancelEventArgs();
+			Properties.RaiseQueryPopUp(q);
+			if(q.Cancel) return;
+			Properties.RaisePopup(EventArgs.Empty);
+			using(ColorDialog dlg = new ColorDialog { Color = Color, FullOpen = true }) {
+				bool ok = dlg.ShowDialog(FindForm()) == DialogResult.OK;
+				object value = Properties.StoreColorAsInteger ? (object)dlg.Color.ToArgb() : dlg.Color;
+				CloseUpEventArgs e = new CloseUpEventArgs(value, ok, ok ? PopupCloseMode.Normal : PopupCloseMode.Cancel);
+				Properties.RaiseCloseUp(e);
+				if(e.AcceptValue) EditValue = e.Value;
+				Properties.RaiseClosed(new ClosedEventArgs(e.CloseMode));
+			}
+		}
+	}
+}
