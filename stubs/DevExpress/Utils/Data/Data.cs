@@ -7,8 +7,6 @@ using System.Globalization;
 
 namespace DevExpress.Data {
 	public enum ColumnSortOrder { None, Ascending, Descending }
-	public enum UnboundColumnType { Bound, Integer, Decimal, DateTime, String, Boolean, Object }
-	public enum SummaryItemType { Sum, Min, Max, Count, Average, Custom, None }
 
 	public class ControllerRowEventArgs : EventArgs {
 		public ControllerRowEventArgs(int rowHandle, object row) { RowHandle = rowHandle; Row = row; }
@@ -134,17 +132,6 @@ namespace DevExpress.Data.Filtering {
 		public BinaryOperatorType OperatorType { get; set; }
 		static readonly string[] signs = { "=", "<>", ">", "<", "<=", ">=", "Like", "&", "|", "^", "/", "%", "*", "+", "-" };
 		public override string ToString() { return LeftOperand + " " + signs[(int)OperatorType] + " " + RightOperand; }
-	}
-	public enum GroupOperatorType { And, Or }
-	public class GroupOperator : CriteriaOperator {
-		public GroupOperator(GroupOperatorType type, params CriteriaOperator[] operands) { OperatorType = type; Operands = new ArrayList(operands); }
-		public GroupOperatorType OperatorType { get; set; }
-		public ArrayList Operands { get; private set; }
-		public override string ToString() {
-			string[] parts = new string[Operands.Count];
-			for(int i = 0; i < parts.Length; i++) parts[i] = "(" + Operands[i] + ")";
-			return string.Join(OperatorType == GroupOperatorType.And ? " And " : " Or ", parts);
-		}
 	}
 }
 

@@ -8,7 +8,6 @@ using DevExpress.Utils.Drawing;
 
 namespace DevExpress.LookAndFeel {
 	public enum LookAndFeelStyle { Flat, UltraFlat, Style3D, Office2003, Skin, WindowsXP = 5, Office2000 = 6 }
-	public enum ActiveLookAndFeelStyle { Flat, UltraFlat, Style3D, Office2003, Skin, WindowsXP, Office2000 }
 
 	/// <summary>
 	/// The look-and-feel of one control. With UseDefaultLookAndFeel it follows its parent, or the
@@ -44,16 +43,6 @@ namespace DevExpress.LookAndFeel {
 		[DefaultValue(true)]
 		public bool UseDefaultLookAndFeel { get { return useDefaultLookAndFeel; } set { if(useDefaultLookAndFeel == value) return; useDefaultLookAndFeel = value; OnStyleChanged(); } }
 		public string SkinName { get { return skinName; } set { if(skinName == value) return; skinName = value; OnStyleChanged(); } }
-		[Browsable(false)]
-		public ActiveLookAndFeelStyle ActiveStyle {
-			get {
-				UserLookAndFeel s = Source == this ? this : Source.Source;
-				if(s.UseWindowsXPTheme) return ActiveLookAndFeelStyle.WindowsXP;
-				return (ActiveLookAndFeelStyle)(int)s.Style;
-			}
-		}
-		[Browsable(false)]
-		public string ActiveSkinName { get { return (Source == this ? this : Source.Source).SkinName; } }
 		public void SetStyle(LookAndFeelStyle style, bool useWindowsXPTheme, bool useDefaultLookAndFeel) { SetStyle(style, useWindowsXPTheme, useDefaultLookAndFeel, skinName); }
 		/// <summary>Sets all four values at once and raises StyleChanged once.</summary>
 		public void SetStyle(LookAndFeelStyle style, bool useWindowsXPTheme, bool useDefaultLookAndFeel, string skinName) {
@@ -61,20 +50,16 @@ namespace DevExpress.LookAndFeel {
 			if(skinName != null) this.skinName = skinName;
 			OnStyleChanged();
 		}
-		public void SetSkinStyle(string skinName) { SetStyle(LookAndFeelStyle.Skin, false, false, skinName); }
 		public void SetFlatStyle() { SetStyle(LookAndFeelStyle.Flat, false, false); }
 		public void SetUltraFlatStyle() { SetStyle(LookAndFeelStyle.UltraFlat, false, false); }
-		public void SetStyle3D() { SetStyle(LookAndFeelStyle.Style3D, false, false); }
-		public void SetOfficeStyle() { SetStyle(LookAndFeelStyle.Office2003, false, false); }
 		public void SetOffice2003Style() { SetStyle(LookAndFeelStyle.Office2003, false, false); }
 		public void SetWindowsXPStyle() { SetStyle(LookAndFeelStyle.Flat, true, false); }
-		public void SetDefaultStyle() { SetStyle(LookAndFeelStyle.Skin, false, true); }
 		public virtual void Assign(UserLookAndFeel source) { if(source != null) SetStyle(source.Style, source.UseWindowsXPTheme, source.UseDefaultLookAndFeel, source.SkinName); }
 		public virtual void Reset() { SetStyle(LookAndFeelStyle.Skin, false, true, "Caramel"); }
 		public bool ShouldSerialize() { return !useDefaultLookAndFeel || style != LookAndFeelStyle.Skin || useWindowsXPTheme; }
 		protected virtual void OnStyleChanged() { if(StyleChanged != null) StyleChanged(this, EventArgs.Empty); }
 		public virtual void Dispose() { ParentLookAndFeel = null; StyleChanged = null; }
-		public override string ToString() { return ActiveStyle.ToString(); }
+		public override string ToString() { return Style.ToString(); }
 	}
 
 	/// <summary>Puts the application-wide look-and-feel on a form's component tray.</summary>
@@ -92,7 +77,7 @@ namespace DevExpress.LookAndFeel.Helpers {
 		public EmbeddedLookAndFeel() : base(null) { UseDefaultLookAndFeel = false; }
 	}
 	public class SkinEmbeddedLookAndFeel : EmbeddedLookAndFeel {
-		public SkinEmbeddedLookAndFeel(DevExpress.Skins.ISkinProvider provider) { Provider = provider; SetSkinStyle(provider.SkinName); }
+		public SkinEmbeddedLookAndFeel(DevExpress.Skins.ISkinProvider provider) { Provider = provider; SetStyle(LookAndFeelStyle.Skin, false, false, provider.SkinName); }
 		public DevExpress.Skins.ISkinProvider Provider { get; private set; }
 	}
 }
@@ -104,11 +89,10 @@ namespace DevExpress.Skins {
 
 	/// <summary>One part of a skin: colors and an optional image strip.</summary>
 	public class SkinElement {
-		public SkinElement(string name) { Name = name; Color = new AppearanceDefault(SystemColors.ControlText, SystemColors.Control, SystemColors.ControlDark); }
+		public SkinElement(string name) { Name = name; BackColor = SystemColors.Control; }
 		public string Name { get; private set; }
-		public AppearanceDefault Color { get; set; }
+		public Color BackColor { get; set; }
 		public ImageCollection Image { get; set; }
-		public System.Windows.Forms.Padding ContentMargins { get; set; }
 	}
 
 	/// <summary>A named set of skin elements; missing elements are made plain on first use.</summary>
@@ -154,7 +138,7 @@ namespace DevExpress.Skins {
 			if(info == null || info.Element == null || e.Bounds.IsEmpty) return;
 			Image img = info.Element.Image == null ? null : ImageCollection.GetImageListImage(info.Element.Image, info.ImageIndex);
 			if(img != null) { e.Graphics.DrawImage(img, e.Bounds); return; }
-			e.Cache.FillRectangle(info.Element.Color.BackColor, e.Bounds);
+			e.Cache.FillRectangle(info.Element.BackColor, e.Bounds);
 		}
 		public override Rectangle CalcObjectMinBounds(ObjectInfoArgs e) {
 			SkinElementInfo info = e as SkinElementInfo;

@@ -12,16 +12,13 @@ namespace DevExpress.Utils {
 	public enum VertAlignment { Default, Top, Center, Bottom }
 	public enum WordWrap { Default, Wrap, NoWrap }
 	public enum Trimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
-	public enum HotkeyPrefix { Default, None, Show, Hide }
 	public enum DefaultBoolean { True, False, Default }
 	public enum FormatType { None, Numeric, DateTime, Custom }
-	public enum Locations { Default, Left, Top, Right, Bottom }
 
 	/// <summary>Text layout of an appearance, turned into a StringFormat when text is drawn.</summary>
 	[TypeConverter(typeof(ExpandableObjectConverter))]
 	public class TextOptions {
 		public static readonly TextOptions DefaultOptions = new TextOptions();
-		public static readonly TextOptions DefaultOptionsNoWrap = new TextOptions(HorzAlignment.Default, VertAlignment.Center, WordWrap.NoWrap, Trimming.Default);
 		public static readonly TextOptions DefaultOptionsNoWrapEx = new TextOptions(HorzAlignment.Default, VertAlignment.Center, WordWrap.NoWrap, Trimming.EllipsisCharacter);
 		public static readonly TextOptions DefaultOptionsCenteredWithEllipsis = new TextOptions(HorzAlignment.Center, VertAlignment.Center, WordWrap.NoWrap, Trimming.EllipsisCharacter);
 		public static readonly TextOptions DefaultOptionsMultiLine = new TextOptions(HorzAlignment.Default, VertAlignment.Top, WordWrap.Wrap, Trimming.Default);
@@ -29,7 +26,6 @@ namespace DevExpress.Utils {
 		VertAlignment vAlignment;
 		WordWrap wordWrap;
 		Trimming trimming;
-		HotkeyPrefix hotkeyPrefix;
 		public TextOptions() { }
 		public TextOptions(HorzAlignment h, VertAlignment v, WordWrap w, Trimming t) { hAlignment = h; vAlignment = v; wordWrap = w; trimming = t; }
 		internal event EventHandler Changed;
@@ -38,8 +34,7 @@ namespace DevExpress.Utils {
 		public VertAlignment VAlignment { get { return vAlignment; } set { vAlignment = value; OnChanged(); } }
 		public WordWrap WordWrap { get { return wordWrap; } set { wordWrap = value; OnChanged(); } }
 		public Trimming Trimming { get { return trimming; } set { trimming = value; OnChanged(); } }
-		public HotkeyPrefix HotkeyPrefix { get { return hotkeyPrefix; } set { hotkeyPrefix = value; OnChanged(); } }
-		public void Assign(TextOptions source) { hAlignment = source.hAlignment; vAlignment = source.vAlignment; wordWrap = source.wordWrap; trimming = source.trimming; hotkeyPrefix = source.hotkeyPrefix; OnChanged(); }
+		public void Assign(TextOptions source) { hAlignment = source.hAlignment; vAlignment = source.vAlignment; wordWrap = source.wordWrap; trimming = source.trimming; OnChanged(); }
 		public void Reset() { Assign(new TextOptions()); }
 		public StringFormat GetStringFormat() { return GetStringFormat(DefaultOptions); }
 		/// <summary>Values left at Default are taken from the given defaults.</summary>
@@ -138,23 +133,6 @@ namespace DevExpress.Utils {
 		public override string ToString() { return Name ?? ""; }
 	}
 
-	/// <summary>Default values of an appearance, as painters supply them.</summary>
-	public class AppearanceDefault {
-		public AppearanceDefault() { }
-		public AppearanceDefault(Color foreColor, Color backColor) { ForeColor = foreColor; BackColor = backColor; }
-		public AppearanceDefault(Color foreColor, Color backColor, HorzAlignment hAlignment) : this(foreColor, backColor) { HAlignment = hAlignment; }
-		public AppearanceDefault(Color foreColor, Color backColor, Color borderColor) : this(foreColor, backColor) { BorderColor = borderColor; }
-		public AppearanceDefault(Color foreColor, Color backColor, Color borderColor, Color backColor2, LinearGradientMode gradientMode) : this(foreColor, backColor, borderColor) { BackColor2 = backColor2; GradientMode = gradientMode; }
-		public Color ForeColor { get; set; }
-		public Color BackColor { get; set; }
-		public Color BackColor2 { get; set; }
-		public Color BorderColor { get; set; }
-		public Font Font { get; set; }
-		public HorzAlignment HAlignment { get; set; }
-		public VertAlignment VAlignment { get; set; }
-		public LinearGradientMode GradientMode { get; set; }
-	}
-
 	/// <summary>A named set of appearances; derived classes create theirs in CreateAppearances.</summary>
 	public class BaseAppearanceCollection : IDisposable {
 		readonly System.Collections.Generic.Dictionary<string, AppearanceObject> appearances = new System.Collections.Generic.Dictionary<string, AppearanceObject>();
@@ -220,7 +198,6 @@ namespace DevExpress.Utils {
 		public ImageListStreamer ImageStream { get { return list.Images.Count > 0 ? list.ImageStream : null; } set { if(value != null) list.ImageStream = value; } }
 		public ImageList ImageList { get { return list; } }
 		public static implicit operator ImageList(ImageCollection c) { return c == null ? null : c.list; }
-		public void AddImage(Image image) { list.Images.Add(image); }
 		public void AddImageStrip(Image image) { if(image != null) list.Images.AddStrip(image); }
 		public static Image GetImageListImage(object images, int index) {
 			ImageList il = images as ImageList ?? (images is ImageCollection ? ((ImageCollection)images).list : null);
@@ -239,9 +216,7 @@ namespace DevExpress.Utils {
 		protected override void Dispose(bool disposing) { if(disposing) list.Dispose(); base.Dispose(disposing); }
 	}
 
-	public enum ToolTipType { Default, Standard, SuperTip }
 	public enum ToolTipIconType { None, Application, Asterisk, Error, Exclamation, Hand, Information, Question, Warning, WindLogo }
-	public enum ToolTipLocation { Default, BottomLeft, BottomCenter, BottomRight, TopLeft, TopCenter, TopRight, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom }
 
 	/// <summary>Shows tooltips for controls through a Windows Forms ToolTip.</summary>
 	public class ToolTipController : Component {
@@ -250,21 +225,13 @@ namespace DevExpress.Utils {
 		public ToolTipController() { }
 		public ToolTipController(IContainer container) : this() { if(container != null) container.Add(this); }
 		public static ToolTipController DefaultController { get { return defaultController ?? (defaultController = new ToolTipController()); } }
-		public int InitialDelay { get { return tip.InitialDelay; } set { tip.InitialDelay = value; } }
 		public int AutoPopDelay { get { return tip.AutoPopDelay; } set { tip.AutoPopDelay = value; } }
-		public int ReshowDelay { get { return tip.ReshowDelay; } set { tip.ReshowDelay = value; } }
 		public bool Active { get { return tip.Active; } set { tip.Active = value; } }
-		public bool ShowBeak { get { return tip.IsBalloon; } set { tip.IsBalloon = value; } }
-		public bool Rounded { get; set; }
-		public ToolTipType ToolTipType { get; set; }
-		public ToolTipIconType IconType { get { return (ToolTipIconType)(int)tip.ToolTipIcon; } set { tip.ToolTipIcon = value <= ToolTipIconType.Error ? (ToolTipIcon)(int)value : ToolTipIcon.Info; } }
-		public ToolTipLocation ToolTipLocation { get; set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public AppearanceObject Appearance { get; } = new AppearanceObject();
 		public object ImageList { get; set; }
 		public string GetToolTip(Control control) { return tip.GetToolTip(control); }
 		public void SetToolTip(Control control, string text) { tip.SetToolTip(control, text); }
-		public void SetTitle(Control control, string title) { tip.ToolTipTitle = title; }
 		public void ShowHint(string text) { ShowHint(text, Control.MousePosition); }
 		public void ShowHint(string text, Point screenPoint) {
 			Form f = Form.ActiveForm;
@@ -272,7 +239,6 @@ namespace DevExpress.Utils {
 			Point p = f.PointToClient(screenPoint);
 			tip.Show(text, f, p.X + 10, p.Y + 16, AutoPopDelay > 0 ? AutoPopDelay : 5000);
 		}
-		public void ShowHint(string text, string title) { tip.ToolTipTitle = title; ShowHint(text); }
 		public void HideHint() { Form f = Form.ActiveForm; if(f != null) tip.Hide(f); }
 		protected override void Dispose(bool disposing) { if(disposing) tip.Dispose(); base.Dispose(disposing); }
 	}

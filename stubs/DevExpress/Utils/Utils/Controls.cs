@@ -85,7 +85,6 @@ namespace DevExpress.Utils.Controls {
 			}
 			using(System.Drawing.Bitmap empty = new System.Drawing.Bitmap(16, 16)) return System.Drawing.Icon.FromHandle(empty.GetHicon());
 		}
-		public static System.Drawing.Image CreateImageFromResources(string name, System.Reflection.Assembly asm) { return Load(name, asm); }
 		/// <summary>The image strip kept under the name, cut into images of the given size (none when missing).</summary>
 		public static ImageCollection CreateImageCollectionFromResources(string name, System.Reflection.Assembly asm, System.Drawing.Size imageSize) {
 			ImageCollection c = new ImageCollection();

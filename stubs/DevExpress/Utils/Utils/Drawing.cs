@@ -70,7 +70,6 @@ namespace DevExpress.Utils.Drawing {
 			if(bounds.Width <= 0 || bounds.Height <= 0) return GetSolidBrush(color1);
 			return new LinearGradientBrush(bounds, color1, color2, mode);
 		}
-		public Font GetFont(Font font, FontStyle style) { return font.Style == style ? font : new Font(font, style); }
 		public void FillRectangle(Brush brush, Rectangle bounds) { Paint.FillRectangle(Graphics, brush, bounds); }
 		public void FillRectangle(Color color, Rectangle bounds) { FillRectangle(GetSolidBrush(color), bounds); }
 		public void DrawRectangle(Pen pen, Rectangle bounds) { Paint.DrawRectangle(Graphics, pen, bounds); }
@@ -131,7 +130,6 @@ namespace DevExpress.Utils.Drawing {
 		public bool RightToLeft { get; set; }
 		public virtual Rectangle CalcRectangle(Rectangle r) { return r; }
 		public virtual void Assign(ObjectInfoArgs info) { Bounds = info.Bounds; State = info.State; Cache = info.Cache; }
-		public void OffsetContent(int x, int y) { Rectangle r = Bounds; r.Offset(x, y); Bounds = r; }
 	}
 
 	public class StyleObjectInfoArgs : ObjectInfoArgs {
@@ -152,7 +150,6 @@ namespace DevExpress.Utils.Drawing {
 		public virtual Rectangle CalcBoundsByClientRectangle(ObjectInfoArgs e, Rectangle client) { return client; }
 		public virtual Rectangle CalcBoundsByClientRectangle(ObjectInfoArgs e) { return CalcBoundsByClientRectangle(e, e.Bounds); }
 		public virtual void DrawObject(ObjectInfoArgs e) { }
-		public virtual AppearanceDefault DefaultAppearance { get { return new AppearanceDefault(SystemColors.ControlText, SystemColors.Control); } }
 		public virtual AppearanceObject GetStyle(ObjectInfoArgs e) {
 			StyleObjectInfoArgs s = e as StyleObjectInfoArgs;
 			return s != null ? s.Appearance : new AppearanceObject();
@@ -191,18 +188,6 @@ namespace DevExpress.Utils.Drawing {
 		}
 	}
 	public class SimpleBorderPainter : BorderPainter { }
-	public class EmptyBorderPainter : BorderPainter { public override int BorderWidth { get { return 0; } } }
-	public class Border3DSunkenPainter : BorderPainter {
-		public override int BorderWidth { get { return 2; } }
-		public override void DrawObject(ObjectInfoArgs e) { ControlPaint.DrawBorder3D(e.Graphics, e.Bounds, Border3DStyle.Sunken); }
-	}
-	public class BorderObjectInfoArgs : StyleObjectInfoArgs {
-		public BorderObjectInfoArgs() { }
-		public BorderObjectInfoArgs(GraphicsCache cache, AppearanceObject appearance, Rectangle bounds) : base(cache, bounds, appearance) { }
-		public BorderObjectInfoArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance) : base(cache, bounds, appearance) { }
-		public BorderObjectInfoArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance, ObjectState state) : base(cache, bounds, appearance, state) { }
-	}
-
 	/// <summary>An inner element of a header: its painter, its info and where it sits.</summary>
 	public class DrawElementInfo {
 		public DrawElementInfo(ObjectPainter painter, ObjectInfoArgs info) : this(painter, info, StringAlignment.Near) { }

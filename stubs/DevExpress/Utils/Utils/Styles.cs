@@ -89,7 +89,6 @@ namespace DevExpress.Utils.Menu {
 		public KeyShortcut Shortcut { get; set; }
 		public event EventHandler Click;
 		protected virtual void OnClick() { if(Click != null) Click(this, EventArgs.Empty); }
-		public void GenerateClickEvent() { OnClick(); }
 		/// <summary>The Windows Forms menu item that shows this command.</summary>
 		protected internal virtual ToolStripItem CreateToolStripItem() {
 			ToolStripMenuItem t = new ToolStripMenuItem(Caption, Image) { Enabled = Enabled, Visible = Visible };

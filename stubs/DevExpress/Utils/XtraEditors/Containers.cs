@@ -128,12 +128,6 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get; private set; }
 	}
 
-	public class LabelControl : Label {
-		public LabelControl() { Appearance = new AppearanceObject(); Appearance.Changed += delegate { EditorHelper.ApplyAppearance(this, Appearance); }; AutoSize = true; }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public new AppearanceObject Appearance { get; private set; }
-	}
-
 	/// <summary>A list box; SortOrder keeps the items sorted.</summary>
 	public class ListBoxControl : ListBox, ISupportInitialize {
 		public void BeginInit() { BeginUpdate(); }

@@ -112,26 +112,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public PopupCloseMode CloseMode { get; private set; }
 	}
 	public delegate void CloseUpEventHandler(object sender, CloseUpEventArgs e);
-	public class ClosedEventArgs : EventArgs {
-		public ClosedEventArgs(PopupCloseMode closeMode) { CloseMode = closeMode; }
-		public PopupCloseMode CloseMode { get; private set; }
-	}
-	public delegate void ClosedEventHandler(object sender, ClosedEventArgs e);
-
-	public class ConvertEditValueEventArgs : EventArgs {
-		public ConvertEditValueEventArgs(object value) { Value = value; }
-		public object Value { get; set; }
-		public bool Handled { get; set; }
-	}
-	public delegate void ConvertEditValueEventHandler(object sender, ConvertEditValueEventArgs e);
-
-	public class CustomDisplayTextEventArgs : EventArgs {
-		public CustomDisplayTextEventArgs(object value, string displayText) { Value = value; DisplayText = displayText; }
-		public object Value { get; private set; }
-		public string DisplayText { get; set; }
-	}
-	public delegate void CustomDisplayTextEventHandler(object sender, CustomDisplayTextEventArgs e);
-
 	public class InvalidValueExceptionEventArgs : EventArgs {
 		public InvalidValueExceptionEventArgs(string errorText, Exception exception, object value) { ErrorText = errorText; Exception = exception; Value = value; ExceptionMode = ExceptionMode.DisplayError; }
 		public string ErrorText { get; set; }
@@ -141,12 +121,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public string WindowCaption { get; set; }
 	}
 	public delegate void InvalidValueExceptionEventHandler(object sender, InvalidValueExceptionEventArgs e);
-
-	public class SpinEventArgs : HandledEventArgs {
-		public SpinEventArgs(bool isSpinUp) { IsSpinUp = isSpinUp; }
-		public bool IsSpinUp { get; set; }
-	}
-	public delegate void SpinEventHandler(object sender, SpinEventArgs e);
 
 	/// <summary>An item of an image combo box: caption, value and image index.</summary>
 	public class ImageComboBoxItem {
@@ -192,7 +166,6 @@ namespace DevExpress.XtraEditors.Controls {
 			foreach(ImageComboBoxItem i in List) if(Equals(i.Value, value)) return i;
 			return null;
 		}
-		public void AddEnum(Type enumType) { BeginUpdate(); try { foreach(object v in Enum.GetValues(enumType)) Add(new ImageComboBoxItem(v.ToString(), v, -1)); } finally { EndUpdate(); } }
 	}
 
 	/// <summary>One choice of a radio group.</summary>

@@ -52,7 +52,6 @@ namespace DevExpress.XtraEditors {
 		string Text { get; set; }
 		Repository.RepositoryItem Properties { get; }
 		string EditorTypeName { get; }
-		bool IsModified { get; set; }
 		event EventHandler EditValueChanged;
 		event ChangingEventHandler EditValueChanging;
 	}
@@ -68,8 +67,7 @@ namespace DevExpress.XtraEditors.Repository {
 	public class RepositoryItem : RepositoryItemBase, ISupportInitialize {
 		int lockUpdate;
 		readonly EventHandlerList events = new EventHandlerList();
-		static readonly object editValueChanged = new object(), editValueChanging = new object(), propertiesChanged = new object(),
-			customDisplayText = new object(), formatEditValue = new object(), parseEditValue = new object(), invalidValue = new object();
+		static readonly object editValueChanged = new object(), editValueChanging = new object(), invalidValue = new object();
 		public RepositoryItem() {
 			Appearance = new AppearanceObject(); AppearanceDisabled = new AppearanceObject(); AppearanceFocused = new AppearanceObject(); AppearanceReadOnly = new AppearanceObject();
 			LookAndFeel = new UserLookAndFeel(this);
@@ -120,10 +118,6 @@ namespace DevExpress.XtraEditors.Repository {
 
 		public event EventHandler EditValueChanged { add { events.AddHandler(editValueChanged, value); } remove { events.RemoveHandler(editValueChanged, value); } }
 		public event ChangingEventHandler EditValueChanging { add { events.AddHandler(editValueChanging, value); } remove { events.RemoveHandler(editValueChanging, value); } }
-		public event EventHandler PropertiesChanged { add { events.AddHandler(propertiesChanged, value); } remove { events.RemoveHandler(propertiesChanged, value); } }
-		public event CustomDisplayTextEventHandler CustomDisplayText { add { events.AddHandler(customDisplayText, value); } remove { events.RemoveHandler(customDisplayText, value); } }
-		public event ConvertEditValueEventHandler FormatEditValue { add { events.AddHandler(formatEditValue, value); } remove { events.RemoveHandler(formatEditValue, value); } }
-		public event ConvertEditValueEventHandler ParseEditValue { add { events.AddHandler(parseEditValue, value); } remove { events.RemoveHandler(parseEditValue, value); } }
 		public event InvalidValueExceptionEventHandler InvalidValue { add { events.AddHandler(invalidValue, value); } remove { events.RemoveHandler(invalidValue, value); } }
 
 		protected internal void RaiseEvent(object key, object sender, EventArgs e) {
@@ -145,19 +139,12 @@ namespace DevExpress.XtraEditors.Repository {
 			if(lockUpdate > 0) return;
 			IEditorSettingsOwner owner = OwnerEdit as IEditorSettingsOwner;
 			if(owner != null) owner.ApplyProperties();
-			RaiseEvent(propertiesChanged, this, EventArgs.Empty);
 		}
 
-		/// <summary>The text shown for a value: the custom text handlers' text, or the value through DisplayFormat.</summary>
+		/// <summary>The text shown for a value: NullText, or the value through DisplayFormat.</summary>
 		public virtual string GetDisplayText(object editValue) { return GetDisplayText(DisplayFormat, editValue); }
 		public virtual string GetDisplayText(FormatInfo format, object editValue) {
-			string text = editValue == null || editValue is DBNull ? NullText : format.GetDisplayText(editValue);
-			if(events[customDisplayText] != null) {
-				CustomDisplayTextEventArgs e = new CustomDisplayTextEventArgs(editValue, text);
-				RaiseEvent(customDisplayText, this, e);
-				text = e.DisplayText;
-			}
-			return text;
+			return editValue == null || editValue is DBNull ? NullText : format.GetDisplayText(editValue);
 		}
 		/// <summary>Copies the settings and the event handlers of another settings object.</summary>
 		public virtual void Assign(RepositoryItem item) {
@@ -256,7 +243,7 @@ namespace DevExpress.XtraEditors.Repository {
 
 	/// <summary>Settings of editors with a drop-down part.</summary>
 	public class RepositoryItemPopupBase : RepositoryItemButtonEdit {
-		static readonly object popup = new object(), closeUp = new object(), queryPopUp = new object(), queryCloseUp = new object(), closed = new object();
+		static readonly object popup = new object(), closeUp = new object(), queryPopUp = new object();
 		protected override void CreateDefaultButton() { Buttons.Add(new EditorButton(ButtonPredefines.Combo)); }
 		public bool ShowPopupCloseButton { get; set; } = true;
 		public bool PopupSizeable { get; set; } = true;
@@ -265,14 +252,10 @@ namespace DevExpress.XtraEditors.Repository {
 		public bool ShowDropDown { get; set; } = true;
 		public event EventHandler Popup { add { EventsList.AddHandler(popup, value); } remove { EventsList.RemoveHandler(popup, value); } }
 		public event CloseUpEventHandler CloseUp { add { EventsList.AddHandler(closeUp, value); } remove { EventsList.RemoveHandler(closeUp, value); } }
-		public event ClosedEventHandler Closed { add { EventsList.AddHandler(closed, value); } remove { EventsList.RemoveHandler(closed, value); } }
 		public event CancelEventHandler QueryPopUp { add { EventsList.AddHandler(queryPopUp, value); } remove { EventsList.RemoveHandler(queryPopUp, value); } }
-		public event CancelEventHandler QueryCloseUp { add { EventsList.AddHandler(queryCloseUp, value); } remove { EventsList.RemoveHandler(queryCloseUp, value); } }
 		protected internal void RaisePopup(EventArgs e) { RaiseEvent(popup, OwnerEdit ?? (object)this, e); }
 		protected internal void RaiseCloseUp(CloseUpEventArgs e) { RaiseEvent(closeUp, OwnerEdit ?? (object)this, e); }
-		protected internal void RaiseClosed(ClosedEventArgs e) { RaiseEvent(closed, OwnerEdit ?? (object)this, e); }
 		protected internal void RaiseQueryPopUp(CancelEventArgs e) { RaiseEvent(queryPopUp, OwnerEdit ?? (object)this, e); }
-		protected internal void RaiseQueryCloseUp(CancelEventArgs e) { RaiseEvent(queryCloseUp, OwnerEdit ?? (object)this, e); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemPopupBase s = item as RepositoryItemPopupBase;
@@ -326,12 +309,8 @@ namespace DevExpress.XtraEditors.Repository {
 		}
 	}
 
-	public class RepositoryItemLookUpEditBase : RepositoryItemPopupBase {
-		public object DataSource { get; set; }
-		public string DisplayMember { get; set; } = "";
-		public string ValueMember { get; set; } = "";
-	}
-	public class RepositoryItemLookUpEdit : RepositoryItemLookUpEditBase {
+	/// <summary>Settings of a look-up editor; grids test for this kind to filter on whole values.</summary>
+	public class RepositoryItemLookUpEdit : RepositoryItemPopupBase {
 	}
 
 	public class RepositoryItemDateEdit : RepositoryItemPopupBase {
@@ -391,11 +370,8 @@ namespace DevExpress.XtraEditors.Repository {
 
 	/// <summary>Settings of numeric up-down editors.</summary>
 	public class RepositoryItemBaseSpinEdit : RepositoryItemButtonEdit {
-		static readonly object spin = new object();
 		protected override void CreateDefaultButton() { }
 		public bool UseCtrlIncrement { get; set; }
-		public event SpinEventHandler Spin { add { EventsList.AddHandler(spin, value); } remove { EventsList.RemoveHandler(spin, value); } }
-		protected internal void RaiseSpin(SpinEventArgs e) { RaiseEvent(spin, OwnerEdit ?? (object)this, e); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemBaseSpinEdit s = item as RepositoryItemBaseSpinEdit;
@@ -508,9 +484,7 @@ namespace DevExpress.XtraEditors.Repository {
 		public int IndexOf(RepositoryItem item) { return List.IndexOf(item); }
 	}
 
-	/// <summary>A component holding settings objects that several controls share.</summary>
-	public class PersistentRepository : Component {
-		public PersistentRepository() { Items = new RepositoryItemCollection(this); }
+}
 		public PersistentRepository(IContainer container) : this() { if(container != null) container.Add(this); }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public RepositoryItemCollection Items { get; private set; }

@@ -38,8 +38,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		[Bindable(true), DefaultValue(null)]
 		public virtual object EditValue {
 			get { return editValue; }
@@ -69,7 +67,6 @@ namespace DevExpress.XtraEditors {
 			if(!settingText) {
 				object old = editValue, v = ParseText(base.Text);
 				if(!EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
-				IsModified = true;
 			}
 			base.OnTextChanged(e);
 		}
@@ -156,9 +153,7 @@ namespace DevExpress.XtraEditors {
 		public new RepositoryItemPopupBase Properties { get { return (RepositoryItemPopupBase)PropertiesCore; } }
 		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
 		public event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
-		public event ClosedEventHandler Closed { add { Properties.Closed += value; } remove { Properties.Closed -= value; } }
 		public event CancelEventHandler QueryPopUp { add { Properties.QueryPopUp += value; } remove { Properties.QueryPopUp -= value; } }
-		public event CancelEventHandler QueryCloseUp { add { Properties.QueryCloseUp += value; } remove { Properties.QueryCloseUp -= value; } }
 		[Browsable(false)]
 		public bool IsPopupOpen { get { return dropDown != null && dropDown.Visible; } }
 		static bool IsPopupButton(EditorButton b) { return b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown; }
@@ -197,7 +192,6 @@ namespace DevExpress.XtraEditors {
 				CloseUpEventArgs e = new CloseUpEventArgs(GetPopupValue(), accept, closeMode);
 				Properties.RaiseCloseUp(e);
 				if(e.AcceptValue && !Equals(e.Value, EditValue)) EditValue = e.Value;
-				Properties.RaiseClosed(new ClosedEventArgs(closeMode));
 				d.Dispose();
 			};
 			Properties.RaisePopup(EventArgs.Empty);
@@ -206,13 +200,9 @@ namespace DevExpress.XtraEditors {
 		}
 		void OnDropDownClosing(object sender, ToolStripDropDownClosingEventArgs e) {
 			if(e.CloseReason != ToolStripDropDownCloseReason.CloseCalled) closeMode = e.CloseReason == ToolStripDropDownCloseReason.Keyboard ? PopupCloseMode.Cancel : PopupCloseMode.Normal;
-			CancelEventArgs q = new CancelEventArgs();
-			Properties.RaiseQueryCloseUp(q);
-			e.Cancel = q.Cancel && closeMode != PopupCloseMode.Immediate;
 		}
 		void Close(PopupCloseMode mode) { if(!IsPopupOpen) return; closeMode = mode; dropDown.Close(ToolStripDropDownCloseReason.CloseCalled); }
 		public void ClosePopup() { Close(PopupCloseMode.Normal); }
-		public void CancelPopup() { Close(PopupCloseMode.Cancel); }
 		protected override void Dispose(bool disposing) { if(disposing && dropDown != null) dropDown.Dispose(); base.Dispose(disposing); }
 	}
 
@@ -287,7 +277,6 @@ namespace DevExpress.XtraEditors {
 				CloseUpEventArgs e = new CloseUpEventArgs(value, ok, ok ? PopupCloseMode.Normal : PopupCloseMode.Cancel);
 				Properties.RaiseCloseUp(e);
 				if(e.AcceptValue) EditValue = e.Value;
-				Properties.RaiseClosed(new ClosedEventArgs(e.CloseMode));
 			}
 		}
 	}

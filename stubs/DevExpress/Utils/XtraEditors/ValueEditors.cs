@@ -42,8 +42,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		[DefaultValue("")]
@@ -55,9 +53,7 @@ namespace DevExpress.XtraEditors {
 		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
 		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
 		public event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
-		public event ClosedEventHandler Closed { add { Properties.Closed += value; } remove { Properties.Closed -= value; } }
 		public event CancelEventHandler QueryPopUp { add { Properties.QueryPopUp += value; } remove { Properties.QueryPopUp -= value; } }
-		public event CancelEventHandler QueryCloseUp { add { Properties.QueryCloseUp += value; } remove { Properties.QueryCloseUp -= value; } }
 		[Bindable(true), DefaultValue(null)]
 		public virtual object EditValue {
 			get { return editValue; }
@@ -82,7 +78,6 @@ namespace DevExpress.XtraEditors {
 				int index = SelectedIndex;
 				object old = editValue, v = ValueAt(index);
 				if(PropertiesCore.ReadOnly || !EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
-				IsModified = true;
 				if(SelectedIndex != index) return;
 			}
 			base.OnSelectedIndexChanged(e);
@@ -93,7 +88,6 @@ namespace DevExpress.XtraEditors {
 			if(!syncing && DropDownStyle == ComboBoxStyle.DropDown && SelectedIndex < 0 && Focused) {
 				object old = editValue, v = Text;
 				if(!EditorHelper.ChangeValue(PropertiesCore, old, ref v, x => editValue = x)) { ShowValue(old); return; }
-				IsModified = true;
 			}
 			base.OnTextChanged(e);
 		}
@@ -107,7 +101,6 @@ namespace DevExpress.XtraEditors {
 		protected override void OnDropDownClosed(EventArgs e) {
 			base.OnDropDownClosed(e);
 			Properties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
-			Properties.RaiseClosed(new ClosedEventArgs(PopupCloseMode.Normal));
 		}
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
@@ -117,7 +110,6 @@ namespace DevExpress.XtraEditors {
 		}
 		public void ShowPopup() { if(!PropertiesCore.ReadOnly) DroppedDown = true; }
 		public void ClosePopup() { DroppedDown = false; }
-		public void CancelPopup() { DroppedDown = false; }
 		[Browsable(false)]
 		public bool IsPopupOpen { get { return DroppedDown; } }
 		/// <summary>Shows Properties.Items and the other settings, keeping the current value chosen.</summary>
@@ -195,8 +187,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		[DefaultValue("")]
@@ -206,7 +196,6 @@ namespace DevExpress.XtraEditors {
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
 		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
-		public event SpinEventHandler Spin { add { Properties.Spin += value; } remove { Properties.Spin -= value; } }
 		[Bindable(true)]
 		public object EditValue { get { return Value; } set { SetValue(value == null || value is DBNull ? Minimum : Convert.ToDecimal(value)); } }
 		void SetValue(decimal v) { syncing = true; try { Value = Math.Max(Minimum, Math.Min(Maximum, v)); } finally { syncing = false; } Commit(); }
@@ -220,11 +209,11 @@ namespace DevExpress.XtraEditors {
 			if(Value != lastValue) { syncing = true; Value = lastValue; syncing = false; }
 		}
 		protected override void OnValueChanged(EventArgs e) {
-			if(!syncing) { Commit(); IsModified = true; }
+			if(!syncing) { Commit(); }
 			base.OnValueChanged(e);
 		}
-		public override void UpButton() { SpinEventArgs e = new SpinEventArgs(true); Properties.RaiseSpin(e); if(!e.Handled && !PropertiesCore.ReadOnly) base.UpButton(); }
-		public override void DownButton() { SpinEventArgs e = new SpinEventArgs(false); Properties.RaiseSpin(e); if(!e.Handled && !PropertiesCore.ReadOnly) base.DownButton(); }
+		public override void UpButton() { if(!PropertiesCore.ReadOnly) base.UpButton(); }
+		public override void DownButton() { if(!PropertiesCore.ReadOnly) base.DownButton(); }
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
 			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
@@ -272,8 +261,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		[DefaultValue("")]
@@ -317,7 +304,6 @@ namespace DevExpress.XtraEditors {
 			if(!syncing) {
 				object old = editValue, v = Value;
 				if(PropertiesCore.ReadOnly || !EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
-				IsModified = true;
 			}
 			base.OnValueChanged(e);
 		}
@@ -380,8 +366,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
@@ -403,7 +387,7 @@ namespace DevExpress.XtraEditors {
 				bool next = !Checked;
 				ChangingEventArgs c = new ChangingEventArgs(EditValue, next ? Properties.ValueChecked : Properties.ValueUnchecked);
 				PropertiesCore.RaiseEditValueChanging(c);
-				if(!c.Cancel) { Checked = next; IsModified = true; }
+				if(!c.Cancel) { Checked = next; }
 			}
 			base.OnClick(e);
 		}
@@ -450,8 +434,6 @@ namespace DevExpress.XtraEditors {
 		RepositoryItem BaseEdit.Properties { get { return PropertiesCore; } }
 		[Browsable(false)]
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
-		[Browsable(false)]
-		public bool IsModified { get; set; }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		[DefaultValue("")]
@@ -501,7 +483,7 @@ namespace DevExpress.XtraEditors {
 				RadioGroupItem item = Properties.Items[i];
 				RadioButton rb = new RadioButton { Text = item.Description, Enabled = item.Enabled, Tag = i, AutoCheck = false };
 				int index = i;
-				rb.Click += delegate { if(!PropertiesCore.ReadOnly) { SelectedIndex = index; IsModified = true; } };
+				rb.Click += delegate { if(!PropertiesCore.ReadOnly) SelectedIndex = index; };
 				Controls.Add(rb);
 			}
 			if(selectedIndex >= Properties.Items.Count) selectedIndex = -1;
