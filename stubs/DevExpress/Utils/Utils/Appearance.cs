@@ -216,6 +216,7 @@ namespace DevExpress.Utils {
 		protected override void Dispose(bool disposing) { if(disposing) list.Dispose(); base.Dispose(disposing); }
 	}
 
+	public enum ToolTipLocation { Default, BottomLeft, BottomCenter, BottomRight, TopLeft, TopCenter, TopRight, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom }
 	public enum ToolTipIconType { None, Application, Asterisk, Error, Exclamation, Hand, Information, Question, Warning, WindLogo }
 
 	/// <summary>Shows tooltips for controls through a Windows Forms ToolTip.</summary>

@@ -483,10 +483,4 @@ namespace DevExpress.XtraEditors.Repository {
 		public bool Contains(RepositoryItem item) { return List.Contains(item); }
 		public int IndexOf(RepositoryItem item) { return List.IndexOf(item); }
 	}
-
-}
-		public PersistentRepository(IContainer container) : this() { if(container != null) container.Add(this); }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public RepositoryItemCollection Items { get; private set; }
-	}
 }

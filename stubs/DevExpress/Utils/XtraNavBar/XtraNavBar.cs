@@ -15,21 +15,15 @@ namespace DevExpress.XtraNavBar {
 	public class NavBarItem : Component {
 		string caption = "";
 		public NavBarItem() { }
-		public NavBarItem(string caption) { Caption = caption; }
 		public string Caption { get { return caption; } set { caption = value ?? ""; if(NavBar != null) NavBar.Rebuild(); } }
 		public string Name { get; set; }
 		public object Tag { get; set; }
-		public string Hint { get; set; }
 		public bool Visible { get; set; } = true;
 		public bool Enabled { get; set; } = true;
 		public Image SmallImage { get; set; }
-		public Image LargeImage { get; set; }
-		public int SmallImageIndex { get; set; } = -1;
 		public int LargeImageIndex { get; set; } = -1;
 		[Browsable(false)]
 		public NavBarControl NavBar { get; internal set; }
-		public event NavBarLinkEventHandler LinkClicked;
-		internal void RaiseLinkClicked(NavBarLinkEventArgs e) { if(LinkClicked != null) LinkClicked(this, e); }
 	}
 
 	/// <summary>A link of a group to an item.</summary>
@@ -61,7 +55,6 @@ namespace DevExpress.XtraNavBar {
 		string caption = "";
 		bool expanded;
 		public NavBarGroup() { ItemLinks = new NavLinkCollection(this); }
-		public NavBarGroup(string caption) : this() { Caption = caption; }
 		public string Caption { get { return caption; } set { caption = value ?? ""; Changed(); } }
 		public string Name { get; set; }
 		public object Tag { get; set; }
@@ -69,8 +62,6 @@ namespace DevExpress.XtraNavBar {
 		public bool Expanded { get { return expanded; } set { expanded = value; Changed(); } }
 		public NavBarGroupStyle GroupStyle { get; set; }
 		public int SelectedLinkIndex { get; set; } = -1;
-		[Browsable(false)]
-		public NavBarItemLink SelectedLink { get { return SelectedLinkIndex >= 0 && SelectedLinkIndex < ItemLinks.Count ? ItemLinks[SelectedLinkIndex] : null; } }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public NavLinkCollection ItemLinks { get; private set; }
 		[Browsable(false)]
@@ -89,7 +80,6 @@ namespace DevExpress.XtraNavBar {
 		internal NavBarGroupCollection(NavBarControl owner) { this.owner = owner; }
 		public NavBarGroup this[int index] { get { return (NavBarGroup)List[index]; } }
 		public int Add(NavBarGroup group) { return List.Add(group); }
-		public NavBarGroup Add() { NavBarGroup g = new NavBarGroup(); Add(g); return g; }
 		public void AddRange(NavBarGroup[] groups) { foreach(NavBarGroup g in groups) Add(g); }
 		public int IndexOf(NavBarGroup group) { return List.IndexOf(group); }
 		protected override void OnInsertComplete(int index, object value) { ((NavBarGroup)value).NavBar = owner; owner.Rebuild(); }
@@ -101,14 +91,13 @@ namespace DevExpress.XtraNavBar {
 		internal NavItemCollection(NavBarControl owner) { this.owner = owner; }
 		public NavBarItem this[int index] { get { return (NavBarItem)List[index]; } }
 		public int Add(NavBarItem item) { return List.Add(item); }
-		public NavBarItem Add() { NavBarItem i = new NavBarItem(); Add(i); return i; }
 		public void AddRange(NavBarItem[] items) { foreach(NavBarItem i in items) Add(i); }
 		protected override void OnInsertComplete(int index, object value) { ((NavBarItem)value).NavBar = owner; }
 	}
 
 	/// <summary>
 	/// The navigation bar. Groups are tree nodes and their links child nodes; a click on a link selects
-	/// it (with AllowSelectedLink) and raises LinkClicked on the item and on the bar.
+	/// it (with AllowSelectedLink) and raises LinkClicked.
 	/// </summary>
 	public class NavBarControl : TreeView, ISupportInitialize {
 		int initCount;
@@ -127,13 +116,9 @@ namespace DevExpress.XtraNavBar {
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public UserLookAndFeel LookAndFeel { get; private set; }
 		public bool AllowSelectedLink { get; set; }
-		public string PaintStyleName { get; set; }
 		NavBarGroup activeGroup;
 		public NavBarGroup ActiveGroup { get { return activeGroup; } set { activeGroup = value; Rebuild(); } }
-		[Browsable(false)]
-		public NavBarItemLink SelectedLink { get { return SelectedNode == null ? null : SelectedNode.Tag as NavBarItemLink; } }
 		public event NavBarLinkEventHandler LinkClicked;
-		public event NavBarLinkEventHandler SelectedLinkChanged;
 		public void BeginInit() { initCount++; }
 		public void EndInit() { if(--initCount == 0) Rebuild(); }
 		/// <summary>Builds the nodes from the groups and their links.</summary>
@@ -155,7 +140,7 @@ namespace DevExpress.XtraNavBar {
 						if(!l.Visible) continue;
 						TreeNode ln = gn.Nodes.Add(l.Caption);
 						ln.Tag = l;
-						Image img = l.Item.SmallImage ?? l.Item.LargeImage;
+						Image img = l.Item.SmallImage;
 						if(img != null) { ImageList.Images.Add(img); ln.ImageIndex = ln.SelectedImageIndex = ImageList.Images.Count - 1; }
 						if(AllowSelectedLink && g == (activeGroup ?? g) && i == g.SelectedLinkIndex) SelectedNode = ln;
 					}
@@ -181,10 +166,8 @@ namespace DevExpress.XtraNavBar {
 				link.Group.SelectedLinkIndex = link.Group.ItemLinks.IndexOf(link);
 				activeGroup = link.Group;
 				SelectedNode = node;
-				if(SelectedLinkChanged != null) SelectedLinkChanged(this, new NavBarLinkEventArgs(link));
 			}
 			NavBarLinkEventArgs e = new NavBarLinkEventArgs(link);
-			link.Item.RaiseLinkClicked(e);
 			if(LinkClicked != null) LinkClicked(this, e);
 		}
 		protected override void Dispose(bool disposing) { if(disposing && ImageList != null) ImageList.Dispose(); base.Dispose(disposing); }

@@ -158,10 +158,6 @@ namespace DevExpress.XtraPrinting {
 		}
 		public void ShowPreview() { ShowPreview(null); }
 		public void ShowPreview(IWin32Window owner) { Form f = PreviewForm; if(owner == null) f.Show(); else f.Show(owner); }
-		public void ShowPreviewDialog() { PreviewForm.ShowDialog(); }
-		public void Print() {
-			try { using(PrintDocument d = CreateDocument()) d.Print(); } catch(InvalidPrinterException ex) { MessageBox.Show(ex.Message, DocumentName); }
-		}
 		public void PrintDlg() {
 			try {
 				using(PrintDocument d = CreateDocument())
@@ -191,11 +187,9 @@ namespace DevExpress.XtraReports.UI {
 		public static PrintingSystem CreatePrintingSystem() { return new PrintingSystem(); }
 		public PrintingSystem PrintingSystem { get { return printingSystem ?? (printingSystem = CreatePrintingSystem()); } set { printingSystem = value; } }
 		public PaperKind PaperKind { get { return PrintingSystem.PageSettings.PaperKind; } set { PrintingSystem.PageSettings.PaperKind = value; } }
-		public bool Landscape { get { return PrintingSystem.PageSettings.Landscape; } set { PrintingSystem.PageSettings.Landscape = value; } }
 		public object DataSource { get; set; }
 		public string DataMember { get; set; } = "";
 		public string Name { get; set; } = "";
-		public string ReportTitle { get; set; } = "";
 		public Font Font { get; set; } = new Font("Arial", 9f);
 		/// <summary>The table the report prints: DataMember of a DataSet (or its first table), a DataTable, or a list's items.</summary>
 		protected virtual DataTable GetTable() {
@@ -213,23 +207,20 @@ namespace DevExpress.XtraReports.UI {
 		/// <summary>Hands the pages of this report to its printing system.</summary>
 		public void CreateDocument() {
 			PrintingSystem ps = PrintingSystem;
-			ps.DocumentName = string.IsNullOrEmpty(ReportTitle) ? (string.IsNullOrEmpty(Name) ? GetType().Name : Name) : ReportTitle;
+			ps.DocumentName = string.IsNullOrEmpty(Name) ? GetType().Name : Name;
 			ps.ContentStart = delegate { nextRow = 0; page = 0; };
 			ps.Content = OnPrintPage;
 		}
 		public void ShowPreview() { CreateDocument(); PrintingSystem.ShowPreview(); }
-		public void ShowPreviewDialog() { CreateDocument(); PrintingSystem.ShowPreviewDialog(); }
-		public void Print() { CreateDocument(); PrintingSystem.Print(); }
-		public void PrintDialog() { CreateDocument(); PrintingSystem.PrintDlg(); }
-		/// <summary>Draws one page: the title, the column captions, then as many rows as fit.</summary>
+		/// <summary>Draws one page: the title (Name) on the first, the column captions, then as many rows as fit.</summary>
 		protected virtual void OnPrintPage(PrintPageEventArgs e) {
 			Graphics g = e.Graphics;
 			Rectangle area = e.MarginBounds;
 			float y = area.Top;
 			page++;
 			using(Font bold = new Font(Font, FontStyle.Bold)) {
-				if(page == 1 && !string.IsNullOrEmpty(PrintingSystem.DocumentName)) {
-					using(Font title = new Font(Font.FontFamily, Font.Size * 1.6f, FontStyle.Bold)) { g.DrawString(PrintingSystem.DocumentName, title, Brushes.Black, area.Left, y); y += title.GetHeight(g) * 1.5f; }
+				if(page == 1 && !string.IsNullOrEmpty(Name)) {
+					using(Font title = new Font(Font.FontFamily, Font.Size * 1.6f, FontStyle.Bold)) { g.DrawString(Name, title, Brushes.Black, area.Left, y); y += title.GetHeight(g) * 1.5f; }
 				}
 				DataTable table = GetTable();
 				if(table == null || table.Columns.Count == 0) { e.HasMorePages = false; return; }
@@ -244,7 +235,7 @@ namespace DevExpress.XtraReports.UI {
 					float h = lineH;
 					for(int c = 0; c < table.Columns.Count; c++) {
 						SizeF sz = g.MeasureString(CellText(row[c]), Font, (int)colWidth - 4);
-						h = Math.Max(h, sz.Height + 2);
+						h = Math.Max(h, Math.Min(sz.Height + 2, lineH * 5));
 					}
 					if(y + h > area.Bottom && y > area.Top + 3 * lineH) break;
 					for(int c = 0; c < table.Columns.Count; c++) {
