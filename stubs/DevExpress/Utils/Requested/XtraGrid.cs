@@ -1,7 +1,5 @@
 // Stand-in for the DevExpress core library: what the XtraGrid fragment (004) needs from it and the
 // core stand-in lacks, written from the fragment's calls.
-// DetailInfo (DetailList, DetailOwner, MasterRow) and MasterRowInfo (MakeDetailVisible, FindDetail(-1))
-// now stand in the core (Data/Data.cs), with the same constructors as the grid's interim copy.
 using System.Drawing;
 using System.Windows.Forms;
 

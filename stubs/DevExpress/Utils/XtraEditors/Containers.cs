@@ -22,7 +22,7 @@ namespace DevExpress.XtraEditors {
 			TextImageRelation = TextImageRelation.ImageBeforeText;
 		}
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public new AppearanceObject Appearance { get; private set; }
+		public AppearanceObject Appearance { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public UserLookAndFeel LookAndFeel { get; private set; }
 		public BorderStyles ButtonStyle { get; set; }
@@ -93,14 +93,6 @@ namespace DevExpress.XtraEditors {
 			Rectangle text = new Rectangle(8, 0, sz.Width, sz.Height);
 			using(SolidBrush b = new SolidBrush(BackColor)) e.Graphics.FillRectangle(b, text);
 			TextRenderer.DrawText(e.Graphics, caption, f, text, o.UseForeColor ? AppearanceCaption.ForeColor : ForeColor);
-		}
-		public bool AutoScroll { get; set; }
-		/// <summary>Brings a child into the visible area by moving the children up or down.</summary>
-		public void ScrollControlIntoView(Control c) {
-			if(c == null || !Controls.Contains(c)) return;
-			int dy = c.Top < DisplayRectangle.Top ? DisplayRectangle.Top - c.Top : c.Bottom > ClientSize.Height ? ClientSize.Height - c.Bottom : 0;
-			if(dy == 0) return;
-			foreach(Control child in Controls) child.Top += dy;
 		}
 	}
 

@@ -34,7 +34,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public bool Enabled { get { return enabled; } set { if(enabled == value) return; enabled = value; OnChanged(); } }
 		public bool Visible { get { return visible; } set { if(visible == value) return; visible = value; OnChanged(); } }
 		public bool IsLeft { get; set; }
-		public bool IsDefaultButton { get; set; }
 		public HorzAlignment ImageAlignment { get; set; }
 		public Image Image { get; set; }
 		public KeyShortcut Shortcut { get; set; }

@@ -115,7 +115,6 @@ namespace DevExpress.XtraEditors {
 			}
 			Layout();
 		}
-		public int ButtonsWidth { get { int w = 0; foreach(Button b in shown) w += b.Width; return w; } }
 		void Layout() {
 			int right = owner.ClientSize.Width - ReservedWidth, left = 0, h = owner.ClientSize.Height;
 			foreach(Button b in shown) {

@@ -69,7 +69,7 @@ namespace DevExpress.XtraEditors.Repository {
 		readonly EventHandlerList events = new EventHandlerList();
 		static readonly object editValueChanged = new object(), editValueChanging = new object(), invalidValue = new object();
 		public RepositoryItem() {
-			Appearance = new AppearanceObject(); AppearanceDisabled = new AppearanceObject(); AppearanceFocused = new AppearanceObject(); AppearanceReadOnly = new AppearanceObject();
+			Appearance = new AppearanceObject();
 			LookAndFeel = new UserLookAndFeel(this);
 			DisplayFormat = new FormatInfo(); EditFormat = new FormatInfo();
 			AutoHeight = true; AllowFocused = true; NullText = ""; AccessibleName = ""; AccessibleDescription = "";
@@ -83,12 +83,6 @@ namespace DevExpress.XtraEditors.Repository {
 		public object Tag { get; set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public AppearanceObject Appearance { get; private set; }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public AppearanceObject AppearanceDisabled { get; private set; }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public AppearanceObject AppearanceFocused { get; private set; }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public AppearanceObject AppearanceReadOnly { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public UserLookAndFeel LookAndFeel { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
@@ -120,9 +114,17 @@ namespace DevExpress.XtraEditors.Repository {
 		public event ChangingEventHandler EditValueChanging { add { events.AddHandler(editValueChanging, value); } remove { events.RemoveHandler(editValueChanging, value); } }
 		public event InvalidValueExceptionEventHandler InvalidValue { add { events.AddHandler(invalidValue, value); } remove { events.RemoveHandler(invalidValue, value); } }
 
+		/// <summary>Calls the handlers stored under the key (called directly, so their exceptions pass unchanged).</summary>
 		protected internal void RaiseEvent(object key, object sender, EventArgs e) {
 			Delegate d = events[key];
-			if(d != null) d.DynamicInvoke(sender, e);
+			if(d == null) return;
+			if(d is EventHandler) ((EventHandler)d)(sender, e);
+			else if(d is ChangingEventHandler) ((ChangingEventHandler)d)(sender, (ChangingEventArgs)e);
+			else if(d is ButtonPressedEventHandler) ((ButtonPressedEventHandler)d)(sender, (ButtonPressedEventArgs)e);
+			else if(d is CloseUpEventHandler) ((CloseUpEventHandler)d)(sender, (CloseUpEventArgs)e);
+			else if(d is CancelEventHandler) ((CancelEventHandler)d)(sender, (CancelEventArgs)e);
+			else if(d is InvalidValueExceptionEventHandler) ((InvalidValueExceptionEventHandler)d)(sender, (InvalidValueExceptionEventArgs)e);
+			else d.DynamicInvoke(sender, e);
 		}
 		protected internal virtual void RaiseEditValueChanged(EventArgs e) { RaiseEvent(editValueChanged, OwnerEdit ?? (object)this, e); }
 		protected internal virtual void RaiseEditValueChanging(ChangingEventArgs e) { RaiseEvent(editValueChanging, OwnerEdit ?? (object)this, e); }
@@ -151,7 +153,7 @@ namespace DevExpress.XtraEditors.Repository {
 			if(item == null) return;
 			BeginUpdate();
 			try {
-				Appearance.Assign(item.Appearance); AppearanceDisabled.Assign(item.AppearanceDisabled); AppearanceFocused.Assign(item.AppearanceFocused); AppearanceReadOnly.Assign(item.AppearanceReadOnly);
+				Appearance.Assign(item.Appearance);
 				LookAndFeel.Assign(item.LookAndFeel); DisplayFormat.Assign(item.DisplayFormat); EditFormat.Assign(item.EditFormat);
 				ReadOnly = item.ReadOnly; AutoHeight = item.AutoHeight; BorderStyle = item.BorderStyle; AllowFocused = item.AllowFocused;
 				NullText = item.NullText; Name = item.Name; Tag = item.Tag; AccessibleName = item.AccessibleName; AccessibleDescription = item.AccessibleDescription;
@@ -206,12 +208,11 @@ namespace DevExpress.XtraEditors.Repository {
 		public ScrollBars ScrollBars { get { return scrollBars; } set { scrollBars = value; OnPropertiesChanged(); } }
 		public bool WordWrap { get { return wordWrap; } set { wordWrap = value; OnPropertiesChanged(); } }
 		public bool AcceptsReturn { get; set; } = true;
-		public bool AcceptsTab { get; set; }
 		protected override Control CreateDefaultEditor() { return new MemoEdit(); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemMemoEdit s = item as RepositoryItemMemoEdit;
-			if(s != null) { scrollBars = s.scrollBars; wordWrap = s.wordWrap; AcceptsReturn = s.AcceptsReturn; AcceptsTab = s.AcceptsTab; }
+			if(s != null) { scrollBars = s.scrollBars; wordWrap = s.wordWrap; AcceptsReturn = s.AcceptsReturn; }
 		}
 	}
 
@@ -222,10 +223,19 @@ namespace DevExpress.XtraEditors.Repository {
 		public RepositoryItemButtonEdit() {
 			Buttons = new EditorButtonCollection();
 			Buttons.Changed += delegate { OnPropertiesChanged(); };
-			CreateDefaultButton();
 		}
-		/// <summary>The buttons an editor of this kind starts with.</summary>
-		protected virtual void CreateDefaultButton() { Buttons.Add(new EditorButton(ButtonPredefines.Ellipsis)); }
+		/// <summary>The button an editor of this kind shows while Buttons is empty (designer code adds its own).</summary>
+		protected virtual EditorButton CreateDefaultButton() { return new EditorButton(ButtonPredefines.Ellipsis); }
+		/// <summary>The buttons to show: Buttons, or the default button when there are none.</summary>
+		protected internal EditorButtonCollection ShownButtons {
+			get {
+				if(Buttons.Count > 0) return Buttons;
+				EditorButtonCollection c = new EditorButtonCollection();
+				EditorButton b = CreateDefaultButton();
+				if(b != null) c.Add(b);
+				return c;
+			}
+		}
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public EditorButtonCollection Buttons { get; private set; }
 		public TextEditStyles TextEditStyle { get { return textEditStyle; } set { textEditStyle = value; OnPropertiesChanged(); } }
@@ -244,12 +254,9 @@ namespace DevExpress.XtraEditors.Repository {
 	/// <summary>Settings of editors with a drop-down part.</summary>
 	public class RepositoryItemPopupBase : RepositoryItemButtonEdit {
 		static readonly object popup = new object(), closeUp = new object(), queryPopUp = new object();
-		protected override void CreateDefaultButton() { Buttons.Add(new EditorButton(ButtonPredefines.Combo)); }
+		protected override EditorButton CreateDefaultButton() { return new EditorButton(ButtonPredefines.Combo); }
 		public bool ShowPopupCloseButton { get; set; } = true;
 		public bool PopupSizeable { get; set; } = true;
-		public Size PopupFormSize { get; set; }
-		public Size PopupFormMinSize { get; set; }
-		public bool ShowDropDown { get; set; } = true;
 		public event EventHandler Popup { add { EventsList.AddHandler(popup, value); } remove { EventsList.RemoveHandler(popup, value); } }
 		public event CloseUpEventHandler CloseUp { add { EventsList.AddHandler(closeUp, value); } remove { EventsList.RemoveHandler(closeUp, value); } }
 		public event CancelEventHandler QueryPopUp { add { EventsList.AddHandler(queryPopUp, value); } remove { EventsList.RemoveHandler(queryPopUp, value); } }
@@ -259,12 +266,12 @@ namespace DevExpress.XtraEditors.Repository {
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemPopupBase s = item as RepositoryItemPopupBase;
-			if(s != null) { ShowPopupCloseButton = s.ShowPopupCloseButton; PopupSizeable = s.PopupSizeable; PopupFormSize = s.PopupFormSize; PopupFormMinSize = s.PopupFormMinSize; ShowDropDown = s.ShowDropDown; }
+			if(s != null) { ShowPopupCloseButton = s.ShowPopupCloseButton; PopupSizeable = s.PopupSizeable; }
 		}
 	}
 
 	public class RepositoryItemComboBox : RepositoryItemPopupBase {
-		static readonly object selectedIndexChanged = new object(), selectedValueChanged = new object();
+		static readonly object selectedIndexChanged = new object();
 		int dropDownRows = 7;
 		bool sorted;
 		public RepositoryItemComboBox() { Items = CreateItemCollection(); Items.CollectionChanged += delegate { OnPropertiesChanged(); }; }
@@ -273,17 +280,13 @@ namespace DevExpress.XtraEditors.Repository {
 		public ComboBoxItemCollection Items { get; private set; }
 		public int DropDownRows { get { return dropDownRows; } set { dropDownRows = value; OnPropertiesChanged(); } }
 		public bool Sorted { get { return sorted; } set { sorted = value; OnPropertiesChanged(); } }
-		public bool ImmediatePopup { get; set; }
-		public bool CycleOnDblClick { get; set; } = true;
-		public bool UseCtrlScroll { get; set; }
 		public event EventHandler SelectedIndexChanged { add { EventsList.AddHandler(selectedIndexChanged, value); } remove { EventsList.RemoveHandler(selectedIndexChanged, value); } }
-		public event EventHandler SelectedValueChanged { add { EventsList.AddHandler(selectedValueChanged, value); } remove { EventsList.RemoveHandler(selectedValueChanged, value); } }
-		protected internal void RaiseSelectedIndexChanged(EventArgs e) { RaiseEvent(selectedIndexChanged, OwnerEdit ?? (object)this, e); RaiseEvent(selectedValueChanged, OwnerEdit ?? (object)this, e); }
+		protected internal void RaiseSelectedIndexChanged(EventArgs e) { RaiseEvent(selectedIndexChanged, OwnerEdit ?? (object)this, e); }
 		protected override Control CreateDefaultEditor() { return new ComboBoxEdit(); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemComboBox s = item as RepositoryItemComboBox;
-			if(s != null) { Items.Assign(s.Items); dropDownRows = s.dropDownRows; sorted = s.sorted; ImmediatePopup = s.ImmediatePopup; CycleOnDblClick = s.CycleOnDblClick; UseCtrlScroll = s.UseCtrlScroll; }
+			if(s != null) { Items.Assign(s.Items); dropDownRows = s.dropDownRows; sorted = s.sorted; }
 		}
 	}
 
@@ -295,7 +298,6 @@ namespace DevExpress.XtraEditors.Repository {
 		public new ImageComboBoxItemCollection Items { get { return (ImageComboBoxItemCollection)base.Items; } }
 		public object SmallImages { get { return smallImages; } set { smallImages = value; OnPropertiesChanged(); } }
 		public object LargeImages { get { return largeImages; } set { largeImages = value; OnPropertiesChanged(); } }
-		public HorzAlignment GlyphAlignment { get; set; }
 		public override string EditorTypeName { get { EditorClassInfo i = EditorRegistrationInfo.Default.Editors.FindByPropertiesType(GetType()); return i != null ? i.Name : "ImageComboBoxEdit"; } }
 		protected override Control CreateDefaultEditor() { return new ImageComboBoxEdit(); }
 		public override string GetDisplayText(FormatInfo format, object editValue) {
@@ -305,7 +307,7 @@ namespace DevExpress.XtraEditors.Repository {
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemImageComboBox s = item as RepositoryItemImageComboBox;
-			if(s != null) { smallImages = s.smallImages; largeImages = s.largeImages; GlyphAlignment = s.GlyphAlignment; }
+			if(s != null) { smallImages = s.smallImages; largeImages = s.largeImages; }
 		}
 	}
 
@@ -320,28 +322,17 @@ namespace DevExpress.XtraEditors.Repository {
 		public DateTime MaxValue { get { return maxValue; } set { maxValue = value; OnPropertiesChanged(); } }
 		public WeekNumberRule WeekNumberRule { get; set; }
 		public bool ShowWeekNumbers { get; set; }
-		public bool ShowToday { get; set; } = true;
-		public bool ShowClear { get; set; } = true;
 		public DayOfWeek FirstDayOfWeek { get; set; } = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek;
 		protected override Control CreateDefaultEditor() { return new DateEdit(); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemDateEdit s = item as RepositoryItemDateEdit;
-			if(s != null) { minValue = s.minValue; maxValue = s.maxValue; WeekNumberRule = s.WeekNumberRule; ShowWeekNumbers = s.ShowWeekNumbers; ShowToday = s.ShowToday; ShowClear = s.ShowClear; FirstDayOfWeek = s.FirstDayOfWeek; }
+			if(s != null) { minValue = s.minValue; maxValue = s.maxValue; WeekNumberRule = s.WeekNumberRule; ShowWeekNumbers = s.ShowWeekNumbers; FirstDayOfWeek = s.FirstDayOfWeek; }
 		}
 	}
 
 	public class RepositoryItemColorEdit : RepositoryItemPopupBase {
-		public bool StoreColorAsInteger { get; set; }
-		public bool ShowSystemColors { get; set; } = true;
-		public bool ShowWebColors { get; set; } = true;
-		public bool ShowCustomColors { get; set; } = true;
 		protected override Control CreateDefaultEditor() { return new ColorEdit(); }
-		public override void Assign(RepositoryItem item) {
-			base.Assign(item);
-			RepositoryItemColorEdit s = item as RepositoryItemColorEdit;
-			if(s != null) { StoreColorAsInteger = s.StoreColorAsInteger; ShowSystemColors = s.ShowSystemColors; ShowWebColors = s.ShowWebColors; ShowCustomColors = s.ShowCustomColors; }
-		}
 	}
 
 	public class RepositoryItemPopupContainerEdit : RepositoryItemPopupBase {
@@ -362,15 +353,13 @@ namespace DevExpress.XtraEditors.Repository {
 	}
 
 	public class RepositoryItemHyperLinkEdit : RepositoryItemButtonEdit {
-		protected override void CreateDefaultButton() { }
+		protected override EditorButton CreateDefaultButton() { return null; }
 		public string Caption { get; set; } = "";
-		public Color LinkColor { get; set; } = Color.Blue;
-		public bool SingleClick { get; set; }
 	}
 
 	/// <summary>Settings of numeric up-down editors.</summary>
 	public class RepositoryItemBaseSpinEdit : RepositoryItemButtonEdit {
-		protected override void CreateDefaultButton() { }
+		protected override EditorButton CreateDefaultButton() { return null; }
 		public bool UseCtrlIncrement { get; set; }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
@@ -403,7 +392,7 @@ namespace DevExpress.XtraEditors.Repository {
 		string caption = "";
 		CheckStyles checkStyle;
 		int radioGroupIndex = -1;
-		Image pictureChecked, pictureUnchecked, pictureGrayed;
+		Image pictureChecked, pictureUnchecked;
 		public RepositoryItemCheckEdit() { ValueChecked = true; ValueUnchecked = false; }
 		public string Caption { get { return caption; } set { caption = value ?? ""; OnPropertiesChanged(); } }
 		public CheckStyles CheckStyle { get { return checkStyle; } set { checkStyle = value; OnPropertiesChanged(); } }
@@ -411,18 +400,14 @@ namespace DevExpress.XtraEditors.Repository {
 		public int RadioGroupIndex { get { return radioGroupIndex; } set { radioGroupIndex = value; OnPropertiesChanged(); } }
 		public Image PictureChecked { get { return pictureChecked; } set { pictureChecked = value; OnPropertiesChanged(); } }
 		public Image PictureUnchecked { get { return pictureUnchecked; } set { pictureUnchecked = value; OnPropertiesChanged(); } }
-		public Image PictureGrayed { get { return pictureGrayed; } set { pictureGrayed = value; OnPropertiesChanged(); } }
-		public bool AllowGrayed { get; set; }
 		public object ValueChecked { get; set; }
 		public object ValueUnchecked { get; set; }
-		public object ValueGrayed { get; set; }
-		public HorzAlignment GlyphAlignment { get; set; }
 		protected override Control CreateDefaultEditor() { return new CheckEdit(); }
 		public override string GetDisplayText(FormatInfo format, object editValue) { return Equals(editValue, ValueChecked) ? "Checked" : "Unchecked"; }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemCheckEdit s = item as RepositoryItemCheckEdit;
-			if(s != null) { caption = s.caption; checkStyle = s.checkStyle; radioGroupIndex = s.radioGroupIndex; pictureChecked = s.pictureChecked; pictureUnchecked = s.pictureUnchecked; pictureGrayed = s.pictureGrayed; AllowGrayed = s.AllowGrayed; ValueChecked = s.ValueChecked; ValueUnchecked = s.ValueUnchecked; ValueGrayed = s.ValueGrayed; GlyphAlignment = s.GlyphAlignment; }
+			if(s != null) { caption = s.caption; checkStyle = s.checkStyle; radioGroupIndex = s.radioGroupIndex; pictureChecked = s.pictureChecked; pictureUnchecked = s.pictureUnchecked; ValueChecked = s.ValueChecked; ValueUnchecked = s.ValueUnchecked; }
 		}
 	}
 
@@ -453,14 +438,13 @@ namespace DevExpress.XtraEditors.Repository {
 		public int Step { get { return step; } set { step = value; OnPropertiesChanged(); } }
 		public ProgressViewStyle ProgressViewStyle { get; set; }
 		public bool ShowTitle { get; set; }
-		public bool PercentView { get; set; } = true;
 		public Color StartColor { get; set; }
 		public Color EndColor { get; set; }
 		protected override Control CreateDefaultEditor() { return new ProgressBarControl(); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemProgressBar s = item as RepositoryItemProgressBar;
-			if(s != null) { minimum = s.minimum; maximum = s.maximum; step = s.step; ProgressViewStyle = s.ProgressViewStyle; ShowTitle = s.ShowTitle; PercentView = s.PercentView; StartColor = s.StartColor; EndColor = s.EndColor; }
+			if(s != null) { minimum = s.minimum; maximum = s.maximum; step = s.step; ProgressViewStyle = s.ProgressViewStyle; ShowTitle = s.ShowTitle; StartColor = s.StartColor; EndColor = s.EndColor; }
 		}
 	}
 

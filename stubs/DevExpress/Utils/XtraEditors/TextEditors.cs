@@ -121,7 +121,7 @@ namespace DevExpress.XtraEditors {
 			if(host == null) return;
 			RepositoryItemButtonEdit p = (RepositoryItemButtonEdit)PropertiesCore;
 			if(p.TextEditStyle != TextEditStyles.Standard) ReadOnly = true;
-			host.Update(p.Buttons);
+			host.Update(p.ShownButtons);
 		}
 	}
 
@@ -136,7 +136,7 @@ namespace DevExpress.XtraEditors {
 			base.ApplyProperties();
 			RepositoryItemMemoEdit p = PropertiesCore as RepositoryItemMemoEdit;
 			if(p == null || !Multiline) return;
-			ScrollBars = p.ScrollBars; WordWrap = p.WordWrap; AcceptsReturn = p.AcceptsReturn; AcceptsTab = p.AcceptsTab;
+			ScrollBars = p.ScrollBars; WordWrap = p.WordWrap; AcceptsReturn = p.AcceptsReturn;
 		}
 	}
 
@@ -172,7 +172,7 @@ namespace DevExpress.XtraEditors {
 		protected virtual object GetPopupValue() { return EditValue; }
 		protected virtual void OnPopupClosed(Control content) { }
 		public virtual void ShowPopup() {
-			if(IsPopupOpen || !Properties.ShowDropDown || !IsHandleCreated || !Enabled) return;
+			if(IsPopupOpen || !IsHandleCreated || !Enabled) return;
 			CancelEventArgs q = new CancelEventArgs();
 			Properties.RaiseQueryPopUp(q);
 			if(q.Cancel) return;
@@ -258,7 +258,7 @@ namespace DevExpress.XtraEditors {
 		public new RepositoryItemColorEdit Properties { get { return (RepositoryItemColorEdit)PropertiesCore; } }
 		public Color Color {
 			get { object v = EditValue; return v is Color ? (Color)v : v is int ? Color.FromArgb((int)v) : Color.Empty; }
-			set { EditValue = Properties.StoreColorAsInteger ? (object)value.ToArgb() : value; }
+			set { EditValue = value; }
 		}
 		protected override string GetDisplayText(object value) {
 			Color c = value is Color ? (Color)value : value is int ? Color.FromArgb((int)value) : Color.Empty;
@@ -273,7 +273,7 @@ namespace DevExpress.XtraEditors {
 			Properties.RaisePopup(EventArgs.Empty);
 			using(ColorDialog dlg = new ColorDialog { Color = Color, FullOpen = true }) {
 				bool ok = dlg.ShowDialog(FindForm()) == DialogResult.OK;
-				object value = Properties.StoreColorAsInteger ? (object)dlg.Color.ToArgb() : dlg.Color;
+				object value = dlg.Color;
 				CloseUpEventArgs e = new CloseUpEventArgs(value, ok, ok ? PopupCloseMode.Normal : PopupCloseMode.Cancel);
 				Properties.RaiseCloseUp(e);
 				if(e.AcceptValue) EditValue = e.Value;

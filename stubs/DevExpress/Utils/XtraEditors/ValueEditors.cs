@@ -126,9 +126,10 @@ namespace DevExpress.XtraEditors {
 				EndUpdate();
 				if(p.DropDownRows > 0) MaxDropDownItems = p.DropDownRows;
 				EditorHelper.ApplyAppearance(this, p.Appearance);
+				syncing = false;
+				ShowValue(editValue);
 			} finally { syncing = rebuilding = false; }
-			ShowValue(editValue);
-			host.Update(p.Buttons);
+			host.Update(p.ShownButtons);
 			if(SelectedIndex == before) return;
 			base.OnSelectedIndexChanged(EventArgs.Empty);
 			Properties.RaiseSelectedIndexChanged(EventArgs.Empty);
@@ -238,11 +239,11 @@ namespace DevExpress.XtraEditors {
 				EditorHelper.ApplyAppearance(this, p.Appearance);
 			} finally { syncing = false; }
 			lastValue = Value;
-			host.Update(p.Buttons);
+			host.Update(p.ShownButtons);
 		}
 	}
 
-	/// <summary>A date picker. EditValue is a DateTime, or null, which shows an empty box.</summary>
+	/// <summary>A date picker. EditValue is a DateTime, or null (or DateTime.MinValue), which shows an empty box.</summary>
 	public class DateEdit : DateTimePicker, BaseEdit, IEditorSettingsOwner {
 		RepositoryItem properties;
 		object editValue;
@@ -292,7 +293,7 @@ namespace DevExpress.XtraEditors {
 			editValue = value;
 			syncing = true;
 			try {
-				if(value is DateTime) {
+				if(value is DateTime && (DateTime)value != DateTime.MinValue) {
 					DateTime d = (DateTime)value;
 					if(d < MinDate) d = MinDate; if(d > MaxDate) d = MaxDate;
 					Value = d;
@@ -313,7 +314,12 @@ namespace DevExpress.XtraEditors {
 			base.OnKeyDown(e);
 		}
 		protected override void OnDropDown(EventArgs e) { base.OnDropDown(e); Properties.RaisePopup(e); }
-		protected override void OnCloseUp(EventArgs e) { base.OnCloseUp(e); Properties.RaiseCloseUp(new CloseUpEventArgs(editValue, true)); }
+		/// <summary>An empty editor takes the day picked even when it equals the hidden value.</summary>
+		protected override void OnCloseUp(EventArgs e) {
+			base.OnCloseUp(e);
+			if((editValue == null || Equals(editValue, DateTime.MinValue)) && !PropertiesCore.ReadOnly) { object v = Value; EditorHelper.ChangeValue(PropertiesCore, editValue, ref v, ShowValue); }
+			Properties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
+		}
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
 			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
@@ -326,7 +332,7 @@ namespace DevExpress.XtraEditors {
 			if(p != null) {
 				syncing = true;
 				try { MinDate = p.MinValue < DateTimePicker.MinimumDateTime ? DateTimePicker.MinimumDateTime : p.MinValue; MaxDate = p.MaxValue > DateTimePicker.MaximumDateTime ? DateTimePicker.MaximumDateTime : p.MaxValue; } finally { syncing = false; }
-				host.Update(p.Buttons);
+				host.Update(p.ShownButtons);
 			}
 			EditorHelper.ApplyAppearance(this, PropertiesCore.Appearance);
 			ShowValue(editValue);
@@ -373,11 +379,9 @@ namespace DevExpress.XtraEditors {
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		[Bindable(true)]
 		public object EditValue {
-			get { return CheckState == CheckState.Indeterminate ? Properties.ValueGrayed : Checked ? Properties.ValueChecked : Properties.ValueUnchecked; }
+			get { return Checked ? Properties.ValueChecked : Properties.ValueUnchecked; }
 			set {
-				if(Equals(value, Properties.ValueChecked) || (value is bool && (bool)value)) CheckState = CheckState.Checked;
-				else if(Properties.AllowGrayed && (value == null || Equals(value, Properties.ValueGrayed))) CheckState = CheckState.Indeterminate;
-				else CheckState = CheckState.Unchecked;
+				Checked = Equals(value, Properties.ValueChecked) || (value is bool && (bool)value);
 			}
 		}
 		bool InRadioGroup { get { return Properties.RadioGroupIndex >= 0; } }
@@ -411,7 +415,6 @@ namespace DevExpress.XtraEditors {
 			RepositoryItemCheckEdit p = Properties;
 			AutoCheck = false;
 			Text = p.Caption;
-			ThreeState = p.AllowGrayed;
 			Enabled = Enabled;
 			EditorHelper.ApplyAppearance(this, p.Appearance);
 			ShowPicture();
