@@ -7,6 +7,7 @@ using DevExpress.Utils;
 using DevExpress.Utils.Drawing;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Calendar;
 using DevExpress.XtraScheduler.Native;
 using DevExpress.XtraScheduler.Drawing;
 

@@ -17,12 +17,14 @@ namespace DevExpress.XtraBars {
 	}
 
 	/// <summary>A context menu of bar items.</summary>
-	public class PopupMenu : Component, IPopupControl {
+	public class PopupMenu : Component, IPopupControl, ISupportInitialize {
 		ContextMenuStrip strip;
 		// The menu is made as soon as it has entries, so the shortcuts of its items work before it first opens.
 		public PopupMenu() { LinksPersistInfo.Changed += delegate { if(strip != null) LinksPersistInfo.Fill(strip); else _ = Strip; }; }
 		public PopupMenu(IContainer container) : this() { if(container != null) container.Add(this); }
 		public BarManager Manager { get; set; }
+		public void BeginInit() { }
+		public void EndInit() { }
 		public string Name { get; set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
