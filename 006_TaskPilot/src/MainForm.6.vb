@@ -138,6 +138,19 @@ Partial Public Class MainForm
                     Case "options"
                         OptionsManager.ShowOptions(Me)
 
+                    Case "Backup/Restore"
+                        GlobalVariables.DataMGR.BackupRestore()
+                    Case "openfile"
+                        OpenDatabase()
+                    Case "newTask"
+                        RaiseEvent TaskNewTask()
+                    Case "info_Folders"
+                        Help.ShowHelp(Me, HelpManager.HelpPath, "Folders.htm")
+                    Case "info_Tasks"
+                        Help.ShowHelp(Me, HelpManager.HelpPath, "Tasks.htm")
+                        ' No case for "exit", "newtask" and "editTask": those items have handlers
+                        ' of their own, which a case here would run a second time.
+
                 End Select
                 GlobalVariables.CancelReminderPopup = False
             End If
@@ -214,7 +227,19 @@ Partial Public Class MainForm
             list.Strings.Add("&" & shortcutChar & ". " & MRU(x))
         Next
     End Sub
+    ''' <summary>
+    ''' Writes the list's paths back to the "MRU" setting, which CloseDatabase then saves with the
+    ''' other settings, so the list is there again on the next start. The captions have the
+    ''' "&amp;N. path" form of InitMostRecentFiles; the path is what follows the first ". ".
+    ''' </summary>
     Private Sub SaveMostRecentFiles(ByVal list As DevExpress.XtraBars.BarListItem)
+        Dim MRU As New ArrayList
+        For Each caption As String In list.Strings
+            Dim start As Integer = caption.IndexOf(". ")
+            If start >= 0 Then caption = caption.Substring(start + 2)
+            If caption.Trim.Length > 0 AndAlso MRU.Count < MaxRecentFiles Then MRU.Add(caption.Trim)
+        Next
+        applicationSettings("MRU") = MRU
     End Sub
     ''' <summary>
     ''' Adds a path to the front of the recent-files list and rebuilds the menu captions. The
@@ -391,7 +416,7 @@ Partial Public Class MainForm
     Private Sub btnNewDatabase_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnNewDatabase.ItemClick
         NewDatabase()
     End Sub
-    Private Sub menuProperties_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuProperties.ItemClick
+    Private Sub menuProperties_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuProperties.ItemClick, btnProperties.ItemClick
         DataManager.Instance.Properties(Me)
     End Sub
     Private Sub menuBold_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuBold.ItemClick
@@ -418,31 +443,31 @@ Partial Public Class MainForm
         Application.DoEvents()
         RaiseEvent TaskEdit()
     End Sub
-    Private Sub BarButtonItem43_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewUnassignedTasks.ItemClick
+    Private Sub BarButtonItem43_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewUnassignedTasks.ItemClick, btnUnassignedTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewUnassigned()
     End Sub
-    Private Sub BarButtonItem37_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewAllTasks.ItemClick
+    Private Sub BarButtonItem37_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewAllTasks.ItemClick, btnAllTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewAll()
     End Sub
-    Private Sub BarButtonItem38_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewPastDueTasks.ItemClick
+    Private Sub BarButtonItem38_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewPastDueTasks.ItemClick, btnPastDueTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewPastDue()
     End Sub
-    Private Sub BarButtonItem39_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewCompletedTasks.ItemClick
+    Private Sub BarButtonItem39_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewCompletedTasks.ItemClick, btnCompletedTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewCompleted()
     End Sub
-    Private Sub BarButtonItem40_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewTodayTasks.ItemClick
+    Private Sub BarButtonItem40_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewTodayTasks.ItemClick, btnViewTasksDueToday.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewToday()
     End Sub
-    Private Sub BarButtonItem41_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext7DaysTasks.ItemClick
+    Private Sub BarButtonItem41_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext7DaysTasks.ItemClick, btnViewTasksNext7Days.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewNext7Days()
     End Sub
-    Private Sub BarButtonItem42_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext30DaysTasks.ItemClick
+    Private Sub BarButtonItem42_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext30DaysTasks.ItemClick, btnViewTasksNext30Days.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewNext30Days()
     End Sub
@@ -476,7 +501,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "Public Properties"
-    Private Sub menuRegistration_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuPurchase.ItemClick
+    Private Sub menuRegistration_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuPurchase.ItemClick, btnPurchaseKey.ItemClick
         Try
             ' The purchase page receives the application model as a query value.
             System.Diagnostics.Process.Start("http://www.product-home.example/purchase.aspx?model=" & GlobalVariables.AppModel.ToString)
@@ -583,7 +608,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "Help Menu"
-    Private Sub menuActivationKey_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuActivationKey.ItemClick
+    Private Sub menuActivationKey_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuActivationKey.ItemClick, btnActivate.ItemClick
         ActivateApplication()
     End Sub
     ''' <summary>
@@ -633,7 +658,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "Setting,Custom fields"
-    Public Sub EditCategories()
+    Public Sub EditCategories() Implements QUAVELOR.TaskPilotPlugin.IMainApplication.EditCategories
         CategoryManager.EditCategories(GlobalVariables.DBSettings.GetCats(eCategoryType.Category), Me)
     End Sub
 #End Region

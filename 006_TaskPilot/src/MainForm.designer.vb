@@ -42,7 +42,7 @@ Partial Class MainForm
     Friend WithEvents tmrPasswordFocus As System.Windows.Forms.Timer
     Friend WithEvents staticPassword As DevExpress.XtraBars.BarStaticItem
     Friend WithEvents BarSubItem12 As DevExpress.XtraBars.BarSubItem
-    Friend WithEvents projectTree1 As TaskPilot.Controls.ProjectTree
+    Friend WithEvents projectTree1 As TaskPilot.ProjectTree
     Friend WithEvents ControlContainer1 As DevExpress.XtraBars.Docking.ControlContainer
     Friend WithEvents dockFolders As DevExpress.XtraBars.Docking.DockPanel
     Friend WithEvents BarButtonItem29 As DevExpress.XtraBars.BarButtonItem

@@ -120,6 +120,32 @@ Public Class RegForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' The trial nag: started by RegForm_Load while the trial runs (not when the form is opened from
+    ''' inside the application), it holds "Continue Trial Use" disabled for _Counter seconds and
+    ''' shows the seconds left on the button. At zero the button is enabled and the timer stops.
+    ''' An expired trial never starts the timer, so the button stays disabled as Load left it.
+    ''' </summary>
+    Private Sub RegForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' The count-down holds the button from the moment the form shows, not from the first tick.
+        If tmrTimer1.Enabled Then
+            cmdCancel.Enabled = False
+            cmdCancel.Text = "&Continue Trial Use (" & CStr(_Counter) & ")"
+        End If
+    End Sub
+
+    Private Sub tmrTimer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrTimer1.Tick
+        _Counter -= 1
+        If _Counter > 0 Then
+            cmdCancel.Enabled = False
+            cmdCancel.Text = "&Continue Trial Use (" & CStr(_Counter) & ")"
+        Else
+            tmrTimer1.Stop()
+            cmdCancel.Text = "&Continue Trial Use"
+            cmdCancel.Enabled = True
+        End If
+    End Sub
+
     Private Sub RegForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         cmdPurchase.Focus()
     End Sub
