@@ -1,5 +1,9 @@
 Option Explicit On
 
+' The caption control's enumerations stand in the host program's namespace, so that the host's
+' dialogs, which show the control as TaskPilot.BorderControl, set its properties with the very
+' same types.
+Namespace Global.TaskPilot
 #Region "Palne Card"
 Public Enum BorderControlBorderStyle
   None
@@ -29,6 +33,7 @@ Public Enum BackGroundImageStyle
   Center
 End Enum
 #End Region
+End Namespace
 #Region "History"
 Public Enum eTimeViewType
   Day
@@ -36,6 +41,7 @@ Public Enum eTimeViewType
   Month
 End Enum
 #End Region
+Namespace Global.TaskPilot
 #Region "Tree"
 ''' <summary>
 ''' Expanded is 0, so a default CollapsePosition means expanded.
@@ -45,3 +51,4 @@ Public Enum CollapsePosition
   Collapsed
 End Enum
 #End Region
+End Namespace

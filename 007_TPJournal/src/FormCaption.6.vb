@@ -4,14 +4,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class FormCaption
     Inherits System.Windows.Forms.UserControl
 
-#Region "Const"
-    ''' <summary>
-    ''' 161 is 0xA1, the Win32 WM_NCLBUTTONDOWN message, sent when the left button is pressed in
-    ''' a window's non-client area. The value must match the Windows header definition.
-    ''' </summary>
-    Const WM_NCLBUTTONDOWN As Integer = 161
-#End Region
-
     ''' <summary>
     ''' Builds the 17×17 hover image for the expand arrow button. Each call allocates a new
     ''' Bitmap that the caller owns and must dispose. SetPixel takes (x, y), so each block below

@@ -2,9 +2,66 @@ Partial Public Class FormCaption
 
     Inherits System.Windows.Forms.UserControl
 
-#Region "Consts"
+#Region " Component Designer generated code "
 
-    Const WM_NCLBUTTONDOWN As Integer = &HA1
+    'Required by the Component Designer
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' These poll the cursor while a button shows its hover image, because no MouseMove reaches
+    ''' the control once the cursor has left it. SynchronizingObject makes Elapsed run on the
+    ''' control's own thread.
+    ''' </summary>
+    Private CloseButtonHoverTimer As System.Timers.Timer
+    Private CollapseButtonHoverTimer As System.Timers.Timer
+
+    'UserControl overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            Me.CloseButtonHoverTimer.Dispose()
+            Me.CollapseButtonHoverTimer.Dispose()
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'NOTE: The following procedure is required by the Component Designer
+    'It can be modified using the Component Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.CloseButtonHoverTimer = New System.Timers.Timer()
+        Me.CollapseButtonHoverTimer = New System.Timers.Timer()
+        CType(Me.CloseButtonHoverTimer, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.CollapseButtonHoverTimer, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'CloseButtonHoverTimer
+        '
+        Me.CloseButtonHoverTimer.Interval = 100.0R
+        Me.CloseButtonHoverTimer.SynchronizingObject = Me
+        AddHandler Me.CloseButtonHoverTimer.Elapsed, AddressOf Me.ButtonHoverTimer_Elapsed
+        '
+        'CollapseButtonHoverTimer
+        '
+        Me.CollapseButtonHoverTimer.Interval = 100.0R
+        Me.CollapseButtonHoverTimer.SynchronizingObject = Me
+        AddHandler Me.CollapseButtonHoverTimer.Elapsed, AddressOf Me.CollapseButtonHoverTimer_Elapsed
+        '
+        'FormCaption
+        '
+        Me.Name = "FormCaption"
+        Me.Size = New System.Drawing.Size(200, 100)
+        AddHandler Me.MouseDown, AddressOf Me.BorderControl_MouseDown
+        AddHandler Me.MouseMove, AddressOf Me.BorderControl_MouseMove
+        AddHandler Me.MouseUp, AddressOf Me.BorderControl_MouseUp
+        CType(Me.CloseButtonHoverTimer, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.CollapseButtonHoverTimer, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
 
 #End Region
 

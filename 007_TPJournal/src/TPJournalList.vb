@@ -140,6 +140,19 @@ Public Class TPJournalList
         _MainApplication = mainApplication
     End Sub
 
+    ''' <summary>
+    ''' The journal's tool bar takes the host's bar controller and tool tips, so it looks like the
+    ''' host's bars.
+    ''' </summary>
+    Public Sub BarManagerController(ByVal bar As DevExpress.XtraBars.BarAndDockingController, ByVal toolTip As DevExpress.Utils.ToolTipController) Implements ITaskPilotPlugin.BarManagerController
+        Me.BarManager1.Controller = bar
+        Me.BarManager1.ToolTipController = toolTip
+    End Sub
+
+    Public Sub LookAndFeelChangedHandler(ByVal lookAndFeel As TaskLookAndFeel) Implements ITaskPilotPlugin.LookAndFeelChangedHandler
+        Me.LookAndFeel.SetStyle(lookAndFeel.LookandFeel, lookAndFeel.UseWindowsXPTheme, lookAndFeel.UseDefaultLookAndFeel, lookAndFeel.SkinName)
+    End Sub
+
     Public ReadOnly Property [Namespace]() As String Implements ITaskPilotPlugin.[Namespace]
         Get
             Return System.Reflection.Assembly.GetExecutingAssembly().FullName
@@ -204,8 +217,8 @@ Public Class TPJournalList
     Private _TimeLineLoaded As Boolean
     ''' <summary>
     ''' Reloads _Jitems from the data service. It does nothing when there is no data service,
-    ''' when this folder is already loaded and is still the parent, or when neither the old nor
-    ''' the new folder ID is set.
+    ''' when this folder is already loaded and is still the parent, or when all entries are already
+    ''' loaded and the All view is still shown.
     ''' </summary>
     Private Sub LoadJournalItems(ByVal folderID As String)
 
@@ -217,7 +230,7 @@ Public Class TPJournalList
                     Exit Sub
                 End If
             End If
-        ElseIf Me._CurrentFolderID Is Nothing AndAlso folderID Is Nothing Then
+        ElseIf _parentUID = UNASSIGNED_KEY AndAlso folderID Is Nothing Then
             Exit Sub
         End If
 

@@ -35,7 +35,7 @@ Public Class Shell32
         End If
         If (uFlags And SHGFI_ICON) <> 0 Then
             Dim size As Integer = If((uFlags And SHGFI_SMALLICON) <> 0, 16, 32)
-            psfi.hIcon = New Icon(SystemIcons.WinLogo, size, size).Handle
+            psfi.hIcon = New Bitmap(SystemIcons.WinLogo.ToBitmap(), size, size).GetHicon()
         End If
         Return psfi.hIcon
     End Function

@@ -50,6 +50,9 @@ End Module
 
 #Region "Enumerations"
 
+' The caption control's enums stand once, beside the control in TPJournal (namespace TaskPilot);
+' this copy stays out of the build.
+#If False Then
 Public Enum BorderControlBorderStyle
 	None                    = 0
 	Border                  = 1
@@ -82,6 +85,7 @@ Public Enum RoundCorners
 	TopOnly                 = 2
 	BottomOnly              = 3
 End Enum
+#End If
 
 ''' <summary>
 ''' These values are one lower than the matching names in eDatabaseType. Casting the integer across,
