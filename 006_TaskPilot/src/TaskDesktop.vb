@@ -26,6 +26,7 @@ Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventA
 	currentTask.Modified = currentTask.Created
 	' With FolderUID left as Nothing, the task belongs to no project.
 	currentTask.FolderUID = Nothing
+	currentTask.Save()
 
 	' The box is cleared and refocused so several tasks can be typed in a row.
 	Me.txtTask.Text = Nothing

@@ -67,6 +67,24 @@ Partial Public Class TaskEditor
     Friend WithEvents reminderNavigator As DevExpress.XtraScheduler.DateNavigator
     Friend WithEvents panelControl1 As DevExpress.XtraEditors.PanelControl
     Friend WithEvents lblLabel10 As System.Windows.Forms.Label
+    ''' <summary>
+    ''' Controls that InitializeComponent creates and places (subject, priority, the details
+    ''' group and the reminder popup with its time list and time editor).
+    ''' </summary>
+    Friend WithEvents lblLabel1 As System.Windows.Forms.Label
+    Friend WithEvents lblLabel3 As System.Windows.Forms.Label
+    Friend WithEvents lblLabel4 As System.Windows.Forms.Label
+    Friend WithEvents lblLabel5 As System.Windows.Forms.Label
+    Friend WithEvents txtSubject As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents cboPriority As DevExpress.XtraEditors.ImageComboBoxEdit
+    Friend WithEvents groupControl1 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents listReminderTimes As DevExpress.XtraEditors.ListBoxControl
+    Friend WithEvents popupContainerReminder As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents timeEdit1 As DevExpress.XtraEditors.TimeEdit
+    Friend WithEvents tmrTimer1 As System.Windows.Forms.Timer
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
 #End Region
 
