@@ -173,6 +173,9 @@ namespace DevExpress.XtraScheduler {
 			get { return weekCount; }
 			set { value = Math.Max(1, value); if (weekCount == value) return; weekCount = value; VisibleIntervals.SetContent(CalcVisibleInterval(VisibleStart)); }
 		}
+		/// <summary>Weekend options the task list sets; stored, the plain month grid always shows seven days.</summary>
+		public bool ShowWeekend { get; set; } = true;
+		public bool CompressWeekend { get; set; } = true;
 	}
 	public class WorkWeekView : DayView {
 		public WorkWeekView(SchedulerControl control) : base(control) { }

@@ -269,10 +269,13 @@ namespace DevExpress.XtraEditors {
 		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
 		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
-		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
-		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
-		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
-		public new event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
+		public event ButtonPressedEventHandler ButtonClick { add { ButtonProperties.ButtonClick += value; } remove { ButtonProperties.ButtonClick -= value; } }
+		public event ButtonPressedEventHandler ButtonPressed { add { ButtonProperties.ButtonPressed += value; } remove { ButtonProperties.ButtonPressed -= value; } }
+		public event EventHandler Popup { add { if(PopupProperties != null) PopupProperties.Popup += value; } remove { if(PopupProperties != null) PopupProperties.Popup -= value; } }
+		public new event CloseUpEventHandler CloseUp { add { if(PopupProperties != null) PopupProperties.CloseUp += value; } remove { if(PopupProperties != null) PopupProperties.CloseUp -= value; } }
+		// A TimeEdit's settings are a spin editor's, not a date editor's: the events reach whichever the settings are.
+		RepositoryItemButtonEdit ButtonProperties { get { return (RepositoryItemButtonEdit)PropertiesCore; } }
+		RepositoryItemPopupBase PopupProperties { get { return PropertiesCore as RepositoryItemPopupBase; } }
 		[Bindable(true), DefaultValue(null)]
 		public virtual object EditValue {
 			get { return editValue; }
@@ -310,21 +313,21 @@ namespace DevExpress.XtraEditors {
 		}
 		/// <summary>Delete clears the value when null input is allowed.</summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
-			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && Properties.AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
+			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && ((RepositoryItemTextEdit)PropertiesCore).AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
 			base.OnKeyDown(e);
 		}
-		protected override void OnDropDown(EventArgs e) { base.OnDropDown(e); Properties.RaisePopup(e); }
+		protected override void OnDropDown(EventArgs e) { base.OnDropDown(e); if(PopupProperties != null) PopupProperties.RaisePopup(e); }
 		/// <summary>An empty editor takes the day picked even when it equals the hidden value.</summary>
 		protected override void OnCloseUp(EventArgs e) {
 			base.OnCloseUp(e);
 			if((editValue == null || Equals(editValue, DateTime.MinValue)) && !PropertiesCore.ReadOnly) { object v = Value; EditorHelper.ChangeValue(PropertiesCore, editValue, ref v, ShowValue); }
-			Properties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
+			if(PopupProperties != null) PopupProperties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
 		}
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
 			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
-			Properties.RaiseButtonPressed(e);
-			Properties.RaiseButtonClick(e);
+			ButtonProperties.RaiseButtonPressed(e);
+			ButtonProperties.RaiseButtonClick(e);
 		}
 		public virtual void ApplyProperties() {
 			if(host == null) return;
