@@ -1484,7 +1484,7 @@ Public Class DB4
         End If
 
         Dim objSet As com.db4o.ObjectSet
-        objSet = db.Get(GetType(Project))
+        objSet = db.Get(GetType(Workspace))
         Do While objSet.HasNext()
             Dim o As Object = CType(objSet.Next(), Object)
             If Not o Is Nothing Then
