@@ -1069,4 +1069,1017 @@ Partial Public Class ProjectTree
 
 #End Region
 
+#Region " ITaskExplorer RemoteItemSelected "
+
+    ''' <summary>
+    ''' Another explorer (the system folders) was selected: unless AlwaysFocused is set the folder
+    ''' loses its highlight, so that a later click on it shows it again.
+    ''' </summary>
+    Public Sub RemoteItemSelected(ByVal sender As System.Windows.Forms.Control) Implements QUAVELOR.TaskPilotPlugin.ITaskExplorer.RemoteItemSelected
+        If sender Is Me OrElse _AlwaysFocused Then Exit Sub
+
+        If Not _SelectedProject Is Nothing Then _SelectedProject.EndEdit()
+        _ExitFocusedNode = True
+        treeList1.FocusedNode = Nothing
+        _ExitFocusedNode = False
+        _SelectedProject = Nothing
+        SetButtons()
+    End Sub
+
+#End Region
+
+#Region " New / Delete Folder "
+
+    ''' <summary>
+    ''' Adds a folder at root level (Folders > New, the folder menu and toolbar, the link of an
+    ''' empty tree) and opens its name for editing.
+    ''' </summary>
+    Public Sub NewRoot()
+        If _Datasource Is Nothing Then Exit Sub
+
+        AddFolder(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a folder under the focused folder and opens its name for editing.
+    ''' </summary>
+    Public Sub NewSubfolder()
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+
+        AddFolder(_Datasource.Item(treeList1.FocusedNode.Id))
+    End Sub
+
+    ''' <summary>
+    ''' The new folder is stored at once, like the folders of BulkAddHandler, then focused (which
+    ''' shows it in the work area) and put in rename mode. In user-defined order it goes after its
+    ''' last sibling; in Alpha order Index stays 0, since the Name sort decides its place.
+    ''' </summary>
+    Private Sub AddFolder(ByVal parentFolder As Project)
+        Dim Project As Project
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        ' Commits any open rename before the new row is added.
+        treeList1.PostEditor()
+        treeList1.EndCurrentEdit()
+        treeList1.OptionsBehavior.Editable = False
+
+        _IsNewNode = True
+        _RenameFolder = False
+
+        Project = CType(_Datasource.AddNew(), Project)
+        Project.Name = "New Folder"
+        If parentFolder Is Nothing Then
+            Project.ParentUID = Nothing
+        Else
+            Project.ParentUID = parentFolder.UID
+        End If
+        If SortType = eProjectSortType.UserDefined Then
+            Project.Index = NextIndex(Project.ParentUID, Project)
+        End If
+        Project.IsNew = False
+        Project.Save()
+
+        Node = treeList1.FindNodeByKeyID(Project.UID)
+        If Not Node Is Nothing Then
+            If Not Node.ParentNode Is Nothing Then Node.ParentNode.Expanded = True
+            treeList1.FocusedNode = Node
+        End If
+        _IsNewNode = False
+        SetButtons()
+
+        If Not Node Is Nothing Then RenameFolder(False)
+    End Sub
+
+    ''' <summary>
+    ''' One more than the highest Index among the folders with this parent (skip leaves out the
+    ''' folder being placed); 0 for the first.
+    ''' </summary>
+    Private Function NextIndex(ByVal parentUID As String, ByVal skip As Project) As Integer
+        Dim Project As Project
+        Dim Index As Integer = -1
+
+        For Each Project In _Datasource
+            If Not Project Is skip AndAlso Project.ParentUID = parentUID AndAlso Project.Index > Index Then
+                Index = Project.Index
+            End If
+        Next
+
+        Return Index + 1
+    End Function
+
+    ''' <summary>
+    ''' Deletes the focused folder with its subfolders, their tasks, links and column layouts
+    ''' (ProjectManager.Delete), after the plug-ins have dropped what they keep under each folder.
+    ''' Option "Confirm before deleting Folder" (ProjectManager.ConfirmDelete) asks first.
+    ''' </summary>
+    Public Sub DeleteFolder()
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim Project As Project
+        Dim Folders As New ArrayList
+        Dim Plugin As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin
+
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+
+        Node = treeList1.FocusedNode
+        Project = _Datasource.Item(Node.Id)
+
+        If ProjectManager.Instance.ConfirmDelete Then
+            If Helper.ShowMessageBox(String.Format("Delete the folder '{0}' with its subfolders and all their tasks?", Project.Name), "TaskPilot", MessageBoxIcon.Question, MessageBoxButtons.YesNo) <> DialogResult.Yes Then Exit Sub
+        End If
+
+        ' Subfolders go before their parent, so no folder is left pointing at a deleted one.
+        CollectFolders(Node, Folders)
+        _SelectedProject = Nothing
+
+        treeList1.BeginUpdate()
+        For Each Project In Folders
+            For Each Item As Object In GlobalVariables.Plugins
+                Plugin = TryCast(Item, QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin)
+                If Not Plugin Is Nothing Then
+                    Try
+                        Plugin.ParentItemDeleting(Project.UID)
+                    Catch ex As Exception
+                        ' A failing plug-in must not keep the folder.
+                        Trace.WriteLine(Plugin.TabName & ": " & ex.Message)
+                    End Try
+                End If
+            Next
+
+            ProjectManager.Instance.Delete(Project)
+            CType(_Datasource, IList).Remove(Project)
+        Next
+        treeList1.EndUpdate()
+
+        ' The tree focuses the next folder, which shows it; with no folder left the work area
+        ' is emptied.
+        If treeList1.FocusedNode Is Nothing Then
+            _SelectedProject = Nothing
+            ProjectManager.Instance.ProjectChangedHandler(Nothing)
+        End If
+        SetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' The projects of node's subtree, deepest first and node's own project last.
+    ''' </summary>
+    Private Sub CollectFolders(ByVal node As DevExpress.XtraTreeList.Nodes.TreeListNode, ByVal folders As ArrayList)
+        Dim SubNode As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        For Each SubNode In node.Nodes
+            CollectFolders(SubNode, folders)
+        Next
+        folders.Add(_Datasource.Item(node.Id))
+    End Sub
+
+#End Region
+
+#Region " Shift Left / Right (ShiftLeft, ShiftRight) "
+
+    ''' <summary>
+    ''' Move Left: the focused folder leaves its parent and follows it as the parent's next
+    ''' sibling. A root folder stays where it is. In user-defined order the later siblings of the
+    ''' parent move one down to make room.
+    ''' </summary>
+    Public Sub ShiftLeft()
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim Project, ParentProject, Sibling As Project
+        Dim NewIndex As Integer
+
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+        Node = treeList1.FocusedNode
+        If Node.ParentNode Is Nothing Then Exit Sub
+
+        Project = _Datasource.Item(Node.Id)
+        ParentProject = _Datasource.Item(Node.ParentNode.Id)
+
+        treeList1.PostEditor()
+        treeList1.BeginUpdate()
+
+        If SortType = eProjectSortType.UserDefined Then
+            NewIndex = ParentProject.Index + 1
+            For Each Sibling In _Datasource
+                If Not Sibling Is Project AndAlso Sibling.ParentUID = ParentProject.ParentUID AndAlso Sibling.Index >= NewIndex Then
+                    Sibling.Index += 1
+                    Sibling.Save()
+                End If
+            Next
+            Project.Index = NewIndex
+        End If
+        Project.ParentUID = ParentProject.ParentUID
+        Project.Save()
+
+        treeList1.EndUpdate()
+
+        FolderMoved(Project)
+    End Sub
+
+    ''' <summary>
+    ''' Move Right: the focused folder becomes the last subfolder of the folder just above it on
+    ''' its level. The first folder of a level has none and stays where it is.
+    ''' </summary>
+    Public Sub ShiftRight()
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim Project, NewParent As Project
+
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+        Node = treeList1.FocusedNode
+        If Node.PrevNode Is Nothing Then Exit Sub
+
+        Project = _Datasource.Item(Node.Id)
+        NewParent = _Datasource.Item(Node.PrevNode.Id)
+
+        treeList1.PostEditor()
+        treeList1.BeginUpdate()
+
+        If SortType = eProjectSortType.UserDefined Then
+            Project.Index = NextIndex(NewParent.UID, Project)
+        End If
+        Project.ParentUID = NewParent.UID
+        Project.Save()
+
+        treeList1.EndUpdate()
+
+        Node = treeList1.FindNodeByKeyID(NewParent.UID)
+        If Not Node Is Nothing Then Node.Expanded = True
+
+        FolderMoved(Project)
+    End Sub
+
+    ''' <summary>
+    ''' As after a drag (treeList1_AfterDragNode): the moved folder keeps the focus and its
+    ''' FullPath follows its new place.
+    ''' </summary>
+    Private Sub FolderMoved(ByVal project As Project)
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        Node = treeList1.FindNodeByKeyID(project.UID)
+        If Node Is Nothing Then Exit Sub
+
+        _ExitFocusedNode = True
+        treeList1.FocusedNode = Node
+        _ExitFocusedNode = False
+
+        _SelectedProject = project
+        project.FullPath = GetFullPath(Node)
+        ProjectManager.Instance.ProjectChangedHandler(project)
+        SetButtons()
+    End Sub
+
+#End Region
+
+#Region " ExpandSubFolders "
+
+    ''' <summary>
+    ''' Expands the focused folder and every folder below it.
+    ''' </summary>
+    Public Sub ExpandSubFolders()
+        If treeList1.FocusedNode Is Nothing Then Exit Sub
+
+        treeList1.FocusedNode.ExpandAll()
+    End Sub
+
+#End Region
+
+#Region " GetFullPath "
+
+    ''' <summary>
+    ''' The names from the root down to node, as ProjectManager.GetFullPath writes them: "Work"
+    ''' with subfolder "Q3" gives "Work &gt; Q3". Read from the tree, so it holds for a folder that
+    ''' has just been moved.
+    ''' </summary>
+    Public Function GetFullPath(ByVal node As DevExpress.XtraTreeList.Nodes.TreeListNode) As String
+        Dim FullPath As String
+        Dim Project As Project
+
+        Do While Not node Is Nothing
+            Project = _Datasource.Item(node.Id)
+            If FullPath Is Nothing Then
+                FullPath = Project.Name
+            Else
+                FullPath = Project.Name & " > " & FullPath
+            End If
+            node = node.ParentNode
+        Loop
+
+        Return FullPath
+    End Function
+
+#End Region
+
+#Region " SetButtons "
+
+    ''' <summary>
+    ''' Enables the folder toolbar and context menu for the state of the tree (a database open,
+    ''' folders, a focused folder), shows the folder count and tells MainForm (SetFolderButtons)
+    ''' and the work area (ProjectCountChanged).
+    ''' </summary>
+    Public Sub SetButtons()
+        Dim HasDatasource As Boolean = Not _Datasource Is Nothing
+        Dim HasFolders As Boolean = HasDatasource AndAlso _Datasource.Count > 0
+        Dim HasFocus As Boolean = HasFolders AndAlso Not treeList1.FocusedNode Is Nothing
+        Dim CanMove As Boolean = HasFocus AndAlso SortType = eProjectSortType.UserDefined
+        Dim Count As Integer
+
+        btnNewFolder.Enabled = HasDatasource
+        btnNewSubfolder.Enabled = HasFocus
+        btnDelete.Enabled = HasFocus
+        btnExpand.Enabled = HasFolders
+        btnCollapse.Enabled = HasFolders
+        btnMoveLeft.Enabled = HasFocus
+        btnMoveRight.Enabled = HasFocus
+        btnMoveUp.Enabled = CanMove
+        btnMoveDown.Enabled = CanMove
+        btnProperties.Enabled = HasDatasource
+
+        menuNewFolder.Enabled = HasDatasource
+        menuNewSubfolder.Enabled = HasFocus
+        menuRename.Enabled = HasFocus
+        menuDelete.Enabled = HasFocus
+        menuExpandSubfolders.Enabled = HasFocus
+        popupExpandAll.Enabled = HasFolders
+        popupCollapseAll.Enabled = HasFolders
+        popupAlphaSort.Enabled = HasDatasource
+        popupUserSort.Enabled = HasDatasource
+        changeIconMenu.Enabled = HasFocus
+        fontColorMenu.Enabled = HasFocus
+        popupFavorite.Enabled = HasFocus
+        menuOutline.Enabled = HasDatasource
+        menuMoveLeft.Enabled = HasFocus
+        menuMoveRight.Enabled = HasFocus
+        menuMoveUp.Enabled = CanMove
+        menuMoveDown.Enabled = CanMove
+        menuCopyFolder.Enabled = HasFocus
+        menuPasteFolder.Enabled = HasDatasource AndAlso TypeOf GlobalVariables.ClipboardItem Is ProjectCollection
+        menuAddDocument.Enabled = HasFocus
+
+        If HasDatasource Then Count = _Datasource.Count
+        statFolderCount.Caption = "Folders: " & Count.ToString("#,##0")
+
+        RaiseEvent ProjectCountChanged(Count)
+        RaiseEvent SetFolderButtons(HasFolders, HasDatasource, SortType)
+    End Sub
+
+#End Region
+
+#Region " Shared event handlers "
+
+    ''' <summary>
+    ''' Task changes alter the counts drawn beside the folder names.
+    ''' </summary>
+    Private Sub TaskAddedHandler(ByVal item As Task)
+        treeList1.Invalidate()
+    End Sub
+
+    Private Sub TaskCheckedChangedHandler(ByVal item As Task)
+        treeList1.Invalidate()
+    End Sub
+
+    Private Sub TasksDeletedHandler()
+        treeList1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' "Go to folder" of the task list: the folder is focused and shown.
+    ''' </summary>
+    Private Sub FindFolderHandler(ByVal projectUID As String)
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        If _Datasource Is Nothing OrElse projectUID Is Nothing Then Exit Sub
+
+        Node = treeList1.FindNodeByKeyID(projectUID)
+        If Node Is Nothing Then Exit Sub
+
+        If treeList1.FocusedNode Is Node Then
+            ' Already focused (for example while the system folders were shown): show it again.
+            treeList1_AfterFocusNode(treeList1, New DevExpress.XtraTreeList.NodeEventArgs(Node))
+        Else
+            treeList1.FocusedNode = Node
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Moves the highlight to the folder without showing it anew (see SetCurrentProject).
+    ''' </summary>
+    Private Sub SetProjectFolderFocusHandler(ByVal folderUID As String)
+        If _Datasource Is Nothing OrElse folderUID Is Nothing Then Exit Sub
+
+        SetCurrentProject(folderUID)
+        If Not treeList1.FocusedNode Is Nothing Then _SelectedProject = _Datasource.Item(treeList1.FocusedNode.Id)
+    End Sub
+
+    ''' <summary>
+    ''' An open rename is committed and the expanded folders are kept for the next start.
+    ''' </summary>
+    Private Sub ApplicationClosingHandler()
+        treeList1.PostEditor()
+        treeList1.EndCurrentEdit()
+        SaveExpandedState()
+    End Sub
+
+    Private Sub LookAndFeelChangedHandler(ByVal lookAndFeel As QUAVELOR.TaskPilotPlugin.TaskLookAndFeel)
+        Dim Style As DevExpress.LookAndFeel.LookAndFeelStyle = CType(lookAndFeel.LookandFeel, DevExpress.LookAndFeel.LookAndFeelStyle)
+
+        Me.LookAndFeel.SetStyle(Style, lookAndFeel.UseWindowsXPTheme, lookAndFeel.UseDefaultLookAndFeel, lookAndFeel.SkinName)
+        treeList1.LookAndFeel.SetStyle(Style, lookAndFeel.UseWindowsXPTheme, lookAndFeel.UseDefaultLookAndFeel, lookAndFeel.SkinName)
+        treeList1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' An opened database shows its folders (the workspace's collection, so that folders added
+    ''' and removed here are those of the workspace) in the sort order stored with it; a closed
+    ''' one leaves the tree empty. Binding focuses the first folder, which shows it.
+    ''' </summary>
+    Private Sub DatabaseChangedHandler(ByVal databaseName As String, ByVal isOpen As Boolean)
+        treeList1.PostEditor()
+        SaveExpandedState()
+
+        _SelectedProject = Nothing
+        _Datasource = Nothing
+        treeList1.DataSource = Nothing
+
+        If isOpen AndAlso Not WSManager.Instance.ActiveWorkspace Is Nothing Then
+            If Not GlobalVariables.DBSettings Is Nothing Then SortType = GlobalVariables.DBSettings.ProjectSortType
+
+            _Datasource = WSManager.Instance.ActiveWorkspace.Projects
+            treeList1.BeginUpdate()
+            ApplySortType()
+            treeList1.DataSource = _Datasource
+            treeList1.EndUpdate()
+            RestoreExpandedState()
+            If treeList1.FocusedNode Is Nothing AndAlso treeList1.Nodes.Count > 0 Then treeList1.FocusedNode = treeList1.Nodes.FirstNode
+        End If
+
+        SetButtons()
+        treeList1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' The shared events keep their subscribers alive, so a disposed tree takes its handlers off
+    ''' (see the Events region).
+    ''' </summary>
+    Private Sub ProjectTree_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler TaskManager.TaskAdded, AddressOf TaskAddedHandler
+        RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
+        RemoveHandler ProjectManager.FindFolder, AddressOf FindFolderHandler
+        RemoveHandler ProjectManager.BulkAddFolders, AddressOf BulkAddHandler
+        RemoveHandler ProjectManager.SetProjectFolderFocus, AddressOf SetProjectFolderFocusHandler
+        RemoveHandler MainForm.ApplicationClosing, AddressOf ApplicationClosingHandler
+        RemoveHandler OptionsManager.LookAndFeelChanged, AddressOf LookAndFeelChangedHandler
+        RemoveHandler DataManager.DatabaseChanged, AddressOf DatabaseChangedHandler
+        RemoveHandler DataManager.RedrawTrees, AddressOf RedrawTreesHandler
+        RemoveHandler MainForm.FoldersNewRoot, AddressOf NewRoot
+        RemoveHandler MainForm.FoldersIndent, AddressOf ShiftLeft
+        RemoveHandler MainForm.FoldersOutdent, AddressOf ShiftRight
+        RemoveHandler MainForm.FoldersNewSubfolder, AddressOf NewSubfolder
+        RemoveHandler MainForm.FolderMoveDown, AddressOf MoveDownHandler
+        RemoveHandler MainForm.FolderMoveUp, AddressOf MoveUpHandler
+        RemoveHandler MainForm.FolderBulkAdd, AddressOf BulkAddCaller
+        RemoveHandler TaskManager.RefreshProjectCounter, AddressOf TasksDeletedHandler
+        RemoveHandler TaskManager.TaskCheckedChanged, AddressOf TaskCheckedChangedHandler
+        RemoveHandler TaskTreeList.TasksDeleted, AddressOf TasksDeletedHandler
+    End Sub
+
+#End Region
+
+#Region " Sort type and expanded folders "
+
+    ''' <summary>
+    ''' Sorts the tree on Name (Alpha) or Index (user-defined) without renumbering anything, as a
+    ''' database opens; SortAlpha and SortUserDefined are the user's switch between the two.
+    ''' </summary>
+    Private Sub ApplySortType()
+        treeList1.BeginUpdate()
+        treeList1.ClearSorting()
+        If SortType = eProjectSortType.Alpha Then
+            treeList1.Columns.Item("Name").SortOrder = System.Windows.Forms.SortOrder.Ascending
+            btnMoveUp.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
+            btnMoveDown.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
+            statSort.Caption = "Sort: Alpha"
+        Else
+            treeList1.Columns.Item("Index").SortOrder = System.Windows.Forms.SortOrder.Ascending
+            btnMoveUp.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
+            btnMoveDown.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
+            statSort.Caption = "Sort: User"
+        End If
+        treeList1.EndUpdate()
+
+        ShowSortType()
+    End Sub
+
+    ''' <summary>
+    ''' The sort entries of the context menu and of the properties popup show the current type.
+    ''' _Loading keeps optSortUser_CheckedChanged from taking this for the user's choice.
+    ''' </summary>
+    Private Sub ShowSortType()
+        Dim Loading As Boolean = _Loading
+
+        _Loading = True
+        popupAlphaSort.Checked = (SortType = eProjectSortType.Alpha)
+        popupUserSort.Checked = (SortType = eProjectSortType.UserDefined)
+        optSortAlpha.Checked = (SortType = eProjectSortType.Alpha)
+        optSortUser.Checked = (SortType = eProjectSortType.UserDefined)
+        cmdApplySorting.Enabled = False
+        _Loading = Loading
+    End Sub
+
+    ''' <summary>
+    ''' The UIDs of the expanded folders are kept under PROJECT_EXPANDED, so the tree opens as it
+    ''' was left.
+    ''' </summary>
+    Private Sub SaveExpandedState()
+        Dim Expanded As New ArrayList
+
+        If _Datasource Is Nothing Then Exit Sub
+
+        AddExpanded(treeList1.Nodes, Expanded)
+        applicationSettings(PROJECT_EXPANDED) = Expanded
+    End Sub
+
+    Private Sub AddExpanded(ByVal nodes As DevExpress.XtraTreeList.Nodes.TreeListNodes, ByVal expanded As ArrayList)
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        For Each Node In nodes
+            If Node.HasChildren AndAlso Node.Expanded Then
+                expanded.Add(_Datasource.Item(Node.Id).UID)
+                AddExpanded(Node.Nodes, expanded)
+            End If
+        Next
+    End Sub
+
+    Private Sub RestoreExpandedState()
+        Dim Expanded As ArrayList
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        Expanded = TryCast(applicationSettings.DefaultItem(PROJECT_EXPANDED, Nothing), ArrayList)
+        If Expanded Is Nothing Then Exit Sub
+
+        For Each UID As Object In Expanded
+            Node = treeList1.FindNodeByKeyID(UID)
+            If Not Node Is Nothing Then Node.Expanded = True
+        Next
+    End Sub
+
+#End Region
+
+#Region " treeList1_AfterFocusNode "
+
+    ''' <summary>
+    ''' The focused folder becomes the selected one: the other explorers drop their selection
+    ''' (ExplorerSelected) and the work area and the plug-ins show it (ProjectChanged).
+    ''' </summary>
+    Private Sub treeList1_AfterFocusNode(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.NodeEventArgs) Handles treeList1.AfterFocusNode
+        If _ExitFocusedNode OrElse _Datasource Is Nothing OrElse e.Node Is Nothing Then Exit Sub
+
+        ' The folder left behind keeps what was changed on it (colour, icon), as a grid commits
+        ' the row it leaves.
+        If Not _SelectedProject Is Nothing AndAlso Not _SelectedProject Is _Datasource.Item(e.Node.Id) Then _SelectedProject.EndEdit()
+
+        _currentFolder = e.Node
+        _SelectedProject = _Datasource.Item(e.Node.Id)
+        popupFavorite.Down = _SelectedProject.IsFavorite
+
+        RaiseEvent ExplorerSelected(Me)
+        ProjectManager.Instance.BeforeSwitchingFoldersHandler()
+        ProjectManager.Instance.ProjectChangedHandler(_SelectedProject)
+        SetButtons()
+    End Sub
+
+#End Region
+
+#Region " treeList1_CustomDrawNodeCell "
+
+    ''' <summary>
+    ''' Draws the folder name with its outline number (DBSettings.Outline), in the folder's own
+    ''' colour, bold and italic, followed by its task count as the options ask: all tasks or only
+    ''' the uncompleted ones, with the subfolders' tasks, the percentage completed, in parentheses,
+    ''' or nothing for a folder without tasks.
+    ''' </summary>
+    Private Sub treeList1_CustomDrawNodeCell(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CustomDrawNodeCellEventArgs) Handles treeList1.CustomDrawNodeCell
+        Dim Project As Project
+        Dim Text As String
+        Dim CountText As String
+        Dim TextFont As Font
+        Dim TextColor As Color
+        Dim BackColor As Color
+        Dim Style As FontStyle = FontStyle.Regular
+        Dim Completed, Total As Integer
+        Dim TextSize As SizeF
+        Dim Format As New StringFormat(StringFormatFlags.NoWrap)
+
+        If _Datasource Is Nothing OrElse e.Node Is Nothing OrElse e.Node.Id >= _Datasource.Count Then Exit Sub
+
+        Project = _Datasource.Item(e.Node.Id)
+        Text = OutlinePrefix(e.Node) & Project.Name
+
+        If _ShowTaskCount AndAlso Options.SHOW_FOLDER_TASK_COUNT AndAlso Not Project.Tasks Is Nothing Then
+            Completed = Project.Tasks.Completed
+            Total = Project.Tasks.Count
+            If Options.SHOW_ALL_CHILD_TASKS Then GetSubProjectCounts(Completed, Total, e.Node)
+
+            If Total > 0 OrElse Not Options.SHOW_FOLDER_TASK_HIDE_EMPTY_FOLDERS Then
+                If Options.SHOW_UNCOMPLETED_TASK_COUNT Then
+                    CountText = (Total - Completed).ToString()
+                Else
+                    CountText = Total.ToString()
+                End If
+                If Options.SHOW_FOLDER_TASK_SHOW_PERCENTAGE_COMPLETE AndAlso Total > 0 Then
+                    CountText &= " - " & CInt(Completed * 100 / Total).ToString() & "%"
+                End If
+                If Options.SHOW_FOLDER_TASK_PARENTHESIS Then CountText = "(" & CountText & ")"
+            End If
+        End If
+
+        If Project.Bold Then Style = Style Or FontStyle.Bold
+        If Project.Italic Then Style = Style Or FontStyle.Italic
+        TextFont = e.Appearance.Font
+        If TextFont Is Nothing Then TextFont = treeList1.Font
+        If Style <> FontStyle.Regular Then TextFont = New Font(TextFont, TextFont.Style Or Style)
+
+        TextColor = e.Appearance.ForeColor
+        If Not e.Node.Focused AndAlso Not Project.ForeColor.IsEmpty Then TextColor = Project.ForeColor
+        If TextColor.IsEmpty Then TextColor = SystemColors.WindowText
+        BackColor = e.Appearance.BackColor
+        If BackColor.IsEmpty Then BackColor = treeList1.BackColor
+
+        e.Graphics.FillRectangle(New SolidBrush(BackColor), e.Bounds)
+        Format.LineAlignment = StringAlignment.Center
+        Format.Trimming = StringTrimming.EllipsisCharacter
+        e.Graphics.DrawString(Text, TextFont, New SolidBrush(TextColor), New RectangleF(e.Bounds.X + 2, e.Bounds.Y, Math.Max(0, e.Bounds.Width - 2), e.Bounds.Height), Format)
+
+        If Not CountText Is Nothing Then
+            TextSize = e.Graphics.MeasureString(Text, TextFont)
+            e.Graphics.DrawString(CountText, TextFont, New SolidBrush(Options.SHOW_FOLDER_TASK_COUNT_COLOR), New RectangleF(e.Bounds.X + 4 + TextSize.Width, e.Bounds.Y, Math.Max(0, e.Bounds.Width - 4 - TextSize.Width), e.Bounds.Height), Format)
+        End If
+
+        e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' The outline number of a folder: Numeric "1.2.", Letter "A." on the first level and "a." on
+    ''' the next, alternating, Header "I.", "A.", "1.", "a." by level (Roman numerals through
+    ''' ArabicToRoman). Positions count from 1 among the siblings shown.
+    ''' </summary>
+    Private Function OutlinePrefix(ByVal node As DevExpress.XtraTreeList.Nodes.TreeListNode) As String
+        Dim Outline As eOutlineType
+        Dim Position As Integer
+        Dim Prefix As String
+
+        If GlobalVariables.DBSettings Is Nothing Then Return String.Empty
+        Outline = GlobalVariables.DBSettings.Outline
+        Position = treeList1.GetNodeIndex(node) + 1
+
+        Select Case Outline
+            Case eOutlineType.Numeric
+                Prefix = Position.ToString() & "."
+                node = node.ParentNode
+                Do While Not node Is Nothing
+                    Prefix = (treeList1.GetNodeIndex(node) + 1).ToString() & "." & Prefix
+                    node = node.ParentNode
+                Loop
+                Return Prefix & " "
+
+            Case eOutlineType.Letter
+                If node.Level Mod 2 = 0 Then
+                    Return ToLetters(Position) & ". "
+                Else
+                    Return ToLetters(Position).ToLower() & ". "
+                End If
+
+            Case eOutlineType.Header
+                Select Case node.Level Mod 4
+                    Case 0
+                        Return ArabicToRoman(Position) & ". "
+                    Case 1
+                        Return ToLetters(Position) & ". "
+                    Case 2
+                        Return Position.ToString() & ". "
+                    Case Else
+                        Return ToLetters(Position).ToLower() & ". "
+                End Select
+        End Select
+
+        Return String.Empty
+    End Function
+
+    ''' <summary>
+    ''' 1 gives "A", 26 "Z", 27 "AA", as spreadsheet columns count.
+    ''' </summary>
+    Private Function ToLetters(ByVal value As Integer) As String
+        Dim Letters As String = String.Empty
+
+        Do While value > 0
+            value -= 1
+            Letters = Chr(Asc("A"c) + value Mod 26) & Letters
+            value \= 26
+        Loop
+
+        Return Letters
+    End Function
+
+#End Region
+
+#Region " treeList1 mouse and drag & drop "
+
+    ''' <summary>
+    ''' A folder dropped on another has a new parent: its record is committed, as the tree commits
+    ''' an edited row, whatever the sort (treeList1_AfterDragNode saves only some moves).
+    ''' </summary>
+    Private Sub treeList1_AfterDragNodeCommit(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.NodeEventArgs) Handles treeList1.AfterDragNode
+        If _Datasource Is Nothing OrElse e.Node Is Nothing Then Exit Sub
+
+        _Datasource.Item(e.Node.Id).EndEdit()
+    End Sub
+
+    ''' <summary>
+    ''' A left click on "Click here to add Folder" (drawn in an empty tree) adds a folder; a right
+    ''' click focuses the folder under the mouse and opens the folder menu.
+    ''' </summary>
+    Private Sub treeList1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeList1.MouseUp
+        Dim HitInfo As DevExpress.XtraTreeList.TreeListHitInfo
+
+        If e.Button = MouseButtons.Left Then
+            If _NewFolderClickRectangle.Width > 0 AndAlso _NewFolderClickRectangle.Contains(e.X, e.Y) Then NewRoot()
+        ElseIf e.Button = MouseButtons.Right Then
+            If _Datasource Is Nothing Then Exit Sub
+
+            HitInfo = treeList1.CalcHitInfo(New Point(e.X, e.Y))
+            If Not HitInfo.Node Is Nothing Then treeList1.FocusedNode = HitInfo.Node
+            ' The menu acts on the focused folder; with folders but none focused it stays shut.
+            If treeList1.FocusedNode Is Nothing AndAlso treeList1.Nodes.Count > 0 Then Exit Sub
+            popupMenu1.ShowPopup(Control.MousePosition)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Folders dragged inside the tree are moved by the tree itself (see AfterDragNode); a list of
+    ''' tasks (an ArrayList of Task) may be dropped on a folder.
+    ''' </summary>
+    Private Sub treeList1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeList1.DragEnter
+        If e.Data.GetDataPresent(GetType(DevExpress.XtraTreeList.Nodes.TreeListNode)) Then Exit Sub
+
+        If Not _Datasource Is Nothing AndAlso e.Data.GetDataPresent(GetType(ArrayList)) Then
+            e.Effect = DragDropEffects.Move
+        Else
+            e.Effect = DragDropEffects.None
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Tasks dropped on a folder wait in _DragDropTasks for the Move / Copy / Cancel menu.
+    ''' </summary>
+    Private Sub treeList1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeList1.DragDrop
+        Dim HitInfo As DevExpress.XtraTreeList.TreeListHitInfo
+
+        If _Datasource Is Nothing OrElse Not e.Data.GetDataPresent(GetType(ArrayList)) Then Exit Sub
+
+        HitInfo = treeList1.CalcHitInfo(treeList1.PointToClient(New Point(e.X, e.Y)))
+        If HitInfo.Node Is Nothing Then Exit Sub
+
+        _DragDropTasks = CType(e.Data.GetData(GetType(ArrayList)), ArrayList)
+        _DragDropProject = _Datasource.Item(HitInfo.Node.Id)
+        popupDragDrop.ShowPopup(Control.MousePosition)
+    End Sub
+
+    Private Sub menuMove_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuMove.ItemClick
+        DropTasks(False)
+    End Sub
+
+    Private Sub menuCopy_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuCopy.ItemClick
+        DropTasks(True)
+    End Sub
+
+    Private Sub DropTasks(ByVal copy As Boolean)
+        If _DragDropTasks Is Nothing OrElse _DragDropProject Is Nothing Then Exit Sub
+
+        TaskTreeList.MoveTasksToFolder(_DragDropTasks, _DragDropProject, copy)
+        _DragDropTasks = Nothing
+        _DragDropProject = Nothing
+        treeList1.Invalidate()
+    End Sub
+
+#End Region
+
+#Region " Folder toolbar "
+
+    Private Sub btnNewFolder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnNewFolder.ItemClick
+        NewRoot()
+    End Sub
+
+    Private Sub btnNewSubfolder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnNewSubfolder.ItemClick
+        NewSubfolder()
+    End Sub
+
+    Private Sub btnDelete_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnDelete.ItemClick
+        DeleteFolder()
+    End Sub
+
+    Private Sub btnExpand_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnExpand.ItemClick
+        treeList1.ExpandAll()
+    End Sub
+
+    Private Sub btnCollapse_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnCollapse.ItemClick
+        treeList1.CollapseAll()
+    End Sub
+
+    Private Sub btnMoveLeft_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMoveLeft.ItemClick
+        ShiftLeft()
+    End Sub
+
+    Private Sub btnMoveRight_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMoveRight.ItemClick
+        ShiftRight()
+    End Sub
+
+    Private Sub btnMoveUp_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMoveUp.ItemClick
+        MoveUp()
+    End Sub
+
+    Private Sub btnMoveDown_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMoveDown.ItemClick
+        MoveDown()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the folder-list properties (appearance, outline style, sorting) under the mouse.
+    ''' </summary>
+    Private Sub btnProperties_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnProperties.ItemClick
+        ShowSortType()
+        outlinePopup.ShowPopup(BarManager1, Control.MousePosition)
+    End Sub
+
+#End Region
+
+#Region " Folder context menu "
+
+    Private Sub popupExpandAll_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupExpandAll.ItemClick
+        treeList1.ExpandAll()
+    End Sub
+
+    Private Sub popupCollapseAll_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupCollapseAll.ItemClick
+        treeList1.CollapseAll()
+    End Sub
+
+    Private Sub popupAlphaSort_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupAlphaSort.ItemClick
+        NeedRestoreFocused = False
+        SortAlpha()
+        ShowSortType()
+        SetButtons()
+    End Sub
+
+    Private Sub popupUserSort_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupUserSort.ItemClick
+        NeedRestoreFocused = False
+        SortUserDefined()
+        ShowSortType()
+        SetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' The check of Favorite Item is the folder's IsFavorite, kept with the folder.
+    ''' </summary>
+    Private Sub popupFavorite_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupFavorite.ItemClick
+        Dim Project As Project
+
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+
+        Project = _Datasource.Item(treeList1.FocusedNode.Id)
+        Project.IsFavorite = popupFavorite.Down
+        Project.Save()
+    End Sub
+
+    ''' <summary>
+    ''' Copy puts the focused folder with its subfolders on the program's clipboard
+    ''' (GlobalVariables.ClipboardItem) as a ProjectCollection: Root and, as Subitems, the
+    ''' subfolders, parents before children.
+    ''' </summary>
+    Private Sub menuCopyFolder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuCopyFolder.ItemClick
+        Dim Clip As New ProjectCollection
+        Dim Folders As New ArrayList
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        If _Datasource Is Nothing OrElse treeList1.FocusedNode Is Nothing Then Exit Sub
+
+        Node = treeList1.FocusedNode
+        CollectFolders(Node, Folders)
+        Folders.Reverse()
+        Clip.Root = _Datasource.Item(Node.Id)
+        Folders.Remove(Clip.Root)
+        Clip.Subitems = Folders
+        GlobalVariables.ClipboardItem = Clip
+
+        SetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' Paste adds a copy of the copied folder, its subfolders and all their tasks under the
+    ''' focused folder (at root level when none is focused).
+    ''' </summary>
+    Private Sub menuPasteFolder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuPasteFolder.ItemClick
+        Dim Clip As ProjectCollection = TryCast(GlobalVariables.ClipboardItem, ProjectCollection)
+        Dim Copies As New Hashtable
+        Dim Source As Project
+        Dim Target As Project = Nothing
+        Dim Copy As Project = Nothing
+        Dim Node As DevExpress.XtraTreeList.Nodes.TreeListNode
+
+        If _Datasource Is Nothing OrElse Clip Is Nothing OrElse Clip.Root Is Nothing Then Exit Sub
+        NeedRestoreFocused = False
+        If Not treeList1.FocusedNode Is Nothing Then Target = _Datasource.Item(treeList1.FocusedNode.Id)
+
+        treeList1.BeginUpdate()
+        Copy = CopyFolder(CType(Clip.Root, Project), Target)
+        Copies(CType(Clip.Root, Project).UID) = Copy
+        If Not Clip.Subitems Is Nothing Then
+            For Each Source In Clip.Subitems
+                Copies(Source.UID) = CopyFolder(Source, CType(Copies(Source.ParentUID), Project))
+            Next
+        End If
+        treeList1.EndUpdate()
+
+        Node = treeList1.FindNodeByKeyID(Copy.UID)
+        If Not Node Is Nothing Then treeList1.FocusedNode = Node
+        SetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' A new folder with the look of source under parent, holding copies of source's tasks (the
+    ''' top-level ones; their subtasks come with them).
+    ''' </summary>
+    Private Function CopyFolder(ByVal source As Project, ByVal parent As Project) As Project
+        Dim Project As Project
+        Dim Tasks As New ArrayList
+
+        Project = CType(_Datasource.AddNew(), Project)
+        Project.Name = source.Name
+        If parent Is Nothing Then Project.ParentUID = Nothing Else Project.ParentUID = parent.UID
+        If SortType = eProjectSortType.UserDefined Then Project.Index = NextIndex(Project.ParentUID, Project)
+        Project.CustomImage = source.CustomImage
+        Project.DefaultImage = source.DefaultImage
+        Project.ForeColorValue = source.ForeColorValue
+        Project.Bold = source.Bold
+        Project.Italic = source.Italic
+        Project.IsNew = False
+        Project.Save()
+
+        If Not source.Tasks Is Nothing Then
+            For Each Item As Task In source.Tasks
+                If Item.ParentUID Is Nothing Then Tasks.Add(Item)
+            Next
+            If Tasks.Count > 0 Then TaskTreeList.MoveTasksToFolder(Tasks, Project, True)
+        End If
+
+        Return Project
+    End Function
+
+#End Region
+
+#Region " Folder list properties "
+
+    ''' <summary>
+    ''' Apply is offered only when the chosen sort differs from the current one.
+    ''' </summary>
+    Private Sub optSortUser_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optSortUser.CheckedChanged
+        If _Loading Then Exit Sub
+
+        cmdApplySorting.Enabled = (optSortUser.Checked <> (SortType = eProjectSortType.UserDefined))
+    End Sub
+
+    Private Sub cmdApplySorting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApplySorting.Click
+        If optSortUser.Checked Then
+            SortUserDefined()
+        Else
+            SortAlpha()
+        End If
+        ShowSortType()
+        SetButtons()
+    End Sub
+
+    ''' <summary>
+    ''' "select" opens the font dialog, "default" returns to the tree's own font; the choice is
+    ''' kept in FOLDERS_PROJECT_FONT.
+    ''' </summary>
+    Private Sub txtFontProjects_ButtonClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles txtFontProjects.ButtonClick
+        If e.Button.Tag = "default" Then
+            SetProjectFont(treeList1.Font)
+        ElseIf e.Button.Tag = "select" Then
+            CancelReminderPopup = True
+            fontDialog1.Font = treeList1.Appearance.Row.Font
+            If fontDialog1.ShowDialog(MainUI) = DialogResult.OK Then SetProjectFont(fontDialog1.Font)
+            CancelReminderPopup = False
+        End If
+    End Sub
+
+    Private Sub fontDialog1_Apply(ByVal sender As Object, ByVal e As System.EventArgs) Handles fontDialog1.Apply
+        SetProjectFont(fontDialog1.Font)
+    End Sub
+
+    Private Sub SetProjectFont(ByVal value As Font)
+        _ProjectFont = value
+        treeList1.Appearance.Row.Font = value
+        treeList1.Appearance.FocusedCell.Font = New Font(value, FontStyle.Bold)
+        txtFontProjects.Text = value.Name
+        txtFontProjects.Font = value
+        applicationSettings("FOLDERS_PROJECT_FONT") = value
+        treeList1.Invalidate()
+    End Sub
+
+#End Region
+
 End Class

@@ -106,4 +106,115 @@ Partial Public Class ProjectTree
 
 #End Region
 
+#Region " Properties "
+
+    ''' <summary>
+    ''' The folder whose tasks the work area shows: set when a folder node gets the focus, cleared
+    ''' when another explorer takes over or the database closes. Outlook items brought in through
+    ''' the task list become tasks of this folder.
+    ''' </summary>
+    Public Property SelectedProject() As Project
+        Get
+            Return _SelectedProject
+        End Get
+        Set(ByVal Value As Project)
+            _SelectedProject = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True keeps the focused folder highlighted when the user selects in another explorer (the
+    ''' system folders); False, the default, drops the highlight, so that a click on the same
+    ''' folder shows it again.
+    ''' </summary>
+    Public Property AlwaysFocused() As Boolean
+        Get
+            Return _AlwaysFocused
+        End Get
+        Set(ByVal Value As Boolean)
+            _AlwaysFocused = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' While True a change of the focused node only moves the highlight: the folder is not
+    ''' announced to the work area. SetCurrentProject sets it for the length of its own change.
+    ''' </summary>
+    Public Property ExitFocusedNode() As Boolean
+        Get
+            Return _ExitFocusedNode
+        End Get
+        Set(ByVal Value As Boolean)
+            _ExitFocusedNode = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The tree list of the folders, for callers that edit or query it directly.
+    ''' </summary>
+    Public ReadOnly Property Tree() As DevExpress.XtraTreeList.TreeList
+        Get
+            Return treeList1
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The stock images of an expanded and a collapsed folder. Loaded from the assembly on first
+    ''' use and then cached; where the art is not in the assembly a plain folder is drawn, so a
+    ''' node always has an image to draw.
+    ''' </summary>
+    Friend ReadOnly Property FolderOpen() As Image
+        Get
+            If _FolderOpen Is Nothing Then
+                _FolderOpen = Images.GetImageFromAssembly("folder_open.png")
+                If _FolderOpen Is Nothing Then _FolderOpen = DrawFolderImage(True)
+            End If
+
+            Return _FolderOpen
+        End Get
+    End Property
+
+    Friend ReadOnly Property FolderClosed() As Image
+        Get
+            If _FolderClosed Is Nothing Then
+                _FolderClosed = Images.GetImageFromAssembly("folder_closed.png")
+                If _FolderClosed Is Nothing Then _FolderClosed = DrawFolderImage(False)
+            End If
+
+            Return _FolderClosed
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A 16x16 folder: a tab and a body, with the front of an open folder tilted forward. The
+    ''' system folders tree draws its folders with the same image.
+    ''' </summary>
+    Friend Shared Function DrawFolderImage(ByVal open As Boolean) As Image
+        Dim Bmp As New Bitmap(16, 16)
+        Dim Back As New SolidBrush(Color.FromArgb(230, 190, 80))
+        Dim Front As New SolidBrush(Color.FromArgb(250, 215, 110))
+        Dim Outline As New Pen(Color.FromArgb(160, 120, 30))
+
+        Using g As Graphics = Graphics.FromImage(Bmp)
+            g.Clear(Color.Transparent)
+            g.FillRectangle(Back, 1, 3, 6, 3)
+            g.DrawRectangle(Outline, 1, 3, 6, 2)
+            g.FillRectangle(Back, 1, 5, 13, 9)
+            g.DrawRectangle(Outline, 1, 5, 13, 9)
+            If open Then
+                Dim Body() As Point = {New Point(4, 8), New Point(15, 8), New Point(13, 14), New Point(1, 14)}
+                g.FillPolygon(Front, Body)
+                g.DrawPolygon(Outline, Body)
+            End If
+        End Using
+
+        Back.Dispose()
+        Front.Dispose()
+        Outline.Dispose()
+
+        Return Bmp
+    End Function
+
+#End Region
+
 End Class
