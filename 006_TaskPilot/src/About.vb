@@ -29,7 +29,7 @@ Public Class About
         System.Diagnostics.Process.Start("mailto:support@vendor.example")
     End Sub
 
-    Private Sub uIButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub uIButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles simpleButton1.Click
         Me.Close()
     End Sub
 
@@ -41,8 +41,6 @@ Public Class About
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private Const HTCAPTION As Integer = 2
 
-    Private Declare Function ReleaseCapture Lib "user32" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     ''' <summary>
     ''' Left-button presses on the header or title let the user drag the dialog like a title bar.

@@ -169,7 +169,7 @@ Public Class BackupRestore
                 ' which the grid groups and sorts by first.
                 For Each di As DirectoryInfo In New IO.DirectoryInfo(txtLocation.Text).GetDirectories()
 
-                    Dim idx As Integer = di.FullName.LastIndexOf("\")
+                    Dim idx As Integer = di.FullName.LastIndexOf(Path.DirectorySeparatorChar)
                     Dim filename As String = di.FullName.Substring(idx + 1)
 
                     ' Only files matching "0*.bak" are listed; other files in a set folder are

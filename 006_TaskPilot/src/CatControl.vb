@@ -47,7 +47,7 @@ Public Class CatControl
         End Set
     End Property
     Public Sub SetFocus()
-
+        Me.txtCategory.Focus()
     End Sub
     ''' <summary>
     ''' View mode with move buttons. Needs LoadCategory first, since the title is read from the
@@ -209,7 +209,7 @@ Public Class CatControl
                 txtCategory.Properties.Buttons(5).Visible = False
                 txtCategory.Properties.Buttons(6).Visible = False
                 txtCategory.Properties.Buttons(3).Visible = True
-
+                _Category.NewTitle = Me.txtCategory.Text.Trim() : _Category.Changed = True
                 RaiseEvent Changed(Me)
             End If
         End If

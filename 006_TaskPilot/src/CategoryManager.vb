@@ -287,8 +287,9 @@ Public Class CategoryManager
     End Sub
 
     ''' <summary>
-    ''' Clears the value from every task in the active workspace only, removes it from the settings
-    ''' list and announces the deletion. A UserDefined list gets only the event.
+    ''' Clears the value from every task in the active workspace only and stores each changed task,
+    ''' removes it from the settings list and announces the deletion. A UserDefined list gets only
+    ''' the event.
     ''' </summary>
     Private Shared Sub DeleteCategory(ByVal catItem As Category, ByVal categories As CategoryCollection)
 
@@ -301,7 +302,7 @@ Public Class CategoryManager
                     ' Tasks with no category are skipped so Equals is never called on Nothing.
                     If task.CategoryUID IsNot Nothing Then
                         If task.CategoryUID.Equals(catItem.UID) Then
-                            task.CategoryUID = Nothing
+                            task.CategoryUID = Nothing : task.Save()
                         End If
                     End If
                 Next
@@ -314,7 +315,7 @@ Public Class CategoryManager
                 For Each task As Task In WSManager.Instance.ActiveWorkspace.Tasks
                     If task.Owner IsNot Nothing Then
                         If task.Owner.Equals(catItem.UID) Then
-                            task.Owner = Nothing
+                            task.Owner = Nothing : task.Save()
                         End If
                     End If
                 Next
@@ -327,7 +328,7 @@ Public Class CategoryManager
                 For Each task As Task In WSManager.Instance.ActiveWorkspace.Tasks
                     If task.Status IsNot Nothing Then
                         If task.Status.Equals(catItem.UID) Then
-                            task.Status = Nothing
+                            task.Status = Nothing : task.Save()
                         End If
                     End If
                 Next

@@ -1051,9 +1051,11 @@ Public Class DB4
                             Case eSearchField.Priority
                                 bIs = tFiltered.Priority.Equals(p.Value)
                             Case eSearchField.Completed
-                                bIs = tFiltered.Checked.Equals(p.Value)
+                                bIs = tFiltered.Checked.Equals(CBool(p.Value))
                             Case eSearchField.Completed_Date
                                 bIs = tFiltered.Completed.Date.Equals(CType(p.Value, DateTime).Date)
+                            Case eSearchField.Created_Date
+                                bIs = CDate(tFiltered.Created).Date.Equals(CType(p.Value, DateTime).Date)
                             Case eSearchField.Importance
                                 If tFiltered.Importance Is Nothing AndAlso Not p.Value Is Nothing Then
                                     bIs = False

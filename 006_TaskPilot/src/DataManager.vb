@@ -29,6 +29,9 @@ Public Class DataManager
                 Dim di As New DirectoryInfo(folder_path)
                 Dim fis As FileInfo()
                 fis = di.GetFiles()
+                ' The sequence below takes the files in name order, which is not the order every file
+                ' system lists them in.
+                Array.Sort(fis, Function(a As FileInfo, b As FileInfo) String.CompareOrdinal(a.Name, b.Name))
                 '** Get name of highest sequence backup and add 1 to get new backup file name
                 Dim num As Integer
                 If fis.Length > 0 Then
@@ -477,6 +480,8 @@ Public Class DataManager
                 GlobalVariables.DBPath = newfn
                 GlobalVariables.DBName = Path.GetFileNameWithoutExtension(newfn)
                 _Opened = True
+                ' The settings are those of the copy now open; the old ones belong to the closed file.
+                GlobalVariables.DBSettings = DB4.Instance.GetDatabaseSettings
 
 
                 'Store last used database path and name to user params
@@ -733,6 +738,13 @@ Public Class DataManager
                 Catch ex As Exception
                     ' do nothing for now
                 End Try
+
+                ' The file was closed only to be copied: it is opened again, with its settings, and
+                ' the views load its objects anew, so the work goes on in this database.
+                DB4.Instance.Open(GlobalVariables.DBPath)
+                GlobalVariables.DBSettings = DB4.Instance.GetDatabaseSettings
+                ResetStructure()
+                RaiseEvent DatabaseChanged(GlobalVariables.DBName, True)
 
                 If Not File.Exists(newfn) Then
                     CType(parentForm, BaseForm).ShowMessageDialog("Unable to Save Database as Template.", "Save Template Error", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)

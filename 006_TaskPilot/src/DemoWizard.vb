@@ -26,11 +26,7 @@ Partial Public Class DemoWizard
 	Private Const HTCAPTION As Integer = 2
 
 	'ReleaseCapture Releases captured Mouse
-	Private Declare Function ReleaseCapture Lib "user32" () As Integer
 	'SendMessage Sends messages to windows
-	Private Declare Function SendMessage Lib "user32" Alias _
-	   "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal _
-	   wParam As Integer, ByVal lParam As Integer) As Integer
 
 #End Region
 

@@ -48,7 +48,7 @@ Public Class DocumentEditorForm
 
 
     End Sub
-    Private Sub DocumentEditorForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub DocumentEditorForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         If Not Loaded Then
             txtDescription.Focus()
             ' BeginInvoke builds the list after Activated returns, and again on every activation

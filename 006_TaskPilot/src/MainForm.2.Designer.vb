@@ -693,7 +693,7 @@ Partial Public Class MainForm
         Me.BarButtonItem11.Id = 37
         Me.BarButtonItem11.Name = "BarButtonItem11"
         Me.BarButtonItem11.Tag = "export"
-        Me.BarButtonItem11.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
+        Me.BarButtonItem11.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
         '
         'BarButtonItem12
         '
@@ -702,7 +702,7 @@ Partial Public Class MainForm
         Me.BarButtonItem12.Id = 38
         Me.BarButtonItem12.Name = "BarButtonItem12"
         Me.BarButtonItem12.Tag = "import"
-        Me.BarButtonItem12.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
+        Me.BarButtonItem12.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
         '
         'liMostRecentFiles
         '

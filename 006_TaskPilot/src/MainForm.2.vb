@@ -83,6 +83,7 @@ Partial Public Class MainForm
         AddHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
         AddHandler TaskTreeList.SetButtonsRaised, AddressOf SetButtonsTaskHandler
         AddHandler ProjectTree.SetFolderButtons, AddressOf SetFolderButtons
+        AddHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
 
         ' The explorers of this window: the folder tree and the system tree. Selecting in one
         ' clears the selection of the other (ExplorerSelectedHandler).
@@ -130,6 +131,7 @@ Partial Public Class MainForm
             RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
             RemoveHandler TaskTreeList.SetButtonsRaised, AddressOf SetButtonsTaskHandler
             RemoveHandler ProjectTree.SetFolderButtons, AddressOf SetFolderButtons
+            RemoveHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
 
             StopTimers()
             tmrReminder.Dispose()
@@ -144,6 +146,14 @@ Partial Public Class MainForm
             End If
         End If
         MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>
+    ''' Categories, owners or statuses were edited: the plug-ins hear of it through
+    ''' IMainApplication.CategoriesUpdated.
+    ''' </summary>
+    Private Sub CategoriesUpdatedHandler(ByVal catType As eCategoryType)
+        RaiseEvent CategoriesUpdated()
     End Sub
 
 #End Region

@@ -23,31 +23,25 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Set while a reminder popup is open. tmrReminder may elapse again meanwhile (see its
-    ''' declaration), and the tasks of that tick must not open a second popup.
+    ''' declaration), and the tasks of that tick must not open a second popup: the open popup
+    ''' takes them through TaskManager.AddTaskReminder.
     ''' </summary>
     Private _ReminderShowing As Boolean
 
     ''' <summary>
     ''' Once a minute while a database is open (DatabaseChangedHandler starts and stops the timer):
     ''' the tasks whose reminder time has come are marked shown, so the next tick does not offer
-    ''' them again, and listed in the reminder popup. A task the user opens from the popup goes to
-    ''' the task editor. Nothing is shown while a command or dialog holds CancelReminderPopup, or
-    ''' when reminders are switched off in the options.
+    ''' them again (TaskManager.CheckReminders), and listed in the reminder popup. A task the user
+    ''' opens from the popup goes to the task editor. Nothing is shown while a command or dialog
+    ''' holds CancelReminderPopup, or when reminders are switched off in the options.
     ''' </summary>
     Private Sub tmrReminder_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrReminder.Elapsed
         If Not Me.IsHandleCreated OrElse Me.InvokeRequired OrElse IsClosing Then Exit Sub
-        If _ReminderShowing OrElse GlobalVariables.CancelReminderPopup OrElse Not Options.SHOW_REMINDERS Then Exit Sub
+        If GlobalVariables.CancelReminderPopup OrElse Not Options.SHOW_REMINDERS Then Exit Sub
         If Not DataManager.Instance.Opened OrElse DB4.Instance.Closed Then Exit Sub
 
-        Dim due As TaskCollection = DB4.Instance.GetReminderTasks(DateTime.Now)
-        If due Is Nothing OrElse due.Count = 0 Then Exit Sub
-
-        Dim tasks As New ArrayList
-        For Each t As Task In due
-            t.ReminderShown = True
-            DB4.Instance.Save(t)
-            tasks.Add(t)
-        Next
+        Dim tasks As ArrayList = TaskManager.Instance.CheckReminders(DateTime.Now)
+        If _ReminderShowing OrElse tasks.Count = 0 Then Exit Sub
 
         _ReminderShowing = True
         Try
@@ -61,7 +55,16 @@ Partial Public Class MainForm
             RemoveHandler popup.SnoozeTaskReminderDate, AddressOf SnoozeTaskReminderDateHandler
             popup.Dispose()
 
-            If Not taskToEdit Is Nothing Then EditTaskFromReminderHandler(taskToEdit)
+            If Not taskToEdit Is Nothing Then
+                ' Reminders wait while the task is edited, as they do for the other dialogs: no
+                ' popup listens to TaskManager.AddTaskReminder then.
+                GlobalVariables.CancelReminderPopup = True
+                Try
+                    EditTaskFromReminderHandler(taskToEdit)
+                Finally
+                    GlobalVariables.CancelReminderPopup = False
+                End Try
+            End If
         Finally
             _ReminderShowing = False
         End Try
@@ -181,7 +184,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
         If Not IsNewPasswordValid(txtPassword, txtPasswordVerify) Then Exit Sub
-        SetDatabasePassword(txtPassword.Text)
+        SetDatabasePassword(txtPassword.Text.Trim)
         ShowMessageDialog("The database is now password protected.", "Password Protect", MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
     End Sub
 
@@ -189,7 +192,7 @@ Partial Public Class MainForm
         If GlobalVariables.DBSettings Is Nothing Then Exit Sub
         If Not IsCurrentPassword(txtChangePasswordCurrent) Then Exit Sub
         If Not IsNewPasswordValid(txtChangePasswordNewPassword, txtChangePasswordNewPasswordVerify) Then Exit Sub
-        SetDatabasePassword(txtChangePasswordNewPassword.Text)
+        SetDatabasePassword(txtChangePasswordNewPassword.Text.Trim)
         ShowMessageDialog("The password has been changed.", "Password Protect", MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
     End Sub
 
@@ -218,22 +221,24 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' The database's password is compared as DataManager compares it when the file opens.
+    ''' The database's password is compared as DataManager compares it when the file opens: the
+    ''' prompt there (DatabasePassword) hands on its text trimmed, so passwords are kept and
+    ''' compared trimmed, and one of blanks alone is none.
     ''' </summary>
     Private Function IsCurrentPassword(ByVal box As DevExpress.XtraEditors.TextEdit) As Boolean
-        If GlobalVariables.DBSettings.HasPassword AndAlso box.Text.Equals(GlobalVariables.DBSettings.Password) Then Return True
+        If GlobalVariables.DBSettings.HasPassword AndAlso box.Text.Trim.Equals(GlobalVariables.DBSettings.Password) Then Return True
         ShowMessageDialog("The current password is not correct.", "Password Protect", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)
         box.Focus()
         Return False
     End Function
 
     Private Function IsNewPasswordValid(ByVal box As DevExpress.XtraEditors.TextEdit, ByVal verifyBox As DevExpress.XtraEditors.TextEdit) As Boolean
-        If box.Text.Length = 0 Then
+        If box.Text.Trim.Length = 0 Then
             ShowMessageDialog("Please enter a password.", "Password Protect", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)
             box.Focus()
             Return False
         End If
-        If Not box.Text.Equals(verifyBox.Text) Then
+        If Not box.Text.Trim.Equals(verifyBox.Text.Trim) Then
             ShowMessageDialog("The password and its verification do not match.", "Password Protect", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)
             verifyBox.Focus()
             Return False

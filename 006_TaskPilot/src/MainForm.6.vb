@@ -144,6 +144,12 @@ Partial Public Class MainForm
                         OpenDatabase()
                     Case "newTask"
                         RaiseEvent TaskNewTask()
+                    Case "export"
+                        ' File > Export... and Import... are the program's Outlook export and
+                        ' import, as Tasks > Export to Outlook... and Import from Outlook... are.
+                        RaiseEvent TasksExportOutlook()
+                    Case "import"
+                        RaiseEvent TasksImportOutlook()
                     Case "info_Folders"
                         Help.ShowHelp(Me, HelpManager.HelpPath, "Folders.htm")
                     Case "info_Tasks"

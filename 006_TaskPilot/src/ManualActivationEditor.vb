@@ -1,8 +1,6 @@
 Public Class ManualActivationEditor
     Inherits BaseForm
 
-    Private Declare Function ReleaseCapture Lib "user32" Alias "ReleaseCapture" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     Const WM_NCLBUTTONDOWN As Integer = &HA1
     Const HTCAPTION As Integer = 2

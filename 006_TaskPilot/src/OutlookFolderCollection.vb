@@ -32,7 +32,7 @@ Public Class OutlookFolder
                     Select Case oOLI.OutlookItemType
                         Case 0 'it's mail
                             Dim oMailItem As Object = CreateObject("Redemption.SafeMailItem", "")
-                            oMailItem = oOLI.OwnerItem
+                            oMailItem = oOLI.OutlookItem
                             ' Only the subject is copied across. RefreshItem is raised once per
                             ' changed item, and RefreshView is not raised.
                             If oOLI.LastModifiedTime <> oMailItem.LastModificationTime Then
@@ -42,7 +42,7 @@ Public Class OutlookFolder
 
                         Case 3 'it's a task
                             Dim oTaskItem As Object = CreateObject("Redemption.SafeTaskItem", "")
-                            oTaskItem = oOLI.OwnerItem
+                            oTaskItem = oOLI.OutlookItem
                             If oOLI.LastModifiedTime <> oTaskItem.LastModificationTime Then
                                 oOLI.Subject = oTaskItem.Subject
                                 RaiseEvent RefreshItem(oOLI)
@@ -108,7 +108,7 @@ Public Class OutlookFolder
                                     oOlItem = CreateObject("Redemption.SafeMailItem", "")
                             End Select
                             oMailItem = MAPIFolder.Items(i)
-                            oOlItem = Items(n).OwnerItem
+                            oOlItem = Items(n).OutlookItem
                             ' A comparison that throws counts as no match. An item whose entry ID
                             ' can never be read is therefore removed.
                             If oMailItem.entryid = oOlItem.entryid Then

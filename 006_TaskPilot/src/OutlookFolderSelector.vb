@@ -59,8 +59,9 @@ Public Class OutlookFolderSelector
     ''' <summary>
     ''' Activated fires each time the form regains focus, so the flag loads folders only once. Set
     ''' FolderType and FolderCaption before showing the dialog, because later changes are ignored.
+    ''' Shown runs it too, where the window system raises no Activated for the dialog.
     ''' </summary>
-    Private Sub OutlookFolderSelector_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub OutlookFolderSelector_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         If _FoldersLoaded = True Then Exit Sub
 
         Me.lblCaption.Text = Me.FolderCaption

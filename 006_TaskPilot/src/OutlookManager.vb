@@ -670,7 +670,7 @@ Public Class OutlookManager
 
 
                 Dim item As New OutlookItem
-                item.d = mapiItem
+                item.OutlookItem = mapiItem
 
                 Dim s As Object
                 Select Case MAPIfolder.DefaultItemType
@@ -741,7 +741,7 @@ Public Class OutlookManager
                         p = Nothing
                     Case OlItemType.olAppointmentItem
                        
-                        item.d = 1
+                        item.OutlookItemType = 1
                         Dim a As Microsoft.Office.Interop.Outlook.AppointmentItem
                         a = DirectCast(mapiItem, Microsoft.Office.Interop.Outlook.AppointmentItem)
                         item.Subject = a.Subject

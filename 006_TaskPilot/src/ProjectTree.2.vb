@@ -948,7 +948,7 @@ Partial Public Class ProjectTree
                 ' The text rectangle is stored on each paint. Width 0 below marks it empty when
                 ' the tree has folders or no database is open.
                 _NewFolderClickRectangle = New RectangleF(24, 10, stringSize.Width, stringSize.Height)
-                e.Graphics.DrawImage(Images.GetImageFromAssembly("folder_new.png"), 4, 10)
+                If Images.GetImageFromAssembly("folder_new.png") IsNot Nothing Then e.Graphics.DrawImage(Images.GetImageFromAssembly("folder_new.png"), 4, 10)
                 e.Graphics.DrawString("Click here to add Folder", New Font(Me.treeList1.Appearance.Row.Font, FontStyle.Underline), New SolidBrush(Color.Blue), _NewFolderClickRectangle)
             Else
                 _NewFolderClickRectangle.Width = 0

@@ -265,7 +265,8 @@ Partial Public Class SystemTree
         Cats = CategoryManager.GetCats(catType)
         If Cats Is Nothing Then Exit Sub
 
-        For Each Cat As Category In Cats
+        ' In the list's own order, alphabetical or the user's, as the menus show it.
+        For Each Cat As Category In Cats.GetSortedList()
             Folder = New SpecialProject(Cat.UID, Cat.Title, folderType)
             Folder.CustomImage = Cat.DefaultImage
             AddNode(Group, Folder)

@@ -720,6 +720,49 @@ Imports System.Drawing
         End Set
     End Property
 
+    ''' <summary>
+    ''' The due date for bindings and the Outlook export: Nothing while no due date is set.
+    ''' </summary>
+    Public Property DueDateHolder() As Object
+        Get
+            If _DueDate.Equals(DateTime.MinValue) Then Return Nothing
+            Return _DueDate
+        End Get
+        Set(ByVal Value As Object)
+            If Value Is Nothing Then
+                DueDate = DateTime.MinValue
+            ElseIf TypeOf (Value) Is DateTime Then
+                DueDate = CType(Value, DateTime)
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The completion date for bindings and the Outlook export: Nothing while the task is open.
+    ''' </summary>
+    Public Property CompletedDateHolder() As Object
+        Get
+            If _Completed.Equals(DateTime.MinValue) Then Return Nothing
+            Return _Completed
+        End Get
+        Set(ByVal Value As Object)
+            If Value Is Nothing Then
+                Completed = DateTime.MinValue
+            ElseIf TypeOf (Value) Is DateTime Then
+                Completed = CType(Value, DateTime)
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The check box state as CheckState values: 2 (Checked) when the task is complete.
+    ''' </summary>
+    Public ReadOnly Property CheckedState() As Integer
+        Get
+            Return _CheckedState
+        End Get
+    End Property
+
     Public ReadOnly Property ReminderSet() As Boolean
         Get
             ' True only while a reminder is set and not yet shown. Otherwise the default False is

@@ -110,8 +110,21 @@ Public Class TaskReminderPopup
   End Property
 
   Private Sub TaskReminderPopup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ' Reminders an earlier popup was closed on, neither dismissed nor snoozed, are still in the
+    ' global list; they are listed again, so the list box stays in step with it.
+    For Each item As TaskReminderItem In GlobalVariables.ReminderItems
+      If Not taskList.Items.Contains(item) Then taskList.Items.Add(item)
+    Next
     cboReminder.SelectedIndex = 0
     SetButtons()
+  End Sub
+
+  ''' <summary>
+  ''' The shared AddTaskReminder handler is removed once the popup is closed or disposed, or it
+  ''' would keep taking reminders into the global list that no window shows.
+  ''' </summary>
+  Private Sub TaskReminderPopup_FormClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.FormClosed, MyBase.Disposed
+    RemoveHandler TaskManager.AddTaskReminder, AddressOf LoadReminders
   End Sub
 
   Private tmr As TimeSpan

@@ -77,6 +77,9 @@ Public Class TaskSorter
         For i = 0 To tasks.Count - 1
             Me.listCurrent.Items.Add(tasks(i))
         Next
+        ' The designer keeps Next off on the first page; a list of two or more tasks has a pair
+        ' to rank, so the user may go on to the analysis.
+        If tasks.Count > 1 Then Me.pageStart.NextButtonEnabled = ActiproSoftware.Wizard.WizardButtonEnabledDefault.True
 
     End Function
 
@@ -238,7 +241,8 @@ Public Class TaskSorter
             Me.lblBottom.Text = Nothing
             _Finished = True
             Me.progressBarControl1.Position = _Max
-            Me.pageProcess.NextButtonEnabled = False
+            ' The last pair is ranked, so Next leads on to the last page, where Finish saves.
+            Me.pageProcess.NextButtonEnabled = ActiproSoftware.Wizard.WizardButtonEnabledDefault.True
         Else
             ' The bottom has run off the end, so the next top is paired with the task just
             ' after it.

@@ -98,6 +98,7 @@ Partial Public Class TaskTreeList
         AddHandler MainForm.TaskDecreasePercentage, AddressOf TaskDecreasePercentageHandler
         AddHandler MainForm.TaskSelectAll, AddressOf TaskSelectAllHandler
         AddHandler MainForm.TaskRefresh, AddressOf TaskRefreshHandler
+        AddHandler MainForm.TaskImportanceAnalyzer, AddressOf RaiseImportanceAnalyzer
         AddHandler MainForm.TaskTabNotesChangeVisibility, AddressOf TaskTabNotesChangeVisibilityHandler
         AddHandler MainForm.TaskTabDescriptionChangeVisibility, AddressOf TaskTabDescriptionChangeVisibilityHandler
         AddHandler MainForm.TasksViewAll, AddressOf TasksViewAllHandler
@@ -109,6 +110,8 @@ Partial Public Class TaskTreeList
         AddHandler MainForm.TasksViewOver30Days, AddressOf TasksViewOver30DaysHandler
         AddHandler MainForm.TasksViewCompleted, AddressOf TasksViewCompletedHandler
         AddHandler MainForm.TasksViewUnCompleted, AddressOf TasksViewUnCompletedHandler
+        AddHandler MainForm.TasksExportOutlook, AddressOf TasksExportOutlookHandler
+        AddHandler MainForm.TasksImportOutlook, AddressOf TasksImportOutlookHandler
         AddHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
         AddHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
         AddHandler TaskManager.TaskUpdatedFromEditForm, AddressOf TaskUpdatedFromEditFormHandler
@@ -136,6 +139,7 @@ Partial Public Class TaskTreeList
         RemoveHandler MainForm.TaskDecreasePercentage, AddressOf TaskDecreasePercentageHandler
         RemoveHandler MainForm.TaskSelectAll, AddressOf TaskSelectAllHandler
         RemoveHandler MainForm.TaskRefresh, AddressOf TaskRefreshHandler
+        RemoveHandler MainForm.TaskImportanceAnalyzer, AddressOf RaiseImportanceAnalyzer
         RemoveHandler MainForm.TaskTabNotesChangeVisibility, AddressOf TaskTabNotesChangeVisibilityHandler
         RemoveHandler MainForm.TaskTabDescriptionChangeVisibility, AddressOf TaskTabDescriptionChangeVisibilityHandler
         RemoveHandler MainForm.TasksViewAll, AddressOf TasksViewAllHandler
@@ -147,6 +151,8 @@ Partial Public Class TaskTreeList
         RemoveHandler MainForm.TasksViewOver30Days, AddressOf TasksViewOver30DaysHandler
         RemoveHandler MainForm.TasksViewCompleted, AddressOf TasksViewCompletedHandler
         RemoveHandler MainForm.TasksViewUnCompleted, AddressOf TasksViewUnCompletedHandler
+        RemoveHandler MainForm.TasksExportOutlook, AddressOf TasksExportOutlookHandler
+        RemoveHandler MainForm.TasksImportOutlook, AddressOf TasksImportOutlookHandler
         RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
         RemoveHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
         RemoveHandler TaskManager.TaskUpdatedFromEditForm, AddressOf TaskUpdatedFromEditFormHandler
@@ -289,6 +295,8 @@ Partial Public Class TaskTreeList
             _Datasource = shown
             treeList1.DataSource = shown
             RestoreExpandedState()
+            ' An open calendar follows the list.
+            If tabMain.SelectedTabPage Is tabCalendar Then LoadCalendar()
         Finally
             _Loading = False
         End Try
@@ -391,6 +399,8 @@ Partial Public Class TaskTreeList
         End If
         FillCategoryMenus()
         SetButtons()
+        ' The links tab's grid is no loaded plug-in, so the list tells it of the database.
+        If isOpen Then tPLinksGrid1.DatabaseOpened() Else tPLinksGrid1.DatabaseClosed()
     End Sub
 
 #End Region
@@ -1646,37 +1656,47 @@ Partial Public Class TaskTreeList
         If items.Count = 0 Then Return
         Dim folder As OutlookFolder = OutlookManager.Instance.GetOutlookFolder(eOutlookFolderType.olTaskItem, "Export Tasks to Outlook", Me.FindForm)
         If folder Is Nothing Then Return
-        OutlookManager.Instance.ExportToOutlook(items, folder, False)
+        Dim exported As Integer = OutlookManager.Instance.ExportToOutlook(items, folder, False)
+        ' The count is told as the program's other Outlook exporter tells it.
+        If exported = 1 Then
+            Helper.ShowMessageBox("1 Task has been Exported to Outlook.", [Global].appInfo.Title, MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
+        ElseIf exported > 1 Then
+            Helper.ShowMessageBox(CStr(exported) & " Tasks have been Exported to Outlook.", [Global].appInfo.Title, MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
+        Else
+            Helper.ShowMessageBox("Unable to Export any Tasks to Outlook.", [Global].appInfo.Title, MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
+        End If
     End Sub
 
     ''' <summary>
-    ''' The Outlook task folders beside their items; the rows picked are imported into the folder
-    ''' chosen in the folder tree.
+    ''' Tasks > Import from Outlook... and the toolbar's Import: the Outlook task folder is picked
+    ''' (OutlookFolderSelector), then its items (OutlookTaskSelector); each item picked becomes a
+    ''' task of the current folder with its text, percent, dates, reminder and attachments.
     ''' </summary>
     Private Sub btnImportOutlookTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnImportOutlookTasks.ItemClick
         If _CurrentFolder Is Nothing OrElse _CurrentFolder.SpecialFoldterType <> QUAVELOR.TaskPilotPlugin.eSpecialFolderType.None Then Return
-        If GlobalVariables.MainUI Is Nothing Then Return
-        Dim frm As New Form
-        Dim folders As New OutlookList
-        Dim reader As New OutlookItemReader
+        Dim folder As OutlookFolder = OutlookManager.Instance.GetOutlookFolder(eOutlookFolderType.olTaskItem, "Import Tasks from Outlook", Me.FindForm)
+        If folder Is Nothing Then Return
+        Dim frm As New OutlookTaskSelector
         Try
-            frm.Text = "Import from Outlook"
-            frm.StartPosition = FormStartPosition.CenterParent
-            frm.Size = New Size(720, 480)
-            folders.FolderType = eOutlookFolderType.olTaskItem
-            folders.Dock = DockStyle.Left
-            folders.Width = 220
-            reader.Dock = DockStyle.Fill
-            reader.OutlookTree = folders
-            reader.FolderTree = GlobalVariables.MainUI.projectTree1
-            frm.Controls.Add(reader)
-            frm.Controls.Add(folders)
-            folders.LoadFolders()
-            frm.ShowDialog(Me.FindForm)
+            frm.OutlookItems = OutlookManager.Instance.GetFolderItems(folder.MAPIFolder)
+            If frm.ShowDialog(Me.FindForm) <> DialogResult.OK Then Return
+            Application.DoEvents()
+            For Each item As OutlookItem In frm.SelectedItems
+                Dim t As Task = OutlookManager.Instance.GetNewTaskFromOutlookItem(item.OutlookItem, Me.FindForm)
+                TaskManager.Instance.QuickTask(t, Nothing, TryCast(_CurrentFolder, Project))
+            Next
         Finally
             frm.Dispose()
         End Try
         RefreshList()
+    End Sub
+
+    Private Sub TasksExportOutlookHandler()
+        btnExportOutlook_ItemClick(Me, Nothing)
+    End Sub
+
+    Private Sub TasksImportOutlookHandler()
+        btnImportOutlookTasks_ItemClick(Me, Nothing)
     End Sub
 
 #End Region
@@ -1723,6 +1743,8 @@ Partial Public Class TaskTreeList
             frm.Dispose()
         End Try
         treeList1.RefreshDataSource()
+        ' Finish shows the list sorted by the importance just saved, A first.
+        SortColumn(treeListIimportance, SortOrder.Ascending)
     End Sub
 
     ''' <summary>
@@ -2832,6 +2854,10 @@ Partial Public Class TaskTreeList
     Private Sub LoadCalendar()
         If _DisableCalView Then Return
         calStorage.Appointments.DataSource = _Datasource
+        ' The first time it is shown, the calendar opens on today rather than on the day its
+        ' designer saved.
+        If _CalendarCounter = 0 Then cal.GoToToday()
+        _CalendarCounter += 1
         SetCalendarView()
     End Sub
 
@@ -2980,6 +3006,8 @@ Partial Public Class TaskTreeList
 
     Private Sub tmrCalendarDates_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrCalendarDates.Elapsed
         If Not dockDateRange.Visible OrElse Not GlobalVariables.TasksUpdated Then Return
+        ' The marks are read again once per change.
+        GlobalVariables.TasksUpdated = False
         LoadRangeDates()
     End Sub
 
@@ -2987,6 +3015,8 @@ Partial Public Class TaskTreeList
     ''' Shows or hides the Date Range panel; the main window's View > Date Range calls it.
     ''' </summary>
     Public Sub ShowDateRange(ByVal show As Boolean)
+        ' The navigator opens on the current month, not on the day its designer saved.
+        If show AndAlso Not _DockShown Then _ReminderDates.GoToToday()
         _DockShown = show
         If show Then
             dockDateRange.Visibility = DevExpress.XtraBars.Docking.DockVisibility.Visible

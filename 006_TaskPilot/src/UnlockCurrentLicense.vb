@@ -13,8 +13,6 @@ Public Class UnlockCurrentLicense
     Const WM_NCLBUTTONDOWN As Integer = &HA1
     Const HTCAPTION As Integer = 2
 
-    Private Declare Function ReleaseCapture Lib "user32" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     Private Sub picPictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPictureBox1.MouseDown, pnlPanel1.MouseDown, lblTitle.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then

@@ -50,6 +50,7 @@ Partial Public Class WorkArea
         If AppDomain.CurrentDomain.FriendlyName.ToUpper <> "DEFAULTDOMAIN" Then
             _HandlersAdded = True
             AddHandler ProjectManager.ProjectChanged, AddressOf ProjectChangedHandler
+            AddHandler ProjectManager.PluginProjectChanged, AddressOf PluginProjectChangedHandler
             AddHandler MainForm.PluginsLoaded, AddressOf PluginsLoadedHandler
             AddHandler DataManager.DatabaseChanged, AddressOf DatabaseChangedHandler
         End If
@@ -65,6 +66,7 @@ Partial Public Class WorkArea
             If _HandlersAdded Then
                 _HandlersAdded = False
                 RemoveHandler ProjectManager.ProjectChanged, AddressOf ProjectChangedHandler
+                RemoveHandler ProjectManager.PluginProjectChanged, AddressOf PluginProjectChangedHandler
                 RemoveHandler MainForm.PluginsLoaded, AddressOf PluginsLoadedHandler
                 RemoveHandler DataManager.DatabaseChanged, AddressOf DatabaseChangedHandler
             End If
@@ -196,10 +198,20 @@ Partial Public Class WorkArea
     End Property
 
     ''' <summary>
-    ''' A database closing empties the list; a new one brings its own categories.
+    ''' A database closing empties the list and leaves the plug-ins without a folder, so a folder
+    ''' of the next database is read afresh; a new one brings its own categories.
     ''' </summary>
     Private Sub DatabaseChangedHandler(ByVal databaseName As String, ByVal isOpen As Boolean)
-        If Not isOpen Then _CurrentFolder = Nothing
+        If Not isOpen Then
+            _CurrentFolder = Nothing
+            For Each plugin As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin In _PluginTabs.Values
+                Try
+                    plugin.FolderChanged(Nothing)
+                Catch ex As Exception
+                    Trace.WriteLine(plugin.TabName & ": " & ex.Message)
+                End Try
+            Next
+        End If
         taskTreeList1.DatabaseChanged(isOpen)
     End Sub
 
@@ -230,6 +242,19 @@ Partial Public Class WorkArea
             tabWorkArea.TabPages.Add(page)
             _PluginTabs(page) = plugin
             If _CurrentFolder IsNot Nothing Then plugin.FolderChanged(_CurrentFolder)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A plug-in's item chosen in the system tree brings that plug-in's tab forward; the folder
+    ''' itself has reached every plug-in through ProjectChanged just before.
+    ''' </summary>
+    Private Sub PluginProjectChangedHandler(ByVal plugin As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin, ByVal folder As QUAVELOR.TaskPilotPlugin.IProjectFolder)
+        For Each entry As DictionaryEntry In _PluginTabs
+            If entry.Value Is plugin Then
+                tabWorkArea.SelectedTabPage = CType(entry.Key, DevExpress.XtraTab.XtraTabPage)
+                Exit For
+            End If
         Next
     End Sub
 

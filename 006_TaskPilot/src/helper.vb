@@ -128,7 +128,7 @@ Public Class Helper
 
                 ' The timer is created once with a 400 ms interval. It only starts when
                 ' HideMessage is called, so the message hides about 400 ms after that call.
-                If HideTimer Is Nothing Then HideTimer = New Timers.Timer(400)
+                If HideTimer Is Nothing Then HideTimer = New Timers.Timer(400) : HideTimer.SynchronizingObject = _Notification
             Else
                 _Notification.AutoHide = False
                 _Notification.ShowButton = True
@@ -149,7 +149,7 @@ Public Class Helper
                 _Notification.AutoHide = True
                 _Notification.ShowButton = False
 
-                If HideTimer Is Nothing Then HideTimer = New Timers.Timer(400)
+                If HideTimer Is Nothing Then HideTimer = New Timers.Timer(400) : HideTimer.SynchronizingObject = _Notification
             Else
                 _Notification.AutoHide = False
                 _Notification.ShowButton = True

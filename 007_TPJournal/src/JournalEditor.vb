@@ -314,9 +314,8 @@ Public Class JournalEditor
             ' kept, the date comes from dtStart, and seconds are zeroed.
             StartTime = DateTime.Parse(cboTime.Text)
             .StartTime = New DateTime(dtStart.DateTime.Year, dtStart.DateTime.Month, dtStart.DateTime.Day, StartTime.Hour, StartTime.Minute, 0)
-            ' The stop time was measured from dtStart.DateTime, including its own time of day, not
-            ' from the start built above.
-            .StopTime = stop_Renamed
+            ' The span was measured from dtStart.DateTime; the stop follows the start built above.
+            .StopTime = .StartTime.Add(stop_Renamed - dtStart.DateTime)
             .Notes = txtDescription.Text.Trim
             .DurationText = cboDuration.Text.Trim
             .Duration = tmr

@@ -512,8 +512,8 @@ Public Class TPJournalList
     End Sub
 
     ''' <summary>
-    ''' Removes the selected entries from _Jitems by UID, inside SuspendLayout and ResumeLayout,
-    ''' then refetches.
+    ''' Deletes the selected entries and removes them from _Jitems by UID, inside SuspendLayout
+    ''' and ResumeLayout, then refetches.
     ''' </summary>
     Private Sub btnDelete_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnDelete.ItemClick
 
@@ -533,6 +533,12 @@ Public Class TPJournalList
             ' entry.
             For f = Me._Jitems.Count - 1 To 0 Step -1
                 If Me._Jitems(f).UID = itemCol(i) Then
+                    ' Refetch raises no ItemRemoved, so the entry leaves the data here.
+                    If Not Me._PluginData Is Nothing Then
+                        Me._PluginData.Delete(Me._Jitems(f))
+                    Else
+                        RaiseEvent ItemDeleted(Me._Jitems(f))
+                    End If
                     Me._Jitems.RemoveAt(f)
                     Exit For
                 End If

@@ -312,15 +312,15 @@ Public Class TPLinksGrid
 
     ''' <summary>
     ''' Files and folders go to the shell with the open verb, Internet links to the default browser
-    ''' as its argument, and Outlook items by ExternalID. Other types do nothing, and start failures
-    ''' are swallowed.
+    ''' as its argument (else to the system's handler), and Outlook items by ExternalID. Other types
+    ''' do nothing, and start failures are swallowed.
     ''' </summary>
     Private Sub OpenLink(ByVal link As LinkItem)
         Select Case link.LinkType
             Case eLinkType.Folder, eLinkType.File '10,1
                 Dim prc As New System.Diagnostics.Process
                 Try
-                    prc.StartInfo.FileName = _CurrentLink.Name
+                    prc.StartInfo.FileName = link.Name
                     prc.StartInfo.Verb = "open"
                     prc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
                     prc.Start()
@@ -331,10 +331,15 @@ Public Class TPLinksGrid
                 Dim prc As New System.Diagnostics.Process
                 Try
                     prc.StartInfo.FileName = TPHelper.GeneralFunctions.getDefaultBrowser()
-                    prc.StartInfo.Arguments = _CurrentLink.Name
+                    prc.StartInfo.Arguments = link.Name
                     prc.Start()
                 Catch ex As Exception
-
+                    ' With no default browser on record the system's handler opens the address, as
+                    ' the Web drop-down's go button does.
+                    Try
+                        System.Diagnostics.Process.Start(link.Name)
+                    Catch
+                    End Try
                 End Try
             Case eLinkType.OutlookTask, _
                 eLinkType.OutlookMessage, _
@@ -990,11 +995,11 @@ Public Class TPLinksGrid
     Private Sub LoadFolderLinks(ByVal folderID As String)
         If _PluginData Is Nothing Then Exit Sub
         ' The link list is reloaded only if the folder ID or _parentUID differs from the request.
-        ' A Nothing request after a Nothing load also returns here.
+        ' A Nothing request while All Links is still shown also returns here.
         If _CurrentFolderID IsNot Nothing AndAlso _CurrentFolderID = folderID AndAlso _parentUID = folderID Then
             Exit Sub
         Else
-            If _CurrentFolderID Is Nothing AndAlso folderID Is Nothing Then Exit Sub
+            If _CurrentFolderID Is Nothing AndAlso folderID Is Nothing AndAlso _parentUID = UNASSIGNED_KEY Then Exit Sub
         End If
 
         _CurrentFolderID = folderID

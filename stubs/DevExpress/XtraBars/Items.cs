@@ -100,7 +100,9 @@ namespace DevExpress.XtraBars {
 		public BarItemPaintStyle PaintStyle { get { return paintStyle; } set { paintStyle = value; Refresh(); } }
 		public BarShortcut ItemShortcut { get { return shortcut; } set { shortcut = value; Refresh(); } }
 		public int Width { get; set; }
-		public Font OwnFont { get; set; }
+		Font ownFont;
+		/// <summary>The item's own font; the default font until one is set.</summary>
+		public Font OwnFont { get { return ownFont ?? Control.DefaultFont; } set { ownFont = value; } }
 		public bool UseOwnFont { get; set; }
 
 		public event ItemClickEventHandler ItemClick;

@@ -1,0 +1,511 @@
+Imports System.Reflection
+
+''' <summary>
+''' The folder jobs of the folder tree (jobs 16, 18, 19, 20 and 26) and the system folders (jobs
+''' 46, 50 and 60), each driven through ProjectTree, SystemTree and ProjectManager as the program
+''' joins them, on a database made in the test and opened through DataManager. The folders are read
+''' back from the database after it is closed and opened again.
+''' </summary>
+<TestFixture(), Apartment(System.Threading.ApartmentState.STA)> _
+Public Class FolderTests
+
+    Private _DatabasePath As String
+    Private _Tree As Global.TaskPilot.ProjectTree
+    ''' <summary>
+    ''' The options the tests turn off, given back afterwards.
+    ''' </summary>
+    Private _BackupEnabled As Boolean
+    Private _ConfirmDelete As Boolean
+
+#Region " Set up "
+
+    ''' <summary>
+    ''' A new database in user-defined folder order, and a folder tree that shows it once
+    ''' DataManager has opened it.
+    ''' </summary>
+    <SetUp()> _
+    Public Sub MakeDatabaseAndTree()
+        _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "FolderTests-" & Guid.NewGuid().ToString("N") & ".tpt")
+        Global.TaskPilot.DB4.Instance.OpenNew(_DatabasePath)
+        Dim dbSettings As New Global.TaskPilot.DatabaseSettings
+        dbSettings.Title = "Folder test database"
+        dbSettings.ProjectSortType = Global.TaskPilot.eProjectSortType.UserDefined
+        dbSettings.Save()
+        Global.TaskPilot.DB4.Instance.Close()
+
+        _BackupEnabled = Global.TaskPilot.Options.DB_BACKUP_ENABLED
+        _ConfirmDelete = Global.TaskPilot.ProjectManager.Instance.ConfirmDelete
+        Global.TaskPilot.Options.DB_BACKUP_ENABLED = False
+        Global.TaskPilot.ProjectManager.Instance.ConfirmDelete = False
+        Dim appSettings As Global.TaskPilot.AppSettings = Global.TaskPilot.Settings.Values()
+        appSettings("SHOW_RENAME_FOLDER_MESSAGE") = False
+
+        _Tree = New Global.TaskPilot.ProjectTree
+        _Tree.Size = New System.Drawing.Size(300, 400)
+        Global.TaskPilot.DataManager.Instance.OpenDatabase(_DatabasePath)
+    End Sub
+
+    <TearDown()> _
+    Public Sub RemoveDatabase()
+        If Global.TaskPilot.DataManager.Instance.Opened Then Global.TaskPilot.DataManager.Instance.CloseDatabase()
+        Global.TaskPilot.DB4.Instance.Close()
+        If _Tree IsNot Nothing Then _Tree.Dispose()
+        Global.TaskPilot.Options.DB_BACKUP_ENABLED = _BackupEnabled
+        Global.TaskPilot.ProjectManager.Instance.ConfirmDelete = _ConfirmDelete
+        Try
+            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
+        Catch ex As IO.IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A bar item or control of the tree, by its field name.
+    ''' </summary>
+    Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(owner, Nothing)
+        Return owner.GetType().GetField(name, flags).GetValue(owner)
+    End Function
+
+    Private Sub Click(ByVal itemName As String)
+        CType(Member(_Tree, itemName), DevExpress.XtraBars.BarItem).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The folder shown by the focused node.
+    ''' </summary>
+    Private Function FocusedFolder() As Global.TaskPilot.Project
+        Return CType(_Tree.Tree.GetDataRecordByNode(_Tree.Tree.FocusedNode), Global.TaskPilot.Project)
+    End Function
+
+    Private Sub Focus(ByVal folder As Global.TaskPilot.Project)
+        _Tree.Tree.FocusedNode = _Tree.Tree.FindNodeByKeyID(folder.UID)
+        Assert.AreSame(folder, FocusedFolder())
+    End Sub
+
+    ''' <summary>
+    ''' A stored root folder, made as the tree's New Folder makes it, then named.
+    ''' </summary>
+    Private Function NewRootFolder(ByVal name As String) As Global.TaskPilot.Project
+        _Tree.NewRoot()
+        _Tree.Tree.CloseEditor()
+        Dim folder As Global.TaskPilot.Project = FocusedFolder()
+        folder.Name = name
+        folder.Save()
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' The folders as the database holds them after the file is closed and opened again, by UID.
+    ''' </summary>
+    Private Function StoredFolders() As Hashtable
+        Dim folders As New Hashtable
+        Global.TaskPilot.DataManager.Instance.CloseDatabase()
+        Global.TaskPilot.DB4.Instance.Open(_DatabasePath)
+        For Each folder As Global.TaskPilot.Project In Global.TaskPilot.DB4.Instance.GetAllProjects()
+            folders(folder.UID) = folder
+        Next
+        Return folders
+    End Function
+
+#End Region
+
+#Region " Folder tree "
+
+    <Test()> _
+    Public Sub NewFolderAndSubfolderAreStoredUnderTheirParent()
+        _Tree.NewRoot()
+        Dim root As Global.TaskPilot.Project = FocusedFolder()
+        Assert.IsNotNull(root)
+        Assert.AreEqual("New Folder", root.Name)
+        Assert.IsNull(root.ParentUID)
+        Assert.AreSame(root, _Tree.SelectedProject)
+
+        _Tree.NewSubfolder()
+        Dim child As Global.TaskPilot.Project = FocusedFolder()
+        Assert.AreNotSame(root, child)
+        Assert.AreEqual(root.UID, child.ParentUID)
+        Assert.AreEqual("Folders: 2", CType(Member(_Tree, "statFolderCount"), DevExpress.XtraBars.BarStaticItem).Caption)
+
+        Dim stored As Hashtable = StoredFolders()
+        Assert.AreEqual(2, stored.Count)
+        Assert.IsNull(CType(stored(root.UID), Global.TaskPilot.Project).ParentUID)
+        Assert.AreEqual(root.UID, CType(stored(child.UID), Global.TaskPilot.Project).ParentUID)
+    End Sub
+
+    <Test()> _
+    Public Sub RenameInPlaceStoresTheNewName()
+        Dim folder As Global.TaskPilot.Project = NewRootFolder("Before")
+        Focus(folder)
+
+        Click("menuRename")
+        Assert.IsNotNull(_Tree.Tree.ActiveEditor, "the name editor did not open")
+        _Tree.Tree.ActiveEditor.EditValue = "After"
+        _Tree.Tree.CloseEditor()
+
+        Assert.AreEqual("After", folder.Name)
+        Assert.AreEqual("After", CType(StoredFolders()(folder.UID), Global.TaskPilot.Project).Name)
+    End Sub
+
+    <Test()> _
+    Public Sub DeleteFolderRemovesItsSubfoldersAndTasks()
+        Dim keep As Global.TaskPilot.Project = NewRootFolder("Keep")
+        Dim folder As Global.TaskPilot.Project = NewRootFolder("Delete")
+        _Tree.NewSubfolder()
+        _Tree.Tree.CloseEditor()
+        Dim child As Global.TaskPilot.Project = FocusedFolder()
+
+        Dim t As New Global.TaskPilot.Task
+        t.Name = "Task of the folder"
+        t.Created = Date.Now
+        t.FolderUID = folder.UID
+        folder.Tasks.AddExisting(t)
+        t.Save()
+
+        Focus(folder)
+        Click("menuDelete")
+
+        Assert.IsNull(_Tree.Tree.FindNodeByKeyID(folder.UID))
+        Assert.IsNull(_Tree.Tree.FindNodeByKeyID(child.UID))
+        Assert.AreSame(keep, FocusedFolder())
+
+        Dim stored As Hashtable = StoredFolders()
+        Assert.AreEqual(1, stored.Count)
+        Assert.IsTrue(stored.ContainsKey(keep.UID))
+        Assert.IsNull(Global.TaskPilot.DB4.Instance.GetTask(t.UID))
+    End Sub
+
+    <Test()> _
+    Public Sub MoveRightThenLeftChangesTheParent()
+        Dim first As Global.TaskPilot.Project = NewRootFolder("First")
+        Dim second As Global.TaskPilot.Project = NewRootFolder("Second")
+        Dim third As Global.TaskPilot.Project = NewRootFolder("Third")
+
+        ' Move Right: Second goes under First, the folder above it.
+        Focus(second)
+        Click("menuMoveRight")
+        Assert.AreEqual(first.UID, second.ParentUID)
+        Assert.AreSame(second, FocusedFolder())
+
+        ' Move Left: Second comes back to root level, right after First.
+        Click("menuMoveLeft")
+        Assert.IsNull(second.ParentUID)
+        Assert.AreEqual(first.Index + 1, second.Index)
+        Assert.Greater(third.Index, second.Index)
+
+        ' Folders > Move Right (FoldersOutdent) does the same as the folder menu's Move Right.
+        _Tree.ShiftRight()
+        Assert.AreEqual(first.UID, second.ParentUID)
+
+        Dim stored As Hashtable = StoredFolders()
+        Assert.AreEqual(first.UID, CType(stored(second.UID), Global.TaskPilot.Project).ParentUID)
+        Assert.IsNull(CType(stored(third.UID), Global.TaskPilot.Project).ParentUID)
+    End Sub
+
+    <Test()> _
+    Public Sub MoveUpAndDownSwapTheOrder()
+        Dim first As Global.TaskPilot.Project = NewRootFolder("First")
+        Dim second As Global.TaskPilot.Project = NewRootFolder("Second")
+        Dim third As Global.TaskPilot.Project = NewRootFolder("Third")
+
+        Focus(third)
+        Click("menuMoveUp")
+        Assert.Less(third.Index, second.Index)
+        Assert.AreEqual(1, _Tree.Tree.GetNodeIndex(_Tree.Tree.FocusedNode))
+
+        Focus(first)
+        Click("menuMoveDown")
+        Assert.Less(third.Index, first.Index)
+
+        Dim stored As Hashtable = StoredFolders()
+        Dim order As New ArrayList
+        For Each uid As String In New String() {first.UID, second.UID, third.UID}
+            order.Add(CType(stored(uid), Global.TaskPilot.Project).Index)
+        Next
+        ' Stored order: Third, First, Second.
+        Assert.Less(CInt(order(2)), CInt(order(0)))
+        Assert.Less(CInt(order(0)), CInt(order(1)))
+    End Sub
+
+    ''' <summary>
+    ''' Copy and Paste of the folder menu copy a folder with its subfolders and their tasks under
+    ''' the focused folder; Favorite Item marks the folder.
+    ''' </summary>
+    <Test()> _
+    Public Sub CopyAndPasteAFolderWithItsSubfoldersAndTasks()
+        Dim source As Global.TaskPilot.Project = NewRootFolder("Source")
+        _Tree.NewSubfolder()
+        _Tree.Tree.CloseEditor()
+        Dim sourceChild As Global.TaskPilot.Project = FocusedFolder()
+        Dim target As Global.TaskPilot.Project = NewRootFolder("Target")
+
+        Dim t As New Global.TaskPilot.Task
+        t.Name = "Task of the source"
+        t.Created = Date.Now
+        t.FolderUID = source.UID
+        source.Tasks.AddExisting(t)
+        t.Save()
+
+        Focus(source)
+        Click("menuCopyFolder")
+        Click("popupFavorite")
+        Assert.IsTrue(source.IsFavorite)
+        Focus(target)
+        Click("menuPasteFolder")
+
+        Dim copy As Global.TaskPilot.Project = FocusedFolder()
+        Assert.AreNotSame(source, copy)
+        Assert.AreEqual("Source", copy.Name)
+        Assert.AreEqual(target.UID, copy.ParentUID)
+        Assert.AreEqual(1, copy.Tasks.Count)
+        Assert.AreEqual("Task of the source", copy.Tasks(0).Name)
+        Assert.AreNotEqual(t.UID, copy.Tasks(0).UID)
+
+        Dim stored As Hashtable = StoredFolders()
+        Assert.AreEqual(5, stored.Count)
+        Assert.IsTrue(CType(stored(source.UID), Global.TaskPilot.Project).IsFavorite)
+        Dim copiedChildren As Integer
+        For Each folder As Global.TaskPilot.Project In stored.Values
+            If folder.ParentUID = copy.UID AndAlso folder.Name = sourceChild.Name Then copiedChildren += 1
+        Next
+        Assert.AreEqual(1, copiedChildren)
+        Assert.AreEqual(1, Global.TaskPilot.DB4.Instance.GetTasks(copy.UID).Count)
+    End Sub
+
+#End Region
+
+#Region " System folders "
+
+    ''' <summary>
+    ''' Selecting a system folder makes a never-saved special folder of its type the current
+    ''' folder, and takes the selection from the folder tree.
+    ''' </summary>
+    <Test()> _
+    Public Sub SelectingASystemFolderShowsItsView()
+        Dim folder As Global.TaskPilot.Project = NewRootFolder("A folder")
+        Focus(folder)
+        Assert.AreSame(folder, Global.TaskPilot.ProjectManager.Instance.CurrentProject)
+
+        Dim systemFolders As New Global.TaskPilot.SystemTree
+        Try
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.Tree.Nodes
+                If CStr(n.GetValue(0)) = "All Tasks" Then node = n
+            Next
+            Assert.IsNotNull(node, "no All Tasks folder")
+
+            ' As MainForm does: the explorer selected in tells the others.
+            AddHandler systemFolders.ExplorerSelected, Sub(sender As System.Windows.Forms.Control) _Tree.RemoteItemSelected(sender)
+            systemFolders.Tree.FocusedNode = node
+
+            Dim current As Global.TaskPilot.Project = Global.TaskPilot.ProjectManager.Instance.CurrentProject
+            Assert.IsInstanceOf(Of Global.TaskPilot.SpecialProject)(current)
+            Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks, current.SpecialFoldterType)
+            Assert.IsNull(_Tree.SelectedProject)
+            Assert.IsNull(_Tree.Tree.FocusedNode)
+
+            ' A click on the folder shows it again.
+            Focus(folder)
+            Assert.AreSame(folder, Global.TaskPilot.ProjectManager.Instance.CurrentProject)
+        Finally
+            systemFolders.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A category's system folder lists the tasks of that category, whatever their folder.
+    ''' </summary>
+    <Test()> _
+    Public Sub ACategoryFolderListsTheTasksOfTheCategory()
+        Dim cat As New Global.TaskPilot.Category
+        cat.UID = Guid.NewGuid().ToString()
+        cat.Title = "Home"
+        cat.CatType = Global.TaskPilot.eCategoryType.Category
+        Global.TaskPilot.DB4.Instance.Save(cat)
+        Global.TaskPilot.CategoryManager.Reset()
+
+        Dim folder As Global.TaskPilot.Project = NewRootFolder("A folder")
+        Dim inCategory As New Global.TaskPilot.Task
+        inCategory.Name = "In the category"
+        inCategory.Created = Date.Now
+        inCategory.FolderUID = folder.UID
+        inCategory.CategoryUID = cat.UID
+        folder.Tasks.AddExisting(inCategory)
+        inCategory.Save()
+        Dim other As New Global.TaskPilot.Task
+        other.Name = "In no category"
+        other.Created = Date.Now
+        other.FolderUID = folder.UID
+        folder.Tasks.AddExisting(other)
+        other.Save()
+
+        Dim systemFolders As New Global.TaskPilot.SystemTree
+        Try
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+            For Each group As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.Tree.Nodes
+                For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In group.Nodes
+                    If CStr(n.GetValue(0)) = "Home" Then node = n
+                Next
+            Next
+            Assert.IsNotNull(node, "no folder for the category")
+            systemFolders.Tree.FocusedNode = node
+
+            Dim current As Global.TaskPilot.IFolder = Global.TaskPilot.ProjectManager.Instance.CurrentProject
+            Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Category, current.SpecialFoldterType)
+            Assert.AreEqual(cat.UID, current.ID)
+            Dim listed As Global.TaskPilot.TaskCollection = current.ChildTasks
+            Assert.AreEqual(1, listed.Count)
+            Assert.AreSame(inCategory, listed(0))
+        Finally
+            systemFolders.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A plug-in's tree item is a folder of its own: selecting it makes a PluginFolder with the
+    ''' item's ID the current folder and names the plug-in. Deleting a folder tells the plug-ins
+    ''' first, so they drop what they keep under it.
+    ''' </summary>
+    <Test()> _
+    Public Sub APluginItemIsAFolderAndPluginsHearOfDeletedFolders()
+        Dim plugins As ArrayList = CType(GetType(Global.TaskPilot.ProjectTree).Assembly.GetType("TaskPilot.GlobalVariables").GetField("Plugins").GetValue(Nothing), ArrayList)
+        Dim plugin As New FakePlugin
+        Dim named As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin = Nothing
+        Dim handler As Global.TaskPilot.ProjectManager.PluginProjectChangedEventHandler = Sub(p As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin, f As QUAVELOR.TaskPilotPlugin.IProjectFolder) named = p
+        plugins.Add(plugin)
+        AddHandler Global.TaskPilot.ProjectManager.PluginProjectChanged, handler
+        Dim systemFolders As New Global.TaskPilot.SystemTree
+        Try
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.Tree.Nodes
+                If CStr(n.GetValue(0)) = "All Fakes" Then node = n
+            Next
+            Assert.IsNotNull(node, "no folder for the plug-in's item")
+            systemFolders.Tree.FocusedNode = node
+
+            Dim current As Global.TaskPilot.IFolder = Global.TaskPilot.ProjectManager.Instance.CurrentProject
+            Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.PluginFolder, current.SpecialFoldterType)
+            Assert.AreEqual(FakePlugin.ITEM_ID, current.ID)
+            Assert.AreSame(plugin, named)
+            Assert.AreEqual(0, current.ChildTasks.Count)
+
+            Dim folder As Global.TaskPilot.Project = NewRootFolder("Gone")
+            Focus(folder)
+            _Tree.DeleteFolder()
+            Assert.Contains(folder.UID, plugin.Deleted)
+        Finally
+            systemFolders.Dispose()
+            RemoveHandler Global.TaskPilot.ProjectManager.PluginProjectChanged, handler
+            plugins.Remove(plugin)
+        End Try
+    End Sub
+
+#End Region
+
+#Region " FakePlugin "
+
+    ''' <summary>
+    ''' A plug-in with one tree item that records the folders it is told are deleted.
+    ''' </summary>
+    Private Class FakePlugin
+        Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin, QUAVELOR.TaskPilotPlugin.ITreeItem
+
+        Public Const ITEM_ID As String = "5F0C3D2A-0000-4000-8000-000000000001"
+        Public Deleted As New ArrayList
+
+        Public Event ItemUpdated(ByVal item As Object) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ItemUpdated
+        Public Event ItemCountChanged(ByVal sender As QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin, ByVal count As Integer) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ItemCountChanged
+        Public Event ItemDeleted(ByVal item As Object) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ItemDeleted
+        Public Event ItemAdded(ByVal item As Object) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ItemAdded
+
+        Public Sub LoadPlugin(ByVal mainApplication As QUAVELOR.TaskPilotPlugin.IMainApplication, ByVal pluginFolderPath As String, ByVal data As QUAVELOR.TaskPilotPlugin.ITaskPilotData, ByVal lookAndFeel As QUAVELOR.TaskPilotPlugin.TaskLookAndFeel, ByVal OutlookManager As QUAVELOR.TaskPilotPlugin.IOutlookManager) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.LoadPlugin
+        End Sub
+        Public ReadOnly Property TabName() As String Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.TabName
+            Get
+                Return "Fakes"
+            End Get
+        End Property
+        Public ReadOnly Property TabControl() As System.Windows.Forms.Control Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.TabControl
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public ReadOnly Property TabImage() As System.Drawing.Image Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.TabImage
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public ReadOnly Property [Namespace]() As String Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.Namespace
+            Get
+                Return "Fakes"
+            End Get
+        End Property
+        Public ReadOnly Property SystemTreeItems() As QUAVELOR.TaskPilotPlugin.ITreeItem() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.SystemTreeItems
+            Get
+                Return New QUAVELOR.TaskPilotPlugin.ITreeItem() {Me}
+            End Get
+        End Property
+        Public ReadOnly Property PluginKey() As Guid Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.PluginKey
+            Get
+                Return New Guid(ITEM_ID)
+            End Get
+        End Property
+        Public ReadOnly Property ItemCount() As Integer Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ItemCount
+            Get
+                Return 0
+            End Get
+        End Property
+        Public Sub DatabaseOpened() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.DatabaseOpened
+        End Sub
+        Public Sub DatabaseClosed() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.DatabaseClosed
+        End Sub
+        Public Sub TabHasFocus(ByVal folder As QUAVELOR.TaskPilotPlugin.IProjectFolder) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.TabHasFocus
+        End Sub
+        Public Sub TabLostFocus() Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.TabLostFocus
+        End Sub
+        Public Sub FolderChanged(ByVal folder As QUAVELOR.TaskPilotPlugin.IProjectFolder) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.FolderChanged
+        End Sub
+        Public Sub ParentItemDeleting(ByVal key As String) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.ParentItemDeleting
+            Deleted.Add(key)
+        End Sub
+        Public Sub BarManagerController(ByVal bar As DevExpress.XtraBars.BarAndDockingController, ByVal toolTip As DevExpress.Utils.ToolTipController) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.BarManagerController
+        End Sub
+        Public Sub LookAndFeelChangedHandler(ByVal lookAndFeel As QUAVELOR.TaskPilotPlugin.TaskLookAndFeel) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.LookAndFeelChangedHandler
+        End Sub
+
+        Public ReadOnly Property IsActionFolder() As Boolean Implements QUAVELOR.TaskPilotPlugin.ITreeItem.IsActionFolder
+            Get
+                Return True
+            End Get
+        End Property
+        Public ReadOnly Property ParentKey() As String Implements QUAVELOR.TaskPilotPlugin.ITreeItem.ParentKey
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public ReadOnly Property ID() As String Implements QUAVELOR.TaskPilotPlugin.ITreeItem.ID
+            Get
+                Return ITEM_ID
+            End Get
+        End Property
+        Public ReadOnly Property Title() As String Implements QUAVELOR.TaskPilotPlugin.ITreeItem.Title
+            Get
+                Return "All Fakes"
+            End Get
+        End Property
+        Public ReadOnly Property CustomImage() As System.Drawing.Image Implements QUAVELOR.TaskPilotPlugin.ITreeItem.CustomImage
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public ReadOnly Property SortOrder() As Integer Implements QUAVELOR.TaskPilotPlugin.ITreeItem.SortOrder
+            Get
+                Return 0
+            End Get
+        End Property
+    End Class
+
+#End Region
+
+End Class

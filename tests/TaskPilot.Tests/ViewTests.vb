@@ -1,0 +1,265 @@
+''' <summary>
+''' The views of the task list (jobs 46-50 and 52): all tasks, the Master List, the due-date
+''' views, completed and uncompleted, a date range, the owner, status and priority folders of the
+''' system tree and the calendar tab. Each view is loaded through the task list's own LoadFolder,
+''' which runs DB4's query for the folder's type, on nine tasks made in the test with different
+''' due, start, completion and creation dates, priorities, owners and statuses; each list must
+''' hold exactly the tasks that match. The list sits on a shown window (xvfb-run).
+''' </summary>
+<TestFixture(), Apartment(System.Threading.ApartmentState.STA)> _
+Public Class ViewTests
+
+    Private _DatabasePath As String
+    Private _Window As System.Windows.Forms.Form
+    Private _List As TaskTreeList
+    Private _Folder As Project
+    Private _Ann, _Bob, _Waiting As Category
+
+#Region " Set up "
+
+    ''' <summary>
+    ''' A folder "Work" with seven tasks and the Master List with two. Today's task is due at the
+    ''' day's last second, so it is not yet past due whenever the test runs.
+    ''' </summary>
+    <SetUp()> _
+    Public Sub MakeDatabaseAndList()
+        Dim today As Date = Date.Today
+
+        ' Named before the file opens, as the workspace tests do.
+        _Folder = New Project
+        _Folder.Name = "Work"
+
+        _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "ViewTests-" & Guid.NewGuid().ToString("N") & ".tpt")
+        DB4.Instance.OpenNew(_DatabasePath)
+        GetType(TaskTreeList).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New DatabaseSettings)
+        FilterManager.Instance.Clear()
+        DB4.Instance.Save(_Folder)
+
+        _Ann = StoredCategory("Ann", eCategoryType.Owner)
+        _Bob = StoredCategory("Bob", eCategoryType.Owner)
+        _Waiting = StoredCategory("Waiting", eCategoryType.Status)
+        CategoryManager.Reset()
+
+        StoredTask("Due today", _Folder.UID, today.AddDays(1).AddSeconds(-1), Date.MinValue, today.AddDays(-10), 3, owner:=_Ann)
+        StoredTask("Due in 3 days", _Folder.UID, today.AddDays(3).AddHours(12), Date.MinValue, today.AddDays(-3), 2, status:=_Waiting, start:=today)
+        StoredTask("Due in 20 days", _Folder.UID, today.AddDays(20), Date.MinValue, today, 1, owner:=_Bob)
+        StoredTask("Due in 40 days", _Folder.UID, today.AddDays(40), Date.MinValue, today.AddDays(-40), 4)
+        StoredTask("Overdue", _Folder.UID, today.AddDays(-2), Date.MinValue, today.AddDays(-20), 3, status:=_Waiting)
+        StoredTask("Done late", _Folder.UID, today.AddDays(-5), today.AddDays(-1), today.AddDays(-30), 3, start:=today.AddDays(-6))
+        StoredTask("Done on time", Nothing, today, today, today.AddDays(-2), 0)
+        StoredTask("Loose", Nothing, Date.MinValue, Date.MinValue, today.AddDays(-1), 0, owner:=_Ann)
+        StoredTask("Loose due soon", Nothing, today.AddDays(1), Date.MinValue, today.AddDays(-5), 2)
+
+        _Window = New System.Windows.Forms.Form
+        _Window.Size = New System.Drawing.Size(900, 600)
+        _List = New TaskTreeList
+        _List.Dock = System.Windows.Forms.DockStyle.Fill
+        _Window.Controls.Add(_List)
+        _Window.Show()
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    <TearDown()> _
+    Public Sub RemoveDatabase()
+        If _Window IsNot Nothing Then
+            _Window.Close()
+            _Window.Dispose()
+        End If
+        DB4.Instance.Close()
+        CategoryManager.Reset()
+        Try
+            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
+        Catch ex As IO.IOException
+        End Try
+    End Sub
+
+    Private Function StoredCategory(ByVal title As String, ByVal catType As eCategoryType) As Category
+        Dim c As New Category
+        c.UID = Guid.NewGuid().ToString()
+        c.Title = title
+        c.CatType = catType
+        DB4.Instance.Save(c)
+        Return c
+    End Function
+
+    ''' <summary>
+    ''' A stored task, filled as a loaded one so that no completion rule or list event runs;
+    ''' a completion date makes it a checked task.
+    ''' </summary>
+    Private Function StoredTask(ByVal name As String, ByVal folderUID As String, ByVal due As Date, ByVal completed As Date, ByVal created As Date, ByVal priority As Integer, _
+                                Optional ByVal owner As Category = Nothing, Optional ByVal status As Category = Nothing, Optional ByVal start As Date = Nothing) As Task
+        Dim t As New Task
+        t.LoadingExisting = True
+        t.Name = name
+        t.FolderUID = folderUID
+        t.DueDate = due
+        t.Completed = completed
+        t.Checked = completed <> Date.MinValue
+        t.Created = created
+        t.Priority = priority
+        t.StartDate = start
+        If owner IsNot Nothing Then t.Owner = owner.UID
+        If status IsNot Nothing Then t.Status = status.UID
+        t.LoadingExisting = False
+        DB4.Instance.Save(t)
+        Return t
+    End Function
+
+    ''' <summary>
+    ''' The names of the tasks the list shows for a system folder of this type, sorted.
+    ''' </summary>
+    Private Function Listed(ByVal folderType As QUAVELOR.TaskPilotPlugin.eSpecialFolderType, Optional ByVal id As String = Nothing) As String
+        _List.LoadFolder(New SpecialProject(id, "View", folderType))
+        Return Names(_List.Tasks)
+    End Function
+
+    Private Shared Function Names(ByVal tasks As IEnumerable) As String
+        Dim list As New ArrayList
+        For Each t As Task In tasks
+            list.Add(t.Name)
+        Next
+        list.Sort()
+        Return String.Join(", ", CType(list.ToArray(GetType(String)), String()))
+    End Function
+
+#End Region
+
+    ''' <summary>Job 46: All Tasks lists every task of the database.</summary>
+    <Test()> _
+    Public Sub Job46_AllTasks()
+        Assert.AreEqual("Done late, Done on time, Due in 20 days, Due in 3 days, Due in 40 days, Due today, Loose, Loose due soon, Overdue", _
+            Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks))
+    End Sub
+
+    ''' <summary>Job 46: the Master List lists the tasks of no folder.</summary>
+    <Test()> _
+    Public Sub Job46_MasterList()
+        Assert.AreEqual("Done on time, Loose, Loose due soon", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
+    End Sub
+
+    ''' <summary>Job 47: Today's Tasks lists the open tasks due today, not the completed one.</summary>
+    <Test()> _
+    Public Sub Job47_DueToday()
+        Assert.AreEqual("Due today", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.DueDate_Today))
+    End Sub
+
+    ''' <summary>Job 47: Next 7 Days lists the open tasks due from today to the sixth day on.</summary>
+    <Test()> _
+    Public Sub Job47_Next7Days()
+        Assert.AreEqual("Due in 3 days, Due today, Loose due soon", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.DueDate_ThisWeek))
+    End Sub
+
+    ''' <summary>Job 47: Next 30 Days reaches the task due in 20 days, not the one in 40.</summary>
+    <Test()> _
+    Public Sub Job47_Next30Days()
+        Assert.AreEqual("Due in 20 days, Due in 3 days, Due today, Loose due soon", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.DueDate_ThisMonth))
+    End Sub
+
+    ''' <summary>Job 47: Past Due lists the open tasks whose due time has passed.</summary>
+    <Test()> _
+    Public Sub Job47_PastDue()
+        Assert.AreEqual("Overdue", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.DueDate_PastDue))
+    End Sub
+
+    ''' <summary>Job 48: Completed Tasks lists the checked tasks of every folder.</summary>
+    <Test()> _
+    Public Sub Job48_Completed()
+        Assert.AreEqual("Done late, Done on time", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Completed))
+    End Sub
+
+    ''' <summary>Job 48: Uncompleted Tasks lists the open ones, with or without a due date.</summary>
+    <Test()> _
+    Public Sub Job48_Uncompleted()
+        Assert.AreEqual("Due in 20 days, Due in 3 days, Due in 40 days, Due today, Loose, Loose due soon, Overdue", _
+            Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.UnCompleted))
+    End Sub
+
+    ''' <summary>
+    ''' Job 49: the Date Range panel lists the tasks due, completed or created on the days picked,
+    ''' and marks in its navigator the days that have tasks of the chosen date type.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job49_DateRangeByDueCompletedAndCreatedDate()
+        Dim today As Date = Date.Today
+        _List.ShowDateRange(True)
+
+        _List.cboDateType.SelectedIndex = 0
+        ' The navigator marks the due dates of the six open tasks that have one; the range is
+        ' picked backwards, from its last day.
+        Assert.AreEqual(6, _List._ReminderStorage.Appointments.Count)
+        _List.ViewDateRange(today.AddDays(3), today.AddDays(-5))
+        Assert.AreEqual("Due in 3 days, Due today, Loose due soon, Overdue", Names(_List.Tasks))
+
+        _List.cboDateType.SelectedIndex = 1
+        Assert.AreEqual(2, _List._ReminderStorage.Appointments.Count)
+        _List.ViewDateRange(today.AddDays(-1), today.AddDays(-1))
+        Assert.AreEqual("Done late", Names(_List.Tasks))
+
+        _List.cboDateType.SelectedIndex = 2
+        _List.ViewDateRange(today.AddDays(-3), today)
+        Assert.AreEqual("Done on time, Due in 20 days, Due in 3 days, Loose", Names(_List.Tasks))
+
+        _List.ShowDateRange(False)
+        Assert.AreNotEqual(DevExpress.XtraBars.Docking.DockVisibility.Visible, _List.dockDateRange.Visibility)
+    End Sub
+
+    ''' <summary>
+    ''' Job 50: the system folders of an owner and of a status list that owner's or status's
+    ''' tasks, whatever their folder; a priority folder lists the tasks of that priority.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job50_OwnerStatusAndPriorityFolders()
+        Assert.AreEqual("Due today, Loose", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Owner, _Ann.UID))
+        Assert.AreEqual("Due in 20 days", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Owner, _Bob.UID))
+        Assert.AreEqual("Due in 3 days, Overdue", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Status, _Waiting.UID))
+        Assert.AreEqual("Done late, Due today, Overdue", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Priority_High))
+        Assert.AreEqual("Due in 40 days", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Priority_Urgent))
+        Assert.AreEqual("Due in 20 days", Listed(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Priority_Low))
+    End Sub
+
+    ''' <summary>
+    ''' Job 52: the Calendar tab shows the listed tasks as appointments from their start date to
+    ''' their completion (an open task on its start day), in the view chosen in its combo.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_CalendarShowsTasksFromStartToCompletion()
+        Dim today As Date = Date.Today
+        _List.LoadFolder(_Folder)
+        ' The list moves into the Tree View tab, beside the Calendar tab, once the window is up.
+        Dim waited As Date = Date.Now
+        Do While Not _List.tabMain.IsHandleCreated AndAlso Date.Now < waited.AddSeconds(10)
+            System.Windows.Forms.Application.DoEvents()
+            System.Threading.Thread.Sleep(20)
+        Loop
+        _List.tabMain.SelectedTabPage = _List.tabCalendar
+        System.Windows.Forms.Application.DoEvents()
+
+        Dim storage As DevExpress.XtraScheduler.SchedulerStorage = _List.calStorage
+        Assert.AreEqual(Names(_List.Tasks), Subjects(storage.Appointments.Items))
+        Assert.AreEqual("Due in 3 days", Subjects(storage.GetAppointments(today, today.AddDays(1))))
+        Assert.AreEqual("Done late", Subjects(storage.GetAppointments(today.AddDays(-3), today.AddDays(-2))))
+        Assert.AreEqual("", Subjects(storage.GetAppointments(today.AddDays(4), today.AddDays(60))))
+
+        _List.cboCalViewType.SelectedIndex = 2
+        Assert.AreEqual(DevExpress.XtraScheduler.SchedulerViewType.Month, _List.cal.ActiveViewType)
+        _List.cboCalViewType.SelectedIndex = 0
+        Assert.AreEqual(DevExpress.XtraScheduler.SchedulerViewType.Day, _List.cal.ActiveViewType)
+
+        ' A folder chosen while the calendar is shown replaces its appointments.
+        _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
+        Assert.AreEqual("Done on time, Loose, Loose due soon", Subjects(storage.Appointments.Items))
+    End Sub
+
+    ''' <summary>
+    ''' The subjects (task names) of the appointments, sorted.
+    ''' </summary>
+    Private Shared Function Subjects(ByVal appointments As IEnumerable) As String
+        Dim list As New ArrayList
+        For Each a As DevExpress.XtraScheduler.Appointment In appointments
+            list.Add(a.Subject)
+        Next
+        list.Sort()
+        Return String.Join(", ", CType(list.ToArray(GetType(String)), String()))
+    End Function
+
+End Class
