@@ -49,6 +49,9 @@ Module Program
             validator.ValidateLicense()
         End If
 
+        ' Closing the main window ends the program, also while other top-level windows (the
+        ' splash, the message notifier) still exist, which keep Mono's message loop alive.
+        AddHandler mainWindow.FormClosed, Sub(sender As Object, e As FormClosedEventArgs) Application.ExitThread()
         Application.Run(mainWindow)
     End Sub
 
