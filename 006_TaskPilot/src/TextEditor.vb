@@ -117,17 +117,6 @@ Public Class TextEditor
         _HasChanged = False
     End Sub
 
-    ''' <summary>
-    ''' Switches one font style on the selection, or on what is typed next when nothing is
-    ''' selected.
-    ''' </summary>
-    Private Sub ToggleStyle(ByVal style As FontStyle)
-        Dim f As Font = textControl1.SelectionFont
-        If f Is Nothing Then f = textControl1.Font
-        textControl1.SelectionFont = New Font(f, f.Style Xor style)
-        _HasChanged = True
-        Me.OnTextChanged(EventArgs.Empty)
-    End Sub
 #End Region
 
 #Region " Event Handlers "
@@ -141,24 +130,6 @@ Public Class TextEditor
         Me.OnTextChanged(EventArgs.Empty)
     End Sub
 
-    ''' <summary>
-    ''' Ctrl+B, Ctrl+I and Ctrl+U set bold, italic and underline, as in word processors.
-    ''' </summary>
-    Private Sub textControl1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles textControl1.KeyDown
-        If Not e.Control OrElse e.Alt OrElse e.Shift Then Exit Sub
-        Select Case e.KeyCode
-            Case Keys.B
-                ToggleStyle(FontStyle.Bold)
-            Case Keys.I
-                ToggleStyle(FontStyle.Italic)
-            Case Keys.U
-                ToggleStyle(FontStyle.Underline)
-            Case Else
-                Exit Sub
-        End Select
-        e.Handled = True
-        e.SuppressKeyPress = True
-    End Sub
 #End Region
 
 End Class
