@@ -1,7 +1,5 @@
 Public Class BulkAddFolders
     Inherits BaseForm
-    Private Declare Function ReleaseCapture Lib "user32" Alias "ReleaseCapture" () As Int32
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
     Const WM_NCLBUTTONDOWN As Integer = &HA1
     Const HTCAPTION As Integer = 2
 

@@ -17,8 +17,6 @@ Partial Public Class DBProperties
     Dim _Loading As Boolean = True
     Private Const WM_NCLBUTTONDOWN As Int32 = &HA1 'Used For Move Form
     Private Const HTCAPTION As Int32 = 2
-    Private Declare Function ReleaseCapture Lib "user32" () As Int32
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
 
     Private Sub iconPicker1_ImageSelected(ByVal image As System.Drawing.Image) Handles iconPicker1.ImageSelected
         Me.picTaskDefault.Image = image

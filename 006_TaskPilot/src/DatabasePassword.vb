@@ -75,8 +75,6 @@ Partial Public Class DatabasePassword
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private Const HTCAPTION As Integer = 2
 
-    Private Declare Function ReleaseCapture Lib "user32" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 #End Region
 
     Private Sub DatabasePassword_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

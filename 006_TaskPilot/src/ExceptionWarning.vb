@@ -25,8 +25,6 @@ Partial Public Class ExceptionWarning
 #Region "Variables"
     Private Const WM_NCLBUTTONDOWN As Int32 = &HA1
     Private Const HTCAPTION As Int32 = 2
-    Private Declare Function ReleaseCapture Lib "user32" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 #End Region
 
 #Region "Methods"

@@ -1,7 +1,6 @@
 ''' <summary>
-''' Written for this build: the two window calls by which the captionless dialogs (About,
-''' DemoWizard, ManualActivationEditor, UnlockCurrentLicense, Notifier) let a press on their
-''' header move the window. ReleaseCapture and SendMessage(WM_NCLBUTTONDOWN, HTCAPTION) hand
+''' The two window calls by which the captionless dialogs (About, RegForm, SyncDB, TaskSorter and
+''' the others that drag by their header) let a press on their header move the window. ReleaseCapture and SendMessage(WM_NCLBUTTONDOWN, HTCAPTION) hand
 ''' the press to the window manager as if the title bar had been pressed. Where the window
 ''' library is missing (under Mono there is no user32), the press stays with the control and the
 ''' form follows the cursor here until the left button is let go, as the header control

@@ -2,8 +2,6 @@ Public Class OutlookTaskSelector
 
     Private Const WM_NCLBUTTONDOWN As Int32 = &HA1
     Private Const HTCAPTION As Int32 = 2
-    Private Declare Function ReleaseCapture Lib "user32" () As Int32
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
     ''' <summary>
     ''' ReleaseCapture first frees the mouse from the label; WM_NCLBUTTONDOWN with HTCAPTION then
     ''' makes Windows treat the press as on the caption and move the form.

@@ -9,12 +9,7 @@ Public Class RecurringTaskEditor
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private Const HTCAPTION As Integer = 2
 
-    Private Declare Function ReleaseCapture Lib "user32" Alias _
-    "ReleaseCapture" () As Integer
 
-    Private Declare Function SendMessage Lib "user32" Alias _
-    "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, _
-    ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     Private Sub picPictureBox1_MouseDown(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.MouseEventArgs) Handles _

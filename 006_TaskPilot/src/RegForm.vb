@@ -14,8 +14,6 @@ Public Class RegForm
 #Region "Windows API Calls"
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private Const HTCAPTION As Integer = 2
-    Private Declare Function ReleaseCapture Lib "user32" Alias "ReleaseCapture" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 #End Region
 
     Private _Counter As Integer = 5

@@ -9,8 +9,6 @@ Public Class SyncDB
 		InitializeComponent()
 	End Sub
 
-   Private Declare Function ReleaseCapture Lib "user32" Alias "ReleaseCapture" () As Integer
-   Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
    Private Const WM_NCLBUTTONDOWN As Integer = 161
    Private Const HTCAPTION As Integer = 2
 

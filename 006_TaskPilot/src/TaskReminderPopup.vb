@@ -32,9 +32,6 @@ Public Class TaskReminderPopup
   End Sub
 
 #Region "   Screen Dragging"
-  Private Declare Function ReleaseCapture Lib "user32" () As Integer
-  Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, _
-      ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
 
   Private Const WM_NCLBUTTONDOWN As Int32 = &HA1
   Private Const HTCAPTION As Int32 = 2

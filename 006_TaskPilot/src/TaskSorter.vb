@@ -290,8 +290,6 @@ Public Class TaskSorter
         End If
     End Sub
 
-    Private Declare Function ReleaseCapture Lib "user32" () As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 #End Region
 #Region "Wizard Handlers"
 
