@@ -18,10 +18,6 @@ Public Class Encryption
     Public Shared Function EncryptData(ByVal dataToEncrypt As String) As String
         Return DesText.Encrypt(dataToEncrypt, encryptionKey, encryptionIV)
     End Function
-
-    Public Shared Function DecryptData(ByVal dataToDecrypt As String) As String
-        Return DesText.Decrypt(dataToDecrypt, encryptionKey, encryptionIV)
-    End Function
 End Class
 
 ''' <summary>
@@ -35,10 +31,6 @@ Public Class Encryption2
     Public Shared Function EncryptData(ByVal dataToEncrypt As String) As String
         Return DesText.Encrypt(dataToEncrypt, encryptionKey, encryptionIV)
     End Function
-
-    Public Shared Function DecryptData(ByVal dataToDecrypt As String) As String
-        Return DesText.Decrypt(dataToDecrypt, encryptionKey, encryptionIV)
-    End Function
 End Class
 
 ''' <summary>
@@ -48,10 +40,6 @@ End Class
 Public Class Encryption3
     Private Const encryptionKey As String = "TPENC3KY"
     Private Const encryptionIV As String = "TPENC3IV"
-
-    Public Shared Function EncryptData(ByVal dataToEncrypt As String) As String
-        Return DesText.Encrypt(dataToEncrypt, encryptionKey, encryptionIV)
-    End Function
 
     Public Shared Function DecryptData(ByVal dataToDecrypt As String) As String
         Return DesText.Decrypt(dataToDecrypt, encryptionKey, encryptionIV)

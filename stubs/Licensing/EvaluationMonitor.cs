@@ -16,13 +16,8 @@ namespace Licensing
 
         /// <summary>Opens the evaluation record of the product and counts this run as one use.</summary>
         public EvaluationMonitor(string productId)
-            : this(productId, Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Evaluation"))
         {
-        }
-
-        /// <summary>As above, with the record kept in the given folder.</summary>
-        public EvaluationMonitor(string productId, string folder)
-        {
+            string folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Evaluation");
             if (string.IsNullOrEmpty(productId)) throw new ArgumentNullException("productId");
             foreach (char c in Path.GetInvalidFileNameChars()) productId = productId.Replace(c, '_');
             _file = Path.Combine(folder, productId + ".eval");

@@ -458,7 +458,7 @@ Public Class ToolsAndHelpTests
     ''' </summary>
     <Test()> _
     Public Sub RegistrationRefusesAMadeUpKeyAndTheTrialExpires()
-        GlobalVariables.evalMon = New Licensing.EvaluationMonitor("ToolsAndHelpTests", _Folder)
+        GlobalVariables.evalMon = New Licensing.EvaluationMonitor("ToolsAndHelpTests-" & Guid.NewGuid.ToString("N"))
         GlobalVariables.Applicense = Nothing
         [Global].applicationSettings.Item("REGISTRATION_DAYS_IN_USE") = 0
         [Global].applicationSettings.Item("TRIAL_EXPIRED") = False
