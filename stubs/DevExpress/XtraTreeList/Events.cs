@@ -27,45 +27,11 @@ namespace DevExpress.XtraTreeList {
 	}
 	public delegate void NodeEventHandler(object sender, NodeEventArgs e);
 
-	public class BeforeFocusNodeEventArgs : NodeEventArgs {
-		public BeforeFocusNodeEventArgs(TreeListNode oldNode, TreeListNode node) : base(node) { OldNode = oldNode; CanFocus = true; }
-		public TreeListNode OldNode { get; private set; }
-		public bool CanFocus { get; set; }
-	}
-	public delegate void BeforeFocusNodeEventHandler(object sender, BeforeFocusNodeEventArgs e);
-
 	public class FocusedNodeChangedEventArgs : NodeEventArgs {
 		public FocusedNodeChangedEventArgs(TreeListNode oldNode, TreeListNode node) : base(node) { OldNode = oldNode; }
 		public TreeListNode OldNode { get; private set; }
 	}
 	public delegate void FocusedNodeChangedEventHandler(object sender, FocusedNodeChangedEventArgs e);
-
-	public class FocusedColumnChangedEventArgs : EventArgs {
-		public FocusedColumnChangedEventArgs(TreeListColumn oldColumn, TreeListColumn column) { OldColumn = oldColumn; Column = column; }
-		public TreeListColumn OldColumn { get; private set; }
-		public TreeListColumn Column { get; private set; }
-	}
-	public delegate void FocusedColumnChangedEventHandler(object sender, FocusedColumnChangedEventArgs e);
-
-	public class BeforeExpandEventArgs : NodeEventArgs {
-		public BeforeExpandEventArgs(TreeListNode node) : base(node) { CanExpand = true; }
-		public bool CanExpand { get; set; }
-	}
-	public delegate void BeforeExpandEventHandler(object sender, BeforeExpandEventArgs e);
-
-	public class BeforeCollapseEventArgs : NodeEventArgs {
-		public BeforeCollapseEventArgs(TreeListNode node) : base(node) { CanCollapse = true; }
-		public bool CanCollapse { get; set; }
-	}
-	public delegate void BeforeCollapseEventHandler(object sender, BeforeCollapseEventArgs e);
-
-	public class CheckNodeEventArgs : NodeEventArgs {
-		public CheckNodeEventArgs(TreeListNode node, CheckState prevState, CheckState state) : base(node) { PrevState = prevState; State = state; CanCheck = true; }
-		public CheckState PrevState { get; private set; }
-		public CheckState State { get; set; }
-		public bool CanCheck { get; set; }
-	}
-	public delegate void CheckNodeEventHandler(object sender, CheckNodeEventArgs e);
 
 	public class CellValueChangedEventArgs : NodeEventArgs {
 		public CellValueChangedEventArgs(TreeListColumn column, TreeListNode node, object value) : base(node) { Column = column; Value = value; }
@@ -73,19 +39,6 @@ namespace DevExpress.XtraTreeList {
 		public object Value { get; private set; }
 	}
 	public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
-
-	/// <summary>Image index of a node's state image (GetStateImage) or select image (GetSelectImage); a handler may change it.</summary>
-	public class GetStateImageEventArgs : NodeEventArgs {
-		public GetStateImageEventArgs(TreeListNode node, int imageIndex) : base(node) { NodeImageIndex = imageIndex; }
-		public int NodeImageIndex { get; set; }
-	}
-	public delegate void GetStateImageEventHandler(object sender, GetStateImageEventArgs e);
-
-	public class GetSelectImageEventArgs : GetStateImageEventArgs {
-		public GetSelectImageEventArgs(TreeListNode node, bool focusedNode, int imageIndex) : base(node, imageIndex) { FocusedNode = focusedNode; }
-		public bool FocusedNode { get; private set; }
-	}
-	public delegate void GetSelectImageEventHandler(object sender, GetSelectImageEventArgs e);
 
 	/// <summary>The appearance one cell is drawn with; a handler changes it (NodeCellStyle).</summary>
 	public class GetCustomNodeCellStyleEventArgs : NodeEventArgs {
@@ -131,18 +84,4 @@ namespace DevExpress.XtraTreeList {
 	}
 	public delegate void CustomDrawNodeImagesEventHandler(object sender, CustomDrawNodeImagesEventArgs e);
 
-	/// <summary>Comparison of two nodes while sorting; Result comes in with the tree's own answer and a handler may replace it.</summary>
-	public class CompareNodeValuesEventArgs : EventArgs {
-		public CompareNodeValuesEventArgs(TreeListNode node1, TreeListNode node2, object value1, object value2, TreeListColumn column, SortOrder sortOrder, int result) {
-			Node1 = node1; Node2 = node2; NodeValue1 = value1; NodeValue2 = value2; Column = column; SortOrder = sortOrder; Result = result;
-		}
-		public TreeListNode Node1 { get; private set; }
-		public TreeListNode Node2 { get; private set; }
-		public object NodeValue1 { get; private set; }
-		public object NodeValue2 { get; private set; }
-		public TreeListColumn Column { get; private set; }
-		public SortOrder SortOrder { get; private set; }
-		public int Result { get; set; }
-	}
-	public delegate void CompareNodeValuesEventHandler(object sender, CompareNodeValuesEventArgs e);
 }

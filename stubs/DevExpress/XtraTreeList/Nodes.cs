@@ -25,7 +25,6 @@ namespace DevExpress.XtraTreeList.Nodes {
 		public TreeListNodes Nodes { get; private set; }
 		public TreeListNodes Owner { get { return owner; } }
 		public TreeListNode ParentNode { get { return owner == null ? null : owner.ParentNode; } }
-		public TreeListNode RootNode { get { TreeListNode n = this; while(n.ParentNode != null) n = n.ParentNode; return n; } }
 		public int Level { get { int l = 0; for(TreeListNode p = ParentNode; p != null; p = p.ParentNode) l++; return l; } }
 		public bool HasChildren { get { return Nodes.Count > 0; } }
 		public bool Expanded { get { return expanded; } set { TreeList.SetExpanded(this, value); } }
