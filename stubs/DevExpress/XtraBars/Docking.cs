@@ -19,11 +19,6 @@ namespace DevExpress.XtraBars.Docking {
 		public DockPanelEventArgs(DockPanel panel) { Panel = panel; }
 		public DockPanel Panel { get; private set; }
 	}
-	public delegate void DockPanelCancelEventHandler(object sender, DockPanelCancelEventArgs e);
-	public class DockPanelCancelEventArgs : DockPanelEventArgs {
-		public DockPanelCancelEventArgs(DockPanel panel) : base(panel) { }
-		public bool Cancel { get; set; }
-	}
 
 	public class DockingOptions {
 		public bool ShowCloseButton { get; set; } = true;
@@ -117,14 +112,10 @@ namespace DevExpress.XtraBars.Docking {
 				if(Parent != null) Parent.PerformLayout();
 			}
 		}
-		public event DockPanelCancelEventHandler ClosingPanel;
 		public event DockPanelEventHandler ClosedPanel;
 
-		/// <summary>Hides the panel as its close button does, raising ClosingPanel and ClosedPanel.</summary>
+		/// <summary>Hides the panel as its close button does, raising ClosedPanel.</summary>
 		public void Close() {
-			DockPanelCancelEventArgs e = new DockPanelCancelEventArgs(this);
-			if(ClosingPanel != null) ClosingPanel(this, e);
-			if(e.Cancel) return;
 			Visibility = DockVisibility.Hidden;
 			if(ClosedPanel != null) ClosedPanel(this, new DockPanelEventArgs(this));
 		}
