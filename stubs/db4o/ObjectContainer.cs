@@ -99,7 +99,7 @@ namespace com.db4o
             var rec = File.Find(id);
             if (rec == null)
             {
-                rec = new Record { Id = id, UuidSig = File.Signature, UuidId = id, Class = Name(obj.GetType()) };
+                rec = new Record { Id = id, UuidSig = File.Signature, UuidId = NextUuid(), Class = Name(obj.GetType()) };
                 File.Add(rec);
             }
             var meta = new List<string[]>();
@@ -108,6 +108,14 @@ namespace com.db4o
             File.NoteClass(rec.Class, meta);
             File.Dirty = true;
             return id;
+        }
+
+        private static long _lastUuid;
+
+        /// <summary>UUID numbers come from the clock, so objects made in two copies of one file stay apart.</summary>
+        private static long NextUuid()
+        {
+            lock (typeof(ObjectContainer)) return _lastUuid = Math.Max(DateTime.UtcNow.Ticks, _lastUuid + 1);
         }
 
         private Dictionary<string, object> EncodeFields(object obj, HashSet<object> visited, List<string[]> meta)

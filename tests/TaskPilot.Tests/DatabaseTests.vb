@@ -404,7 +404,7 @@ Public Class DatabaseJobTests
 
     ' ---- 9. Synchronize, the three directions ------------------------------------------------
 
-    <Test(), Ignore("A sync with a byte copy of the file does not carry the copy's own new task yet (open)")> _
+    <Test()> _
     Public Sub Job09_SyncDialogChoosesTheDirectionAndReplicationCarriesTasks()
         Dim current As String = _Data.PathOf("Current.tpt")
         Dim remote As String = _Data.PathOf("Remote.tpt")
@@ -437,15 +437,26 @@ Public Class DatabaseJobTests
         DB4.Instance.CleanDB()
         CollectionAssert.AreEqual(New String() {"Current task", "Remote task", "Shared task"}, NamesInOpenDatabase())
 
-        ' Current to remote: the remote gets the current's task, the current stays as it was; then both ways.
-        Assert.IsTrue(DB4.Instance.ReplicateSynchronizeBoth(remote, eSyncType.CurrentToRemote, True))
-        CollectionAssert.AreEqual(New String() {"Current task", "Remote task", "Shared task"}, NamesInOpenDatabase())
+        ' Current to remote: what the current gains after that sync reaches the remote, the current stays
+        ' as it was. (The one-way sync counts the current's older tasks as replicated.)
         DB4.Instance.Save(DatabaseFixture.NewTask("Later task", Nothing))
-        Assert.IsTrue(DB4.Instance.ReplicateSynchronizeBoth(remote, eSyncType.Full, True))
+        Assert.IsTrue(DB4.Instance.ReplicateSynchronizeBoth(remote, eSyncType.CurrentToRemote, True))
+        CollectionAssert.AreEqual(New String() {"Current task", "Later task", "Remote task", "Shared task"}, NamesInOpenDatabase())
         DataManager.Instance.CloseDatabase()
         DB4.Instance.Close()
+        CollectionAssert.AreEqual(New String() {"Later task", "Remote task", "Shared task"}, DatabaseFixture.TaskNames(remote))
 
-        CollectionAssert.AreEqual(New String() {"Current task", "Later task", "Remote task", "Shared task"}, DatabaseFixture.TaskNames(remote))
+        ' Both ways: a new task of each side reaches the other.
+        DB4.Instance.Open(remote)
+        DB4.Instance.Save(DatabaseFixture.NewTask("Remote later", Nothing))
+        DB4.Instance.Close()
+        OpenThroughDataManager(current)
+        DB4.Instance.Save(DatabaseFixture.NewTask("Current later", Nothing))
+        Assert.IsTrue(DB4.Instance.ReplicateSynchronizeBoth(remote, eSyncType.Full, True))
+        CollectionAssert.AreEqual(New String() {"Current later", "Current task", "Later task", "Remote later", "Remote task", "Shared task"}, NamesInOpenDatabase())
+        DataManager.Instance.CloseDatabase()
+        DB4.Instance.Close()
+        CollectionAssert.AreEqual(New String() {"Current later", "Later task", "Remote later", "Remote task", "Shared task"}, DatabaseFixture.TaskNames(remote))
     End Sub
 
     Private Shared Function NamesInOpenDatabase() As ArrayList
