@@ -101,8 +101,6 @@ Partial Public Class MainForm
             btnActivate.Visibility = BarItemVisibility.Never
         End If
 
-        RestoreLayout()
-
         ' Plug-ins load before any database opens, since DatabaseChangedHandler tells every loaded
         ' plug-in that a database was opened.
         GlobalVariables.SplashInfo = "Loading plug-ins..."

@@ -179,6 +179,8 @@ Partial Public Class MainForm
 #Region " PlugIn Handling "
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+        ' After the form's own scaling, so the kept sizes are not scaled again.
+        RestoreLayout()
         InitMostRecentFiles(liMostRecentFiles)
         SetButtons()
 

@@ -1,7 +1,8 @@
 // Stand-in for the vendor's web services that TaskPilot calls through its SOAP proxies
 // (TaskPilotVerifyLicense.License and TaskPilotWebService.taskpilot): a small local SOAP 1.1 server.
 // The licence service knows no licence and refuses every check; the support service stores the
-// feedback and error reports it receives in text files and answers success.
+// feedback and error reports it receives in text files and answers success, and names the latest
+// version on offer from the file version.txt of its data folder.
 // Usage: LocalWebService.exe [port] [data folder]   (defaults: 8731, the current folder)
 using System;
 using System.Globalization;

@@ -21,11 +21,13 @@ namespace LocalWebService
 
         private readonly string _feedbackFile;
         private readonly string _exceptionFile;
+        private readonly string _versionFile;
 
         public Services(string dataFolder)
         {
             _feedbackFile = Path.Combine(dataFolder, "feedback.log");
             _exceptionFile = Path.Combine(dataFolder, "exceptions.log");
+            _versionFile = Path.Combine(dataFolder, "version.txt");
         }
 
         public void Handle(HttpListenerContext context)
@@ -36,7 +38,7 @@ namespace LocalWebService
             {
                 if (request.HttpMethod == "GET")
                 {
-                    Reply(context, 200, "text/plain", "TaskPilot local web services: POST SOAP 1.1 to " + LicensePath + " (VerifyLicense, UnActivateLicense) and " + SupportPath + " (CustomerFeedback, SubmitException).\n");
+                    Reply(context, 200, "text/plain", "TaskPilot local web services: POST SOAP 1.1 to " + LicensePath + " (VerifyLicense, UnActivateLicense) and " + SupportPath + " (CustomerFeedback, SubmitException, LatestVersion).\n");
                     return;
                 }
                 if (request.HttpMethod != "POST")
@@ -64,6 +66,8 @@ namespace LocalWebService
                     result = CustomerFeedback(call);
                 else if (string.Equals(path, SupportPath, StringComparison.OrdinalIgnoreCase) && call.LocalName == "SubmitException")
                     result = SubmitException(call);
+                else if (string.Equals(path, SupportPath, StringComparison.OrdinalIgnoreCase) && call.LocalName == "LatestVersion")
+                    result = LatestVersion();
                 else
                     throw new SoapFault("soap:Client", "No operation " + call.LocalName + " at " + path + ".");
 
@@ -146,6 +150,23 @@ namespace LocalWebService
             Store(_exceptionFile, record.ToString());
             Console.WriteLine("{0} SubmitException: stored in {1}", DateTime.Now.ToString("s"), _exceptionFile);
             return BooleanResponse("SubmitException", true);
+        }
+
+        /// <summary>
+        /// The latest version on offer is the first line of version.txt in the data folder, a file a
+        /// user can edit; without it the service offers none (an empty answer).
+        /// </summary>
+        private string LatestVersion()
+        {
+            string version = "";
+            if (File.Exists(_versionFile))
+            {
+                string[] lines = File.ReadAllLines(_versionFile);
+                if (lines.Length > 0) version = lines[0].Trim();
+            }
+            Console.WriteLine("{0} LatestVersion: \"{1}\"", DateTime.Now.ToString("s"), version);
+            return "<LatestVersionResponse xmlns=\"" + Ns + "\"><LatestVersionResult>" + Escape(version)
+                + "</LatestVersionResult></LatestVersionResponse>";
         }
 
         private static string BooleanResponse(string operation, bool value)

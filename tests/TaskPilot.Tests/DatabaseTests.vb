@@ -718,6 +718,23 @@ Public Class DatabaseMainWindowTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
+    ''' put back by the next window (RestoreLayout).
+    ''' </summary>
+    <Test()> _
+    Public Sub FolderPanelsComeBackAtTheWidthTheyWereLeftAt()
+        DataManager.Instance.OpenDatabase(_Data.PathOf("Last.tpt"))
+        DatabaseFixture.Pump(200)
+        _Window.panelContainer1.Width = 300
+        _Window.Close()
+        _Window.Dispose()
+        _Window = New MainForm
+        _Window.Show()
+        DatabaseFixture.Pump(500)
+        Assert.AreEqual(300, _Window.panelContainer1.Width)
+    End Sub
+
     <Test()> _
     Public Sub Job05_SaveAsWorksOnTheCopyAndSaveAsTemplateKeepsTheDatabase()
         Dim file As String = _Data.PathOf("Original.tpt")

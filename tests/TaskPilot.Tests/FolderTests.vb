@@ -282,7 +282,10 @@ Public Class FolderTests
     Public Sub AddDocumentOfTheFolderMenuStoresTheFileUnderTheFolder()
         Dim folder As Global.TaskPilot.Project = NewRootFolder("Papers")
         Focus(folder)
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "FolderTests-" & Guid.NewGuid().ToString("N") & ".txt")
+        ' In a folder of its own: the file dialog starts in the folder it was last left in.
+        Dim own As String = IO.Path.Combine(IO.Path.GetTempPath(), "FolderTests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(own)
+        Dim file As String = IO.Path.Combine(own, "lease.txt")
         IO.File.WriteAllText(file, "lease, page 2")
         Dim bytes() As Byte = IO.File.ReadAllBytes(file)
         Dim menu As DevExpress.XtraBars.PopupMenu = CType(Member(_Tree, "popupMenu1"), DevExpress.XtraBars.PopupMenu)
@@ -295,7 +298,7 @@ Public Class FolderTests
             CollectionAssert.IsEmpty(answers.Errors)
             Assert.AreEqual(0, answers.Pending)
         End Using
-        IO.File.Delete(file)
+        IO.Directory.Delete(own, True)
 
         StoredFolders()
         Dim docs As Global.TaskPilot.DocumentCollection = Global.TaskPilot.DocumentManager.Instance.GetAllDocs(folder.UID)

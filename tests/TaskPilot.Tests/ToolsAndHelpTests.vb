@@ -326,7 +326,7 @@ Public Class ToolsAndHelpTests
     ''' Job 69: Tools > Get Custom Icons. The image picked in the file dialog is copied into the
     ''' custom icons, which the icon pickers offer from then on.
     ''' </summary>
-    <Test(), Explicit("Hangs in GDI+ under Mono when run after another window test; passes alone (open)")> _
+    <Test()> _
     Public Sub CustomIconsPickedAreOfferedByThePickers()
         Dim icon As String = Path.Combine(_Folder, "tools-" & Guid.NewGuid.ToString("N") & ".png")
         Using bmp As New Drawing.Bitmap(16, 16)
@@ -335,27 +335,13 @@ Public Class ToolsAndHelpTests
         End Using
         Dim before As Integer = Images.GetCustomIcons().Count
 
-        ' The file dialog is answered as a user would: the file's name typed in, then Open.
-        Using closer As New DialogCloser(Function(f)
-                                              If AnswerOK(f) Then Return True
-                                              Dim pending As New Stack(Of Control)
-                                              Dim nameBox As ComboBox = Nothing
-                                              Dim openButton As Button = Nothing
-                                              pending.Push(f)
-                                              While pending.Count > 0
-                                                  For Each c As Control In pending.Pop().Controls
-                                                      If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then nameBox = CType(c, ComboBox)
-                                                      If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Open" Then openButton = CType(c, Button)
-                                                      pending.Push(c)
-                                                  Next
-                                              End While
-                                              If nameBox Is Nothing OrElse openButton Is Nothing Then Return False
-                                              nameBox.Text = icon
-                                              openButton.PerformClick()
-                                              Return True
-                                          End Function)
+        ' The file dialog is answered as a user would: the file's folder, its name typed in, then Open.
+        Using answers As New DialogAnswers
+            answers.AddFile(icon)
+            answers.AddOK()
             Images.CustomizeIcons()
-            CollectionAssert.Contains(closer.Seen, "Notifier", "the icons added are reported")
+            CollectionAssert.IsEmpty(answers.Errors)
+            Assert.AreEqual(0, answers.Pending, "the icons added are reported")
         End Using
 
         Try
@@ -448,6 +434,28 @@ Public Class ToolsAndHelpTests
         StringAssert.Contains("TaskPilot Version History", history.textControl1.Text)
         StringAssert.Contains("Version " & [Global].appInfo.Version, history.textControl1.Text)
         history.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Job 73: Check for Update asks the local web service for the latest version on offer (its
+    ''' version.txt) and tells the user whether it is newer than the running one; with the service
+    ''' gone it says it cannot check.
+    ''' </summary>
+    <Test()> _
+    Public Sub UpdateCheckComparesTheOfferedVersionWithTheRunningOne()
+        Dim port As Integer = StartLocalService()
+        [Global].applicationSettings.Item("SUPPORT_SERVICE_URL") = "http://localhost:" & port & "/TaskPilotWS/taskpilot.asmx"
+        Dim offered As String = Path.Combine(_Folder, "version.txt")
+        Using closer As New DialogCloser(AddressOf AnswerOK)
+            File.WriteAllText(offered, "99.0" & vbLf)
+            Assert.IsTrue(New Updater().CheckForUpdate(False), "a newer version is found")
+            File.WriteAllText(offered, [Global].appInfo.Version)
+            Assert.IsFalse(New Updater().CheckForUpdate(True), "the running version is the latest")
+            _Service.Kill()
+            _Service.WaitForExit(5000)
+            Assert.IsFalse(New Updater().CheckForUpdate(True), "no service, no update")
+            Assert.AreEqual(3, closer.Seen.Count, "each check told the user")
+        End Using
     End Sub
 
     ''' <summary>

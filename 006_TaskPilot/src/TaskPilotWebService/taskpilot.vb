@@ -42,6 +42,18 @@ Namespace TaskPilotWebService
         End Function
 #End Region
 
+#Region " LatestVersion "
+        ''' <summary>
+        ''' The latest version of the program on offer, as "major.minor.build.revision"; empty when
+        ''' the service offers none (Updater).
+        ''' </summary>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("TaskPilotWebService/LatestVersion", RequestNamespace:="TaskPilotWebService", ResponseNamespace:="TaskPilotWebService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
+        Public Function LatestVersion() As String
+            Dim results() As Object = Me.Invoke("LatestVersion", New Object() {})
+            Return CType(results(0), String)
+        End Function
+#End Region
+
 #Region " SubmitException "
         ''' <summary>
         ''' Reports an error the user chose to send. Exceptions sends it in the background and does
