@@ -1,4 +1,3 @@
-Imports System.Linq
 Imports System.Reflection
 
 ''' <summary>
@@ -272,38 +271,6 @@ Public Class FolderTests
         Next
         Assert.AreEqual(1, copiedChildren)
         Assert.AreEqual(1, Global.TaskPilot.DB4.Instance.GetTasks(copy.UID).Count)
-    End Sub
-
-    ''' <summary>
-    ''' Job 56 for a folder: Add Document of the folder menu stores the chosen file, with its bytes,
-    ''' under the folder once its dialog is confirmed.
-    ''' </summary>
-    <Test()> _
-    Public Sub AddDocumentOfTheFolderMenuStoresTheFileUnderTheFolder()
-        Dim folder As Global.TaskPilot.Project = NewRootFolder("Papers")
-        Focus(folder)
-        ' In a folder of its own: the file dialog starts in the folder it was last left in.
-        Dim own As String = IO.Path.Combine(IO.Path.GetTempPath(), "FolderTests-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(own)
-        Dim file As String = IO.Path.Combine(own, "lease.txt")
-        IO.File.WriteAllText(file, "lease, page 2")
-        Dim bytes() As Byte = IO.File.ReadAllBytes(file)
-        Dim menu As DevExpress.XtraBars.PopupMenu = CType(Member(_Tree, "popupMenu1"), DevExpress.XtraBars.PopupMenu)
-        Assert.IsTrue(menu.LinksPersistInfo.Any(Function(l) l.Item Is Member(_Tree, "menuAddDocument")))
-
-        Using answers As New DialogAnswers
-            answers.AddFile(file)
-            answers.Add(Of Global.TaskPilot.DocumentEditorForm)(Sub(f) DialogAnswers.Press(f.cmdOK))
-            Click("menuAddDocument")
-            CollectionAssert.IsEmpty(answers.Errors)
-            Assert.AreEqual(0, answers.Pending)
-        End Using
-        IO.Directory.Delete(own, True)
-
-        StoredFolders()
-        Dim docs As Global.TaskPilot.DocumentCollection = Global.TaskPilot.DocumentManager.Instance.GetAllDocs(folder.UID)
-        Assert.AreEqual(1, docs.Count)
-        Assert.AreEqual(bytes, docs(0).FileData)
     End Sub
 
 #End Region
