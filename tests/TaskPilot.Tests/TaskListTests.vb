@@ -281,6 +281,9 @@ Public Class TaskListTests
         Focus(t)
         Click("menuDueDateNone")
         Assert.AreEqual(Date.MinValue, t.DueDate)
+        ' No due date shows as an empty cell.
+        Dim tree As DevExpress.XtraTreeList.TreeList = CType(Member(_List, "treeList1"), DevExpress.XtraTreeList.TreeList)
+        Assert.AreEqual("", tree.FocusedNode.GetDisplayText("DueDate"))
     End Sub
 
     ''' <summary>Job 38: bold, italic, colours, and clearing them.</summary>

@@ -324,6 +324,10 @@ namespace DevExpress.XtraEditors.Repository {
 		public bool ShowWeekNumbers { get; set; }
 		public DayOfWeek FirstDayOfWeek { get; set; } = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek;
 		protected override Control CreateDefaultEditor() { return new DateEdit(); }
+		/// <summary>The empty date (DateTime.MinValue) shows as the null text.</summary>
+		public override string GetDisplayText(FormatInfo format, object editValue) {
+			return editValue is DateTime && (DateTime)editValue == DateTime.MinValue ? NullText : base.GetDisplayText(format, editValue);
+		}
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemDateEdit s = item as RepositoryItemDateEdit;
