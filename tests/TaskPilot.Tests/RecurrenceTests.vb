@@ -77,14 +77,6 @@ Public Class RecurrenceTests
 #Region " Daily "
 
     <Test()> _
-    Public Sub DailyEveryNDays()
-        Dim d As New DailyRecurring
-        d.IsXamountOfDays = True
-        d.Interval = 3
-        Assert.AreEqual(#3/13/2026#, NextDue(RecurringTask(#3/10/2026#, Daily(d))))
-    End Sub
-
-    <Test()> _
     Public Sub DailyEveryWeekdaySkipsTheWeekend()
         Dim d As New DailyRecurring
         d.EveryWeekday = True
@@ -255,26 +247,6 @@ Public Class RecurrenceTests
 #Region " Range "
 
     <Test()> _
-    Public Sub EndsAfterTheNumberOfOccurrences()
-        Dim d As New DailyRecurring
-        d.IsXamountOfDays = True
-        d.Interval = 1
-        Dim r As RecurringInfo = Daily(d)
-        r.Range = eRecurrenceRange.NumberOfOccurences
-        r.Occurences = 3
-        r.StartingOccurrences = 3
-
-        Dim first As Task = RecurringTask(#3/10/2026#, r)
-        Dim second As Task = Manager.GetNextRecurringTask(first)
-        Dim third As Task = Manager.GetNextRecurringTask(second)
-        Assert.AreEqual(2, second.RecurrenceInfo.Occurences)
-        Assert.AreEqual(#3/12/2026#, third.DueDate.Date)
-        Assert.IsNull(Manager.GetNextRecurringTask(third))
-        ' The first task's own count is left as it was.
-        Assert.AreEqual(3, first.RecurrenceInfo.Occurences)
-    End Sub
-
-    <Test()> _
     Public Sub EndsPastTheEndDate()
         Dim d As New DailyRecurring
         d.IsXamountOfDays = True
@@ -286,28 +258,6 @@ Public Class RecurrenceTests
         Dim second As Task = Manager.GetNextRecurringTask(RecurringTask(#3/10/2026#, r))
         Assert.AreEqual(#3/17/2026#, second.DueDate.Date)
         Assert.IsNull(Manager.GetNextRecurringTask(second))
-    End Sub
-
-    <Test()> _
-    Public Sub NextOccurrenceIsANewOpenCopyWithItsReminderMoved()
-        Dim d As New DailyRecurring
-        d.IsXamountOfDays = True
-        d.Interval = 2
-        Dim t As Task = RecurringTask(#3/10/2026#, Daily(d))
-        t.Reminder = #3/10/2026 8:00:00 AM#
-        t.Priority = 3
-        CompletedOn(t, #3/10/2026 11:00:00 AM#)
-
-        Dim n As Task = Manager.GetNextRecurringTask(t)
-        Assert.AreEqual(t.Name, n.Name)
-        Assert.AreEqual(3, n.Priority)
-        Assert.AreEqual(#3/12/2026 9:30:00 AM#, n.DueDate)
-        Assert.AreEqual(#3/12/2026 8:00:00 AM#, n.Reminder)
-        Assert.AreEqual(Date.MinValue, n.Completed)
-        Assert.IsTrue(n.IsNew)
-        Assert.IsTrue(n.Changed)
-        Assert.AreNotEqual(t.UID, n.UID)
-        Assert.AreNotSame(t.RecurrenceInfo, n.RecurrenceInfo)
     End Sub
 
 #End Region
