@@ -11,14 +11,6 @@ Public Class HelpManager
     Private Const HELP_FILE As String = "TaskPilot.chm"
 #End Region
 
-#Region " Constructors "
-    ''' <summary>
-    ''' Only shared members; nothing to create.
-    ''' </summary>
-    Private Sub New()
-    End Sub
-#End Region
-
 #Region " Properties "
     ''' <summary>
     ''' The full path of the help file in the program's folder. It is built on each call, so it

@@ -21,10 +21,6 @@ Public Class OptionsManager
     ''' </summary>
     Public Shared Event OptionsChanged()
 
-    Private Sub New()
-        'only shared members
-    End Sub
-
 #Region " Look and feel "
 
     ''' <summary>

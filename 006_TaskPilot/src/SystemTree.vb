@@ -131,21 +131,6 @@ Partial Public Class SystemTree
 
 #Region " Properties "
 
-    ''' <summary>
-    ''' The system folder last selected, or Nothing while the folder tree holds the selection.
-    ''' </summary>
-    Public ReadOnly Property SelectedFolder() As Project
-        Get
-            Return _SelectedFolder
-        End Get
-    End Property
-
-    Public ReadOnly Property Tree() As DevExpress.XtraTreeList.TreeList
-        Get
-            Return treeList1
-        End Get
-    End Property
-
     Private ReadOnly Property FolderOpen() As Image
         Get
             If _FolderOpen Is Nothing Then

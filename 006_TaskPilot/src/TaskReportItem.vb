@@ -12,11 +12,6 @@ Public Class TaskReportItem
 #Region " Constructors "
     Public Sub New()
     End Sub
-
-    Public Sub New(ByVal item As Task, ByVal level As Integer)
-        _Task = item
-        _Level = level
-    End Sub
 #End Region
 
 #Region " Properties "

@@ -182,12 +182,6 @@ Partial Public Class TaskTreeList
         End Get
     End Property
 
-    Public ReadOnly Property Tree() As DevExpress.XtraTreeList.TreeList
-        Get
-            Return Me.treeList1
-        End Get
-    End Property
-
     ''' <summary>
     ''' Shows the tasks of a folder: its own tasks (with those of its subfolders when "List
     ''' Recursively" is ticked), or for a special folder the query its type stands for.

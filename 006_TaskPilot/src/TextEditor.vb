@@ -1,7 +1,6 @@
 ''' <summary>
 ''' The rich-text editor of a task's Notes and Description (the tabs of TaskEditor and of the task
-''' list's details). It keeps the text as RTF for Task.RTFNotes / RTFDescription and gives the
-''' plain text for Task.Notes / Description, which searches and reports read. HasChanged tells
+''' list's details). It keeps the text as RTF for Task.RTFNotes / RTFDescription. HasChanged tells
 ''' the owner whether the user has edited since the text was loaded, so unchanged text need not
 ''' be written back.
 ''' </summary>
@@ -29,7 +28,7 @@ Public Class TextEditor
 
 #Region " Properties "
     ''' <summary>
-    ''' True once the user has edited the text since it was last loaded or cleared.
+    ''' True once the user has edited the text since it was last loaded.
     ''' </summary>
     Public Property HasChanged() As Boolean
         Get
@@ -41,7 +40,7 @@ Public Class TextEditor
     End Property
 
     ''' <summary>
-    ''' True once a text has been loaded; False again after Clear. Lets an owner load a tab's text
+    ''' True once a text has been loaded. Lets an owner load a tab's text
     ''' only when the tab is first shown.
     ''' </summary>
     Public Property IsLoaded() As Boolean
@@ -64,16 +63,6 @@ Public Class TextEditor
         Set(ByVal Value As String)
             LoadText(Value, Nothing)
         End Set
-    End Property
-
-    ''' <summary>
-    ''' The text without formatting.
-    ''' </summary>
-    <System.ComponentModel.Browsable(False)> _
-    Public ReadOnly Property PlainText() As String
-        Get
-            Return textControl1.Text
-        End Get
     End Property
 
 #End Region
@@ -104,17 +93,6 @@ Public Class TextEditor
         Finally
             _Loading = False
         End Try
-    End Sub
-
-    ''' <summary>
-    ''' Empties the editor for the next task; it is then neither loaded nor changed.
-    ''' </summary>
-    Public Sub Clear()
-        _Loading = True
-        textControl1.Clear()
-        _Loading = False
-        _IsLoaded = False
-        _HasChanged = False
     End Sub
 
 #End Region

@@ -132,15 +132,6 @@ Partial Public Class WorkArea
 #Region " Public methods "
 
     ''' <summary>
-    ''' The task list inside the panel.
-    ''' </summary>
-    Public ReadOnly Property TaskList() As TaskTreeList
-        Get
-            Return taskTreeList1
-        End Get
-    End Property
-
-    ''' <summary>
     ''' Brings the Tasks tab forward and puts the keyboard into the list.
     ''' </summary>
     Public Sub SetTaskFocus()
@@ -190,12 +181,6 @@ Partial Public Class WorkArea
             End Try
         Next
     End Sub
-
-    Public ReadOnly Property CurrentFolder() As IFolder
-        Get
-            Return _CurrentFolder
-        End Get
-    End Property
 
     ''' <summary>
     ''' A database closing empties the list and leaves the plug-ins without a folder, so a folder

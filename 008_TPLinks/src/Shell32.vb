@@ -10,15 +10,12 @@ Public Class Shell32
     Public Const FILE_ATTRIBUTE_NORMAL As UInteger = &H80
     Public Const SHGFI_ICON As UInteger = &H100
     Public Const SHGFI_TYPENAME As UInteger = &H400
-    Public Const SHGFI_LARGEICON As UInteger = &H0
     Public Const SHGFI_SMALLICON As UInteger = &H1
     Public Const SHGFI_USEFILEATTRIBUTES As UInteger = &H10
 
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
     Public Structure SHFILEINFO
         Public hIcon As IntPtr
-        Public iIcon As Integer
-        Public dwAttributes As UInteger
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
     End Structure

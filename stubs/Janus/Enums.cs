@@ -9,26 +9,26 @@ namespace Janus.Windows.TimeLine
 	public enum BackgroundImageDrawMode { Empty, Stretch, Tile }
 
 	[Flags]
-	public enum DayOfWeek { Empty = 0, Monday = 1, Tuesday = 2, Wednesday = 4, Thursday = 8, Friday = 16, Saturday = 32, Sunday = 64 }
+	public enum DayOfWeek { Empty = 0, Monday = 1, Tuesday = 2, Wednesday = 4, Thursday = 8, Friday = 16 }
 
 	public enum HideSelection { NoHighlight, HighlightInactive }
 
 	public enum TimescaleTiers { OneTiers, TwoTiers, ThreeTiers }
 
-	public enum Appearance { Flat, Light3D }
+	public enum Appearance { Light3D }
 
 	public enum ItemsLineStyle { None, Solid, SmallDots }
 
 	[Flags]
-	public enum ThemedArea { None = 0, GridLines = 1, GroupRows = 2, RowHeader = 4 }
+	public enum ThemedArea { GridLines = 1, GroupRows = 2, RowHeader = 4 }
 
-	public enum VisualStyle { Standard, Office2003 }
+	public enum VisualStyle { Standard }
 
 	public enum GridLines { None, Vertical, Horizontal, Both }
 
-	public enum GridLineStyle { Solid, Dot }
+	public enum GridLineStyle { Dot }
 
-	public enum RowType { None, Group, Record }
+	public enum RowType { Group, Record }
 
 	public enum ItemDragType { None, Move, ResizeStart, ResizeEnd }
 
@@ -38,12 +38,12 @@ namespace Janus.Windows.TimeLine
 	/// <summary>What the tool tip of an item shows. Always is the program's name for the bound tool tip member.</summary>
 	public enum ItemToolTip { None, UseItemText, UseToolTipText, UseToolTipMember, Always = UseToolTipMember }
 
-	/// <summary>Parts of the control under a point. The program tests Item; the fragment spells it TimeLineItem.</summary>
-	public enum TimeLineArea { None, Background, Item, TimeLineItem = Item, TopTier, MiddleTier, BottomTier, GroupRow }
+	/// <summary>Parts of the control under a point.</summary>
+	public enum TimeLineArea { None, Background, Item, TopTier, MiddleTier, BottomTier, GroupRow }
 
 	public enum TimeLineInterval { Hours, Days, Weeks, Months }
 
-	public enum FieldCompareTarget { Value, ValueList }
+	public enum FieldCompareTarget { ValueList }
 
-	public enum GroupInterval { Default, Item }
+	public enum GroupInterval { Item }
 }

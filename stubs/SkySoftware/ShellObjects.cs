@@ -6,9 +6,9 @@ using System.Windows.Forms;
 
 namespace SkySoftware.ShellObjects
 {
-    public enum AnimStyles { Direction_AutoSearch, Direction_Up, Direction_Down, Fade }
+    public enum AnimStyles { Direction_AutoSearch }
 
-    public enum VisualStyles { Rectangle, Rounded }
+    public enum VisualStyles { Rounded }
 
     public class ShellPopupNotification : Component
     {

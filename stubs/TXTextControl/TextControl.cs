@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 namespace TXTextControl
 {
-    public enum StreamType { RichTextFormat, PlainText }
+    public enum StreamType { RichTextFormat }
 
     /// <summary>Options for Load; the caller passes a default one.</summary>
     public class LoadSettings
@@ -17,7 +17,7 @@ namespace TXTextControl
         /// <summary>Replaces the content with the document read from the stream.</summary>
         public void Load(Stream stream, StreamType streamType, LoadSettings settings)
         {
-            LoadFile(stream, streamType == StreamType.RichTextFormat ? RichTextBoxStreamType.RichText : RichTextBoxStreamType.PlainText);
+            LoadFile(stream, RichTextBoxStreamType.RichText);
         }
     }
 }

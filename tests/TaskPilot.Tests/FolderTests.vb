@@ -76,11 +76,11 @@ Public Class FolderTests
     ''' The folder shown by the focused node.
     ''' </summary>
     Private Function FocusedFolder() As Global.TaskPilot.Project
-        Return CType(_Tree.Tree.GetDataRecordByNode(_Tree.Tree.FocusedNode), Global.TaskPilot.Project)
+        Return CType(_Tree.treeList1.GetDataRecordByNode(_Tree.treeList1.FocusedNode), Global.TaskPilot.Project)
     End Function
 
     Private Sub Focus(ByVal folder As Global.TaskPilot.Project)
-        _Tree.Tree.FocusedNode = _Tree.Tree.FindNodeByKeyID(folder.UID)
+        _Tree.treeList1.FocusedNode = _Tree.treeList1.FindNodeByKeyID(folder.UID)
         Assert.AreSame(folder, FocusedFolder())
     End Sub
 
@@ -89,7 +89,7 @@ Public Class FolderTests
     ''' </summary>
     Private Function NewRootFolder(ByVal name As String) As Global.TaskPilot.Project
         _Tree.NewRoot()
-        _Tree.Tree.CloseEditor()
+        _Tree.treeList1.CloseEditor()
         Dim folder As Global.TaskPilot.Project = FocusedFolder()
         folder.Name = name
         folder.Save()
@@ -140,9 +140,9 @@ Public Class FolderTests
         Focus(folder)
 
         Click("menuRename")
-        Assert.IsNotNull(_Tree.Tree.ActiveEditor, "the name editor did not open")
-        _Tree.Tree.ActiveEditor.EditValue = "After"
-        _Tree.Tree.CloseEditor()
+        Assert.IsNotNull(_Tree.treeList1.ActiveEditor, "the name editor did not open")
+        _Tree.treeList1.ActiveEditor.EditValue = "After"
+        _Tree.treeList1.CloseEditor()
 
         Assert.AreEqual("After", folder.Name)
         Assert.AreEqual("After", CType(StoredFolders()(folder.UID), Global.TaskPilot.Project).Name)
@@ -153,7 +153,7 @@ Public Class FolderTests
         Dim keep As Global.TaskPilot.Project = NewRootFolder("Keep")
         Dim folder As Global.TaskPilot.Project = NewRootFolder("Delete")
         _Tree.NewSubfolder()
-        _Tree.Tree.CloseEditor()
+        _Tree.treeList1.CloseEditor()
         Dim child As Global.TaskPilot.Project = FocusedFolder()
 
         Dim t As New Global.TaskPilot.Task
@@ -166,8 +166,8 @@ Public Class FolderTests
         Focus(folder)
         Click("menuDelete")
 
-        Assert.IsNull(_Tree.Tree.FindNodeByKeyID(folder.UID))
-        Assert.IsNull(_Tree.Tree.FindNodeByKeyID(child.UID))
+        Assert.IsNull(_Tree.treeList1.FindNodeByKeyID(folder.UID))
+        Assert.IsNull(_Tree.treeList1.FindNodeByKeyID(child.UID))
         Assert.AreSame(keep, FocusedFolder())
 
         Dim stored As Hashtable = StoredFolders()
@@ -212,7 +212,7 @@ Public Class FolderTests
         Focus(third)
         Click("menuMoveUp")
         Assert.Less(third.Index, second.Index)
-        Assert.AreEqual(1, _Tree.Tree.GetNodeIndex(_Tree.Tree.FocusedNode))
+        Assert.AreEqual(1, _Tree.treeList1.GetNodeIndex(_Tree.treeList1.FocusedNode))
 
         Focus(first)
         Click("menuMoveDown")
@@ -236,7 +236,7 @@ Public Class FolderTests
     Public Sub CopyAndPasteAFolderWithItsSubfoldersAndTasks()
         Dim source As Global.TaskPilot.Project = NewRootFolder("Source")
         _Tree.NewSubfolder()
-        _Tree.Tree.CloseEditor()
+        _Tree.treeList1.CloseEditor()
         Dim sourceChild As Global.TaskPilot.Project = FocusedFolder()
         Dim target As Global.TaskPilot.Project = NewRootFolder("Target")
 
@@ -290,20 +290,20 @@ Public Class FolderTests
         Dim systemFolders As New Global.TaskPilot.SystemTree
         Try
             Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
-            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.Tree.Nodes
+            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.treeList1.Nodes
                 If CStr(n.GetValue(0)) = "All Tasks" Then node = n
             Next
             Assert.IsNotNull(node, "no All Tasks folder")
 
             ' As MainForm does: the explorer selected in tells the others.
             AddHandler systemFolders.ExplorerSelected, Sub(sender As System.Windows.Forms.Control) _Tree.RemoteItemSelected(sender)
-            systemFolders.Tree.FocusedNode = node
+            systemFolders.treeList1.FocusedNode = node
 
             Dim current As Global.TaskPilot.Project = Global.TaskPilot.ProjectManager.Instance.CurrentProject
             Assert.IsInstanceOf(Of Global.TaskPilot.SpecialProject)(current)
             Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks, current.SpecialFoldterType)
             Assert.IsNull(_Tree.SelectedProject)
-            Assert.IsNull(_Tree.Tree.FocusedNode)
+            Assert.IsNull(_Tree.treeList1.FocusedNode)
 
             ' A click on the folder shows it again.
             Focus(folder)
@@ -343,13 +343,13 @@ Public Class FolderTests
         Dim systemFolders As New Global.TaskPilot.SystemTree
         Try
             Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
-            For Each group As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.Tree.Nodes
+            For Each group As DevExpress.XtraTreeList.Nodes.TreeListNode In systemFolders.treeList1.Nodes
                 For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In group.Nodes
                     If CStr(n.GetValue(0)) = "Home" Then node = n
                 Next
             Next
             Assert.IsNotNull(node, "no folder for the category")
-            systemFolders.Tree.FocusedNode = node
+            systemFolders.treeList1.FocusedNode = node
 
             Dim current As Global.TaskPilot.IFolder = Global.TaskPilot.ProjectManager.Instance.CurrentProject
             Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Category, current.SpecialFoldterType)

@@ -131,8 +131,8 @@ Public Class PluginJobTests
     Private Function NewFolder(ByVal name As String) As Global.TaskPilot.Project
         Dim tree As Global.TaskPilot.ProjectTree = _Window.projectTree1
         tree.NewRoot()
-        tree.Tree.CloseEditor()
-        Dim folder As Global.TaskPilot.Project = CType(tree.Tree.GetDataRecordByNode(tree.Tree.FocusedNode), Global.TaskPilot.Project)
+        tree.treeList1.CloseEditor()
+        Dim folder As Global.TaskPilot.Project = CType(tree.treeList1.GetDataRecordByNode(tree.treeList1.FocusedNode), Global.TaskPilot.Project)
         folder.Name = name
         folder.Save()
         Return folder
@@ -142,7 +142,7 @@ Public Class PluginJobTests
     ''' Chooses the folder in the folder tree, as a click does.
     ''' </summary>
     Private Sub Choose(ByVal folderUID As String)
-        Dim tree As DevExpress.XtraTreeList.TreeList = _Window.projectTree1.Tree
+        Dim tree As DevExpress.XtraTreeList.TreeList = _Window.projectTree1.treeList1
         tree.FocusedNode = Nothing
         tree.FocusedNode = tree.FindNodeByKeyID(folderUID)
         Assert.AreEqual(folderUID, Global.TaskPilot.ProjectManager.Instance.CurrentProject.ID)
@@ -230,11 +230,11 @@ Public Class PluginJobTests
         tabs.SelectedTabPage = page
         tabs.SelectedTabPage = _Window.WorkArea1.tabTasks
         Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
-        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In _Window.systemTree1.Tree.Nodes
+        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In _Window.systemTree1.treeList1.Nodes
             If CStr(n.GetValue(0)) = "Recorded" Then node = n
         Next
         Assert.IsNotNull(node, "no system tree item for the plug-in")
-        _Window.systemTree1.Tree.FocusedNode = node
+        _Window.systemTree1.treeList1.FocusedNode = node
         Assert.AreSame(page, tabs.SelectedTabPage, "choosing its item did not bring its tab forward")
         Global.TaskPilot.OptionsManager.LookAndFeelChangedHandler(Global.TaskPilot.eLookAndFeel.Coffee)
         Assert.AreEqual("Coffee", _Journal.LookAndFeel.SkinName)
@@ -469,9 +469,9 @@ Public Class PluginJobTests
         SaveJournal("Painted the door", New Date(2026, 3, 3, 9, 0, 0), house.UID)
 
         Choose(house.UID)
-        Dim list As Global.TaskPilot.TaskTreeList = _Window.WorkArea1.TaskList
-        list.Tree.FocusedNode = Nothing
-        list.Tree.FocusedNode = list.Tree.Nodes(0)
+        Dim list As Global.TaskPilot.TaskTreeList = _Window.WorkArea1.taskTreeList1
+        list.treeList1.FocusedNode = Nothing
+        list.treeList1.FocusedNode = list.treeList1.Nodes(0)
         Dim listLinks As TPLinks.TPLinksGrid = CType(Member(list, "tPLinksGrid1"), TPLinks.TPLinksGrid)
         Drop(listLinks, New System.Windows.Forms.DataObject(System.Windows.Forms.DataFormats.FileDrop, New String() {file}))
         Assert.AreEqual(1, Stored(GetType(TPLinks.LinkItem), t.UID).Length)

@@ -127,12 +127,13 @@ Public Class SearchCategoryTests
     End Sub
 
     ''' <summary>
-    ''' Clicks the button of a category row that carries this tag (edit, save, delete, up ...).
+    ''' Clicks the button of a category row that carries this tag (edit, save, delete, up ...): the
+    ''' row's handler of its editor's button click gets that button.
     ''' </summary>
     Private Shared Sub ClickRowButton(ByVal row As CatControl, ByVal tag As String)
         For Each b As DevExpress.XtraEditors.Controls.EditorButton In row.txtCategory.Properties.Buttons
             If tag.Equals(b.Tag) Then
-                row.txtCategory.PerformClick(b)
+                GetType(CatControl).GetMethod("txtCategory_ButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(row, New Object() {row.txtCategory, New DevExpress.XtraEditors.Controls.ButtonPressedEventArgs(b)})
                 Return
             End If
         Next

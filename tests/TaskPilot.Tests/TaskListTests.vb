@@ -169,7 +169,7 @@ Public Class TaskListTests
     Public Sub Job31_InPlaceEditingWritesTheCell()
         Dim t As Global.TaskPilot.Task = AddTask("Old name")
         Focus(t)
-        Dim tree As Object = _List.Tree
+        Dim tree As Object = _List.treeList1
         tree.FocusedColumn = tree.Columns.ColumnByFieldName("Name")
         _List.InPlaceEditing = False
         tree.ShowEditor()
@@ -329,7 +329,7 @@ Public Class TaskListTests
     Public Sub Job40_DragMakesASubtask()
         Dim target As Global.TaskPilot.Task = AddTask("Target")
         Dim dragged As Global.TaskPilot.Task = AddTask("Dragged")
-        Dim tree As Object = _List.Tree
+        Dim tree As Object = _List.treeList1
         Dim node As Object = tree.FindNodeByKeyID(dragged.UID)
         tree.MoveNode(node, tree.FindNodeByKeyID(target.UID))
         Dim args As Object = Activator.CreateInstance(node.GetType().Assembly.GetType("DevExpress.XtraTreeList.NodeEventArgs"), New Object() {node})
@@ -346,10 +346,10 @@ Public Class TaskListTests
         Click("menuSelectAll")
         Assert.AreEqual(3, _List.SelectedTasks.Count)
         _List.CollapseAll()
-        Assert.IsFalse(_List.Tree.FindNodeByKeyID(parent.UID).Expanded)
+        Assert.IsFalse(_List.treeList1.FindNodeByKeyID(parent.UID).Expanded)
         Focus(parent)
         Click("menuGridExpandAllSubTasks")
-        Assert.IsTrue(_List.Tree.FindNodeByKeyID(child.UID).Expanded)
+        Assert.IsTrue(_List.treeList1.FindNodeByKeyID(child.UID).Expanded)
         Assert.IsTrue(child.Expanded)
         _List.RefreshList()
         Assert.AreSame(parent, _List.SelectedTask, "refresh keeps the focused task")
@@ -403,17 +403,17 @@ Public Class TaskListTests
         Try
             manager.Filter.Priority = Global.TaskPilot.ePriority.High
             _List.BindTasks(_Tasks)
-            Assert.IsNotNull(_List.Tree.FindNodeByKeyID(high.UID))
-            Assert.IsNull(_List.Tree.FindNodeByKeyID(low.UID))
+            Assert.IsNotNull(_List.treeList1.FindNodeByKeyID(high.UID))
+            Assert.IsNull(_List.treeList1.FindNodeByKeyID(low.UID))
             manager.Clear()
             manager.Filter.Completed = Global.TaskPilot.eCompleted.Completed
             Focus(Nothing)
             _List.BindTasks(_Tasks)
-            Assert.IsNull(_List.Tree.FindNodeByKeyID(high.UID))
+            Assert.IsNull(_List.treeList1.FindNodeByKeyID(high.UID))
         Finally
             _List.ClearFilter()
         End Try
-        Assert.IsNotNull(_List.Tree.FindNodeByKeyID(low.UID))
+        Assert.IsNotNull(_List.treeList1.FindNodeByKeyID(low.UID))
         Assert.IsFalse(manager.FilterIsApplied)
     End Sub
 
@@ -423,7 +423,7 @@ Public Class TaskListTests
         Dim view As New Global.TaskPilot.SpecialProject
         view.SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks
         _List.LoadFolder(view)
-        Dim tree As Object = _List.Tree
+        Dim tree As Object = _List.treeList1
         _List.SetColumnVisible(tree.Columns.ColumnByFieldName("Priority"), False)
         _List.RenameColumn(tree.Columns.ColumnByFieldName("DueDate"), "Deadline")
         _List.SortColumn(tree.Columns.ColumnByFieldName("Name"), System.Windows.Forms.SortOrder.Descending)
@@ -432,7 +432,7 @@ Public Class TaskListTests
         Dim other As New Global.TaskPilot.TaskTreeList
         Try
             other.LoadFolder(view)
-            Dim otherTree As Object = other.Tree
+            Dim otherTree As Object = other.treeList1
             Assert.IsFalse(otherTree.Columns.ColumnByFieldName("Priority").Visible)
             Assert.AreEqual("Deadline", otherTree.Columns.ColumnByFieldName("DueDate").Caption)
             Assert.AreEqual(System.Windows.Forms.SortOrder.Descending, otherTree.Columns.ColumnByFieldName("Name").SortOrder)

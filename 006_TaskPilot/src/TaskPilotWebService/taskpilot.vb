@@ -68,11 +68,6 @@ Namespace TaskPilotWebService
         Public Function BeginSubmitException(ByVal exceptionText As String, ByVal applicationTitle As String, ByVal version As String, ByVal licenseKey As String, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
             Return Me.BeginInvoke("SubmitException", New Object() {exceptionText, applicationTitle, version, licenseKey}, callback, asyncState)
         End Function
-
-        Public Function EndSubmitException(ByVal asyncResult As System.IAsyncResult) As Boolean
-            Dim results() As Object = Me.EndInvoke(asyncResult)
-            Return CType(results(0), Boolean)
-        End Function
 #End Region
 
     End Class

@@ -14,9 +14,9 @@ using DevExpress.LookAndFeel;
 using DevExpress.Utils;
 
 namespace DevExpress.XtraBars {
-	public enum BarDockStyle { None, Left, Top, Right, Bottom, Standalone }
-	[Flags] public enum BarCanDockStyle { Floating = 1, Left = 2, Top = 4, Right = 8, Bottom = 16, Standalone = 32, All = 63 }
-	public enum AnimationType { System, None, Unfold, Slide, Fade, Random }
+	public enum BarDockStyle { None, Left, Top, Right, Bottom }
+	[Flags] public enum BarCanDockStyle { Bottom = 16, All = 63 }
+	public enum AnimationType { System, Fade }
 
 	/// <summary>A list with AddRange that tells its owner of each entry added.</summary>
 	public class BarCollection<T> : Collection<T> {

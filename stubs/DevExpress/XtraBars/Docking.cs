@@ -12,13 +12,10 @@ using System.Xml.Linq;
 namespace DevExpress.XtraBars.Docking {
 	public enum DockingStyle { Float, Top, Bottom, Left, Right, Fill }
 	public enum DockVisibility { Visible, Hidden, AutoHide }
-	public enum TabsPosition { Bottom, Top, Left, Right }
+	public enum TabsPosition { Bottom, Top }
 
 	public delegate void DockPanelEventHandler(object sender, DockPanelEventArgs e);
-	public class DockPanelEventArgs : EventArgs {
-		public DockPanelEventArgs(DockPanel panel) { Panel = panel; }
-		public DockPanel Panel { get; private set; }
-	}
+	public class DockPanelEventArgs : EventArgs { }
 
 	public class DockingOptions {
 		public bool ShowCloseButton { get; set; } = true;
@@ -30,7 +27,6 @@ namespace DevExpress.XtraBars.Docking {
 			RootPanels = new BarCollection<DockPanel>(p => p.Manager = this, null);
 			AutoHideContainers = new BarCollection<AutoHideContainer>(null, null);
 		}
-		public DockManager(IContainer container) : this() { if(container != null) container.Add(this); }
 		public BarAndDockingController Controller { get; set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public DockingOptions DockingOptions { get; } = new DockingOptions();
@@ -117,7 +113,7 @@ namespace DevExpress.XtraBars.Docking {
 		/// <summary>Hides the panel as its close button does, raising ClosedPanel.</summary>
 		public void Close() {
 			Visibility = DockVisibility.Hidden;
-			if(ClosedPanel != null) ClosedPanel(this, new DockPanelEventArgs(this));
+			if(ClosedPanel != null) ClosedPanel(this, new DockPanelEventArgs());
 		}
 
 		bool HasPanels { get { foreach(Control c in Controls) if(c is DockPanel) return true; return false; } }

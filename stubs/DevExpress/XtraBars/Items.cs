@@ -11,10 +11,10 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraBars {
 	public enum BarItemPaintStyle { Standard, Caption, CaptionInMenu, CaptionGlyph }
-	public enum BarItemVisibility { Always, Never, OnlyInCustomizing, OnlyInRuntime }
+	public enum BarItemVisibility { Always, Never }
 	public enum BarButtonStyle { Default, Check, DropDown, CheckDropDown }
 	public enum BarStaticItemSize { None, Content, Spring }
-	[Flags] public enum BarLinkUserDefines { None = 0, Caption = 1, Glyph = 2, PaintStyle = 4, Width = 8 }
+	[Flags] public enum BarLinkUserDefines { Width = 8 }
 
 	public delegate void ItemClickEventHandler(object sender, ItemClickEventArgs e);
 	public class ItemClickEventArgs : EventArgs {
@@ -23,14 +23,12 @@ namespace DevExpress.XtraBars {
 	}
 	public delegate void ListItemClickEventHandler(object sender, ListItemClickEventArgs e);
 	public class ListItemClickEventArgs : EventArgs {
-		public ListItemClickEventArgs(BarItem item, int index) { Item = item; Index = index; }
-		public BarItem Item { get; private set; }
+		public ListItemClickEventArgs(int index) { Index = index; }
 		public int Index { get; private set; }
 	}
 
 	/// <summary>The keys that fire an item from anywhere in its manager's form.</summary>
 	public class BarShortcut : KeyShortcut {
-		public BarShortcut() { }
 		public BarShortcut(Keys key) : base(key) { }
 	}
 
@@ -293,9 +291,6 @@ namespace DevExpress.XtraBars {
 		object editValue;
 		bool syncing;
 		public DevExpress.XtraEditors.Repository.RepositoryItem Edit { get; set; }
-		public BarButtonStyle ButtonStyle { get; set; }
-		public bool ActAsDropDown { get; set; }
-		public IPopupControl DropDownControl { get; set; }
 		public object EditValue {
 			get { return editValue; }
 			set {
@@ -344,7 +339,7 @@ namespace DevExpress.XtraBars {
 					int index = i;
 					ToolStripItem t = IsMenu(o) ? (ToolStripItem)new ToolStripMenuItem(Strings[i]) : new ToolStripButton(Strings[i]);
 					t.Enabled = Enabled;
-					t.Click += delegate { if(ListItemClick != null) ListItemClick(this, new ListItemClickEventArgs(this, index)); };
+					t.Click += delegate { if(ListItemClick != null) ListItemClick(this, new ListItemClickEventArgs(index)); };
 					o.Items.Insert(at + 1 + i, t);
 					made.Add(t);
 				}

@@ -79,7 +79,6 @@ namespace DevExpress.XtraBars {
 		public event EventHandler Popup;
 		public event EventHandler CloseUp;
 
-		public void ShowPopup(Point screenPoint) { ShowPopup(Manager, screenPoint); }
 		/// <summary>Opens the container at a point on the screen, kept inside the screen's working area.</summary>
 		public void ShowPopup(BarManager manager, Point screenPoint) {
 			if(manager != null && Manager == null) Manager = manager;

@@ -10,14 +10,14 @@ using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraGrid.Views.Base;
 
 namespace DevExpress.XtraGrid {
-	public enum ColumnSortMode { Default, Value, DisplayText, Custom }
+	public enum ColumnSortMode { Default, Value, DisplayText }
 }
 
 namespace DevExpress.XtraGrid.Columns {
 	public enum FixedStyle { None, Left, Right }
 	public enum AutoFilterCondition { Default, Like, Equals }
 	public enum ColumnFilterMode { Value, DisplayText }
-	public enum ColumnFilterType { None, Custom, Value, AutoFilter }
+	public enum ColumnFilterType { None, AutoFilter }
 	[Flags]
 	public enum ColumnOptions { None = 0, CanFiltered = 1 }
 
@@ -40,13 +40,12 @@ namespace DevExpress.XtraGrid.Columns {
 	}
 
 	public class OptionsColumn : ViewBaseOptions {
-		public OptionsColumn() { AllowFocus = AllowSize = AllowSort = AllowGroup = AllowMove = ShowCaption = AllowEdit = true; }
+		public OptionsColumn() { AllowFocus = AllowSize = AllowSort = AllowGroup = AllowMove = ShowCaption = true; }
 		[DefaultValue(true)] public bool AllowFocus { get; set; }
 		[DefaultValue(true)] public bool AllowSize { get; set; }
 		[DefaultValue(true)] public bool AllowSort { get; set; }
 		[DefaultValue(true)] public bool AllowGroup { get; set; }
 		[DefaultValue(true)] public bool AllowMove { get; set; }
-		[DefaultValue(true)] public bool AllowEdit { get; set; }
 		[DefaultValue(true)] public bool ShowCaption { get; set; }
 		[DefaultValue(false)] public bool FixedWidth { get; set; }
 		[DefaultValue(false)] public bool ReadOnly { get; set; }
@@ -65,7 +64,6 @@ namespace DevExpress.XtraGrid.Columns {
 			ImageIndex = -1; ImageAlignment = StringAlignment.Near; Name = "";
 		}
 		public string Name { get; set; }
-		public object Tag { get; set; }
 		[Browsable(false)] public ColumnView View { get; internal set; }
 		public string FieldName { get { return fieldName; } set { fieldName = value ?? ""; Changed(true); } }
 		public string Caption { get { return string.IsNullOrEmpty(caption) ? fieldName : caption; } set { caption = value; Changed(false); } }
@@ -109,7 +107,6 @@ namespace DevExpress.XtraGrid.Columns {
 			get { return View == null ? -1 : View.SortInfo.GetGroupIndex(this); }
 			set { if(View != null) View.SortInfo.SetGroupIndex(this, value); }
 		}
-		public int SortIndex { get { return View == null ? -1 : View.SortInfo.IndexOf(this); } }
 		void Changed(bool data) { if(View != null) View.OnColumnChanged(this, data); }
 		public override string ToString() { return Caption; }
 	}
@@ -123,13 +120,10 @@ namespace DevExpress.XtraGrid.Columns {
 		public GridColumn ColumnByFieldName(string fieldName) { foreach(GridColumn c in List) if(string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase)) return c; return null; }
 		public GridColumn ColumnByName(string name) { foreach(GridColumn c in List) if(c.Name == name) return c; return null; }
 		public int VisibleCount { get { int n = 0; foreach(GridColumn c in List) if(c.Visible) n++; return n; } }
-		public GridColumn Add() { GridColumn c = new GridColumn(); Add(c); return c; }
 		public int Add(GridColumn column) { return List.Add(column); }
 		public GridColumn AddField(string fieldName) { GridColumn c = new GridColumn { FieldName = fieldName }; Add(c); return c; }
 		public void AddRange(GridColumn[] columns) { foreach(GridColumn c in columns) Add(c); }
-		public void Remove(GridColumn column) { List.Remove(column); }
 		public int IndexOf(GridColumn column) { return List.IndexOf(column); }
-		public bool Contains(GridColumn column) { return List.Contains(column); }
 		protected override void OnInsertComplete(int index, object value) { ((GridColumn)value).View = View; View.OnColumnChanged(null, true); }
 		protected override void OnRemoveComplete(int index, object value) { View.SortInfo.Remove((GridColumn)value); ((GridColumn)value).View = null; View.OnColumnChanged(null, true); }
 		protected override void OnClear() { foreach(GridColumn c in List) { c.View = null; } View.SortInfo.ClearAll(); }
@@ -154,7 +148,6 @@ namespace DevExpress.XtraGrid.Columns {
 			get { return Math.Min(groupCount, columns.Count); }
 			set { groupCount = Math.Max(0, value); Changed(); }
 		}
-		public int IndexOf(GridColumn column) { return columns.IndexOf(column); }
 		public void Add(GridColumnSortInfo info) { Remove(info.Column); info.Column.SetSortOrderCore(info.SortOrder == ColumnSortOrder.None ? ColumnSortOrder.Ascending : info.SortOrder); columns.Add(info.Column); Changed(); }
 		public void AddRange(GridColumnSortInfo[] infos) { foreach(GridColumnSortInfo i in infos) Add(i); }
 		public void Remove(GridColumn column) {

@@ -4,7 +4,7 @@ using DevExpress.Skins;
 using DevExpress.Utils.Drawing;
 
 namespace DevExpress.XtraGrid.Drawing {
-	public enum GridColumnInfoType { Column, Indicator, EmptyColumn, BehindColumn }
+	public enum GridColumnInfoType { Column }
 	public enum GridColumnLocation { Left, Center, Right }
 
 	/// <summary>The grid's skin: its elements by name, from the skin manager.</summary>

@@ -18,7 +18,7 @@ namespace DevExpress.XtraGrid {
 		object dataSource;
 		public GridControl() {
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint | ControlStyles.Selectable, true);
-			ViewCollection = new ViewRepositoryCollection(this);
+			ViewCollection = new ViewRepositoryCollection();
 			RepositoryItems = new RepositoryItemCollection(this);
 			LookAndFeel = new UserLookAndFeel(this);
 			EmbeddedNavigator = new ControlNavigator();
@@ -80,13 +80,9 @@ namespace DevExpress.XtraGrid {
 
 	/// <summary>The views a grid control owns.</summary>
 	public class ViewRepositoryCollection : CollectionBase {
-		public ViewRepositoryCollection(GridControl owner) { Owner = owner; }
-		public GridControl Owner { get; private set; }
-		public BaseView this[int index] { get { return (BaseView)List[index]; } }
 		public int Add(BaseView view) { return List.Add(view); }
 		public void AddRange(BaseView[] views) { foreach(BaseView v in views) if(!Contains(v)) Add(v); }
 		public bool Contains(BaseView view) { return List.Contains(view); }
-		public void Remove(BaseView view) { List.Remove(view); }
 	}
 
 	/// <summary>The record navigator under the grid; it is not shown here, its settings are kept.</summary>

@@ -15,11 +15,11 @@ using DevExpress.XtraScheduler.UI;
 
 namespace DevExpress.XtraScheduler {
 	public enum SchedulerViewType { Day, Week, Month, WorkWeek }
-	public enum SchedulerGroupType { None, Date, Resource }
+	public enum SchedulerGroupType { None }
 	public enum UsedAppointmentType { None, Recurring, NonRecurring, All, Custom }
-	public enum AppointmentConflictsMode { Allowed, Forbidden, Custom, Allow = Allowed }
+	public enum AppointmentConflictsMode { Allowed, Allow = Allowed }
 	public enum FirstDayOfWeek { System, Sunday, Monday, Tuesday, Wednesday, Thursday, Friday, Saturday }
-	public enum ToolTipVisibility { Standard, Always, Never }
+	public enum ToolTipVisibility { Standard }
 	public enum SchedulerHitTest { None, Cell, AppointmentContent, AppointmentMoveEdge, AppointmentResizingEdge, DaysViewDataHeader, Ruler, MoreButton, DayHeader }
 	public enum SchedulerViewStateType { Normal, CellSelection, ColumnSelection, AppointmentDrag, AppointmentResize }
 	public enum SchedulerMenuItemId { Custom, DefaultMenu, AppointmentMenu, RulerMenu, AppointmentDragMenu, SwitchViewMenu, StatusSubMenu, LabelSubMenu, NewAppointment, NewAllDayEvent, NewRecurringAppointment, NewRecurringEvent, GotoThisDay, GotoToday, GotoDate, OpenAppointment, EditSeries, RestoreOccurrence, DeleteAppointment, AppointmentDragMove, AppointmentDragCopy, AppointmentDragCancel, CustomizeTimeRuler, SwitchToDayView, SwitchToWorkWeekView, SwitchToWeekView, SwitchToMonthView }
@@ -69,7 +69,7 @@ namespace DevExpress.XtraScheduler {
 	public abstract class SchedulerViewBase : IDisposable {
 		SchedulerControl control; TimeIntervalCollection visibleIntervals; SchedulerViewInfoBase viewInfo;
 		BaseViewAppearance appearance; ViewPainterBase painter; ViewSelectionController selectionController; ViewScrollController scrollController;
-		string displayName, menuCaption;
+		string menuCaption;
 		protected SchedulerViewBase(SchedulerControl control) {
 			this.control = control;
 			appearance = CreateAppearance();
@@ -83,7 +83,6 @@ namespace DevExpress.XtraScheduler {
 		public virtual SchedulerMenuItemId MenuItemId { get { return SchedulerMenuItemId.Custom; } }
 		protected virtual string DefaultDisplayName { get { return Type.ToString(); } }
 		protected virtual string DefaultMenuCaption { get { return DefaultDisplayName; } }
-		public string DisplayName { get { return displayName ?? DefaultDisplayName; } set { displayName = value; } }
 		public string MenuCaption { get { return menuCaption ?? DefaultMenuCaption; } set { menuCaption = value; } }
 		public bool MarkTodayHeader { get; set; } = true;
 		public SchedulerGroupType GroupType { get; set; }
@@ -112,7 +111,7 @@ namespace DevExpress.XtraScheduler {
 			LayoutChanged();
 		}
 		protected internal virtual void GotoMoreButtonDate(MoreButton more) { GotoTimeInterval(more.Interval); }
-		protected internal virtual void Reset() { displayName = menuCaption = null; MarkTodayHeader = true; }
+		protected internal virtual void Reset() { menuCaption = null; MarkTodayHeader = true; }
 		public void GotoTimeInterval(TimeInterval interval) { GotoTimeInterval(interval, true); }
 		protected internal void GotoTimeInterval(TimeInterval interval, bool start) {
 			if (interval.Start >= visibleIntervals.Start && interval.End <= visibleIntervals.End) return;
@@ -242,7 +241,6 @@ namespace DevExpress.XtraScheduler {
 		}
 		public SchedulerViewRepository Views { get; private set; }
 		public DayView DayView { get { return Views.DayView; } }
-		public WorkWeekView WorkWeekView { get { return Views.WorkWeekView; } }
 		public WeekView WeekView { get { return Views.WeekView; } }
 		public MonthView MonthView { get { return Views.MonthView; } }
 		public SchedulerViewBase ActiveView { get { return Views[activeViewType]; } }

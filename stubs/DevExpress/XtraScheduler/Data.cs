@@ -11,10 +11,10 @@ using DevExpress.XtraScheduler.Native;
 namespace DevExpress.XtraScheduler {
 	#region enums and delegates
 	public enum AppointmentType { Normal, Pattern, Occurrence, ChangedOccurrence, DeletedOccurrence }
-	public enum DateSavingType { LocalTime, UniversalTime }
+	public enum DateSavingType { LocalTime }
 	public enum PersistentObjectState { Detached, Unchanged, Modified, Deleted }
 	public enum ResourceMappingType { Id, Caption, Color }
-	public enum AppointmentStatusType { Free, Tentative, Busy, OutOfOffice, Custom }
+	public enum AppointmentStatusType { Free, Tentative, Busy, OutOfOffice }
 	[Flags] public enum WeekDays { Sunday = 1, Monday = 2, Tuesday = 4, Wednesday = 8, Thursday = 16, Friday = 32, Saturday = 64, WeekendDays = Sunday | Saturday, WorkDays = Monday | Tuesday | Wednesday | Thursday | Friday, EveryDay = WeekendDays | WorkDays }
 	public enum WeekOfMonth { None = 0, First = 1, Second = 2, Third = 3, Fourth = 4, Last = 5 }
 	public enum RecurrenceType { Daily, Weekly, Monthly, Yearly }
@@ -44,7 +44,6 @@ namespace DevExpress.XtraScheduler {
 		public bool SameDay { get { return End.Date == start.Date || End == start.Date.AddDays(1); } }
 		public bool Contains(DateTime date) { return date >= start && date <= End; }
 		public bool Contains(TimeInterval i) { return i.Start >= start && i.End <= End; }
-		public bool IntersectsWith(TimeInterval i) { return i.Start <= End && i.End >= start; }
 		public bool IntersectsWithExcludingBounds(TimeInterval i) { return i.Start < End && i.End > start || (duration == TimeSpan.Zero || i.duration == TimeSpan.Zero) && i.Start >= start && i.Start < End; }
 		public TimeInterval Intersect(TimeInterval i) { DateTime s = Max(start, i.Start), e = Min(End, i.End); return e < s ? Empty : new TimeInterval(s, e); }
 		public static TimeInterval Intersect(TimeInterval a, TimeInterval b) { return a.Intersect(b); }
@@ -62,7 +61,6 @@ namespace DevExpress.XtraScheduler {
 		public TimeInterval this[int index] { get { return (TimeInterval)InnerList[index]; } }
 		public DateTime Start { get { return Count > 0 ? this[0].Start : DateTime.MinValue; } }
 		public DateTime End { get { return Count > 0 ? this[Count - 1].End : DateTime.MinValue; } }
-		public TimeInterval Interval { get { return new TimeInterval(Start, End); } }
 		public virtual int Add(TimeInterval interval) {
 			int index = 0;
 			while (index < Count && this[index].Start <= interval.Start) index++;
@@ -71,9 +69,6 @@ namespace DevExpress.XtraScheduler {
 			return index;
 		}
 		public void AddRange(ICollection intervals) { BeginUpdate(); foreach (TimeInterval i in intervals) Add(i); EndUpdate(); }
-		public bool Contains(TimeInterval interval) { return InnerList.Contains(interval); }
-		public int IndexOf(TimeInterval interval) { return InnerList.IndexOf(interval); }
-		public void Remove(TimeInterval interval) { InnerList.Remove(interval); RaiseChanged(); }
 		public void SetContent(TimeIntervalCollection source) { BeginUpdate(); InnerList.Clear(); foreach (TimeInterval i in source) Add(i); EndUpdate(); }
 		public void SetContent(TimeInterval interval) { BeginUpdate(); InnerList.Clear(); Add(interval); EndUpdate(); }
 		public void Shift(TimeSpan span) { foreach (TimeInterval i in InnerList) i.Start += span; RaiseChanged(); }
@@ -140,7 +135,6 @@ namespace DevExpress.XtraScheduler {
 		public TimeSpan End { get { return end; } set { if (end == value) return; end = value; OnChanged(); } }
 		public TimeSpan Duration { get { return end - start; } set { if (Duration == value) return; end = start + value; OnChanged(); } }
 		public bool IntersectsWithExcludingBounds(TimeOfDayInterval i) { return i.start < end && i.end > start; }
-		public bool Contains(TimeSpan time) { return time >= start && time <= end; }
 		public bool IsEqual(TimeOfDayInterval i) { return Equals(i); }
 		void OnChanged() { if (Changed != null) Changed(this, EventArgs.Empty); }
 		public object Clone() { return new TimeOfDayInterval(start, end); }
@@ -175,10 +169,8 @@ namespace DevExpress.XtraScheduler {
 	public class TimeRuler { }
 	public class TimeRulerCollection : CollectionBase {
 		public event EventHandler CollectionChanged;
-		public TimeRuler this[int index] { get { return (TimeRuler)List[index]; } }
 		public int Add(TimeRuler ruler) { return List.Add(ruler); }
 		public void AddRange(ICollection rulers) { foreach (TimeRuler r in rulers) InnerList.Add(r); OnChanged(); }
-		public void Remove(TimeRuler ruler) { List.Remove(ruler); }
 		protected override void OnInsertComplete(int index, object value) { OnChanged(); }
 		protected override void OnRemoveComplete(int index, object value) { OnChanged(); }
 		protected override void OnClearComplete() { OnChanged(); }
@@ -216,7 +208,6 @@ namespace DevExpress.XtraScheduler {
 			return index;
 		}
 		public bool Contains(PersistentObject obj) { return InnerList.Contains(obj); }
-		public int IndexOf(PersistentObject obj) { return InnerList.IndexOf(obj); }
 		public void Remove(PersistentObject obj) { if (InnerList.Contains(obj)) obj.Delete(); }
 		internal void RemoveCore(PersistentObject obj) { InnerList.Remove(obj); }
 		internal void ClearCore() { InnerList.Clear(); }
@@ -260,14 +251,12 @@ namespace DevExpress.XtraScheduler {
 			ResetMappings();
 		}
 		public SchedulerStorage Storage { get { return storage; } }
-		public PersistentObjectCollection Objects { get { return objects; } }
 		public MappingInfoBase MappingInfo { get { return mappingInfo; } }
 		public MappingCollection CustomFieldMappings { get { return customFieldMappings; } }
 		public MappingCollection Mappings { get { return mappings; } }
 		public object DataSource { get { return dataSource; } set { if (dataSource == value) return; dataSource = value; Refresh(true); } }
 		public int RowCount { get { return rows == null ? 0 : rows.Count; } }
 		public bool IsLoadingInProgress { get { return loading > 0; } }
-		public bool IsUpdateLocked { get { return lockCount > 0; } }
 		public void BeginUpdate() { lockCount++; }
 		public void EndUpdate() { if (lockCount > 0) lockCount--; }
 		protected abstract MappingInfoBase CreateMappingInfo();
@@ -391,21 +380,12 @@ namespace DevExpress.XtraScheduler {
 	public class MappingCollection : CollectionBase {
 		public event EventHandler CollectionChanged;
 		public MappingCollection(DataManager dataManager) { }
-		public MappingBase this[int index] { get { return (MappingBase)InnerList[index]; } }
 		public MappingBase this[string name] { get { foreach (MappingBase m in InnerList) if (m.Name == name) return m; return null; } }
 		public int Add(MappingBase mapping) { return mapping == null ? -1 : List.Add(mapping); }
 		protected override void OnInsertComplete(int index, object value) { OnChanged(); }
 		protected override void OnRemoveComplete(int index, object value) { OnChanged(); }
 		protected override void OnClearComplete() { OnChanged(); }
 		void OnChanged() { if (CollectionChanged != null) CollectionChanged(this, EventArgs.Empty); }
-	}
-	/// <summary>A mapping of a custom field: the value is kept in the object's CustomFields.</summary>
-	public class AppointmentCustomFieldMapping : MappingBase {
-		string name;
-		public AppointmentCustomFieldMapping(string name, string member) { this.name = name; Member = member; }
-		public override string Name { get { return name; } }
-		public override object GetValue(PersistentObject obj) { return obj.CustomFields[name]; }
-		public override void SetValue(PersistentObject obj, object value) { obj.CustomFields[name] = value; }
 	}
 	public class AppointmentCustomFieldMappingCollection : MappingCollection {
 		public AppointmentCustomFieldMappingCollection(DataManager dataManager) : base(dataManager) { }
@@ -417,17 +397,9 @@ namespace DevExpress.XtraScheduler {
 		string Get(string name) { return (string)members[name] ?? string.Empty; }
 		void Set(string name, string value) { if (Get(name) == (value ?? string.Empty)) return; members[name] = value ?? string.Empty; RaiseChanged(); }
 		[DefaultValue("")] public string AllDay { get { return Get("AllDay"); } set { Set("AllDay", value); } }
-		[DefaultValue("")] public string Description { get { return Get("Description"); } set { Set("Description", value); } }
 		[DefaultValue("")] public string End { get { return Get("End"); } set { Set("End", value); } }
-		[DefaultValue("")] public string Label { get { return Get("Label"); } set { Set("Label", value); } }
-		[DefaultValue("")] public string Location { get { return Get("Location"); } set { Set("Location", value); } }
-		[DefaultValue("")] public string RecurrenceInfo { get { return Get("RecurrenceInfo"); } set { Set("RecurrenceInfo", value); } }
-		[DefaultValue("")] public string ReminderInfo { get { return Get("ReminderInfo"); } set { Set("ReminderInfo", value); } }
-		[DefaultValue("")] public string ResourceId { get { return Get("ResourceId"); } set { Set("ResourceId", value); } }
 		[DefaultValue("")] public string Start { get { return Get("Start"); } set { Set("Start", value); } }
-		[DefaultValue("")] public string Status { get { return Get("Status"); } set { Set("Status", value); } }
 		[DefaultValue("")] public string Subject { get { return Get("Subject"); } set { Set("Subject", value); } }
-		[DefaultValue("")] public string Type { get { return Get("Type"); } set { Set("Type", value); } }
 		public override string[] GetRequiredMappingNames() { return new string[] { "Start", "End" }; }
 		protected internal override ICollection CreateMappings() {
 			ArrayList result = new ArrayList();
@@ -440,9 +412,6 @@ namespace DevExpress.XtraScheduler {
 		public ResourceStorage(SchedulerStorage storage) : base(storage) { }
 		public new ResourceCollection Items { get { return (ResourceCollection)base.Items; } }
 		public new ResourceDataManager DataManager { get { return (ResourceDataManager)base.DataManager; } }
-		public new ResourceMappingInfo Mappings { get { return (ResourceMappingInfo)base.Mappings; } }
-		public new Resource this[int index] { get { return (Resource)base[index]; } }
-		public int Add(Resource resource) { return Items.Add(resource); }
 		/// <summary>The resources that no FilterResource handler hides.</summary>
 		public ResourceBaseCollection GetVisibleResources() {
 			ResourceBaseCollection result = new ResourceBaseCollection();
@@ -497,11 +466,8 @@ namespace DevExpress.XtraScheduler {
 		public int Add(Resource r) { return InnerList.Add(r); }
 		public void AddRange(ICollection resources) { InnerList.AddRange(resources); }
 		public Resource GetResourceById(object id) { foreach (Resource r in InnerList) if (object.Equals(r.Id, id)) return r; return Resource.Empty; }
-		public bool Contains(Resource r) { return InnerList.Contains(r); }
 	}
 	public class ResourceCollection : PersistentObjectCollection {
-		public new Resource this[int index] { get { return (Resource)base[index]; } }
-		public int Add(Resource r) { return base.Add(r); }
 		public bool ResourceExists(object id) { return GetResourceById(id) != null; }
 		public Resource GetResourceById(object id) { foreach (Resource r in InnerList) if (object.Equals(r.Id, id)) return r; return null; }
 	}
@@ -518,7 +484,6 @@ namespace DevExpress.XtraScheduler {
 		public Appointment() : this(AppointmentType.Normal) { }
 		public Appointment(AppointmentType type) { SetTypeCore(type); }
 		public Appointment(DateTime start, TimeSpan duration) : this() { interval = new TimeInterval(start, duration); }
-		public Appointment(DateTime start, DateTime end, string subject) : this() { interval = new TimeInterval(start, end); this.subject = subject; }
 		void Change(Action set) { NotifyChanging(); set(); NotifyChanged(); }
 		public AppointmentType Type { get { return type; } }
 		public DateTime Start { get { return interval.Start; } set { if (interval.Start != value) Change(() => interval.Start = value); } }
@@ -648,7 +613,6 @@ namespace DevExpress.XtraScheduler {
 	public class AppointmentCollection : PersistentObjectCollection {
 		SchedulerStorage storage;
 		public AppointmentCollection(SchedulerStorage storage) { this.storage = storage; }
-		public new Appointment this[int index] { get { return (Appointment)base[index]; } }
 		public int Add(Appointment apt) { return base.Add(apt); }
 		public void AddRange(ICollection apts) { if (storage != null) storage.BeginUpdate(); try { foreach (Appointment a in apts) Add(a); } finally { if (storage != null) storage.EndUpdate(); } }
 		public void Remove(Appointment apt) { base.Remove(apt); }
@@ -716,7 +680,6 @@ namespace DevExpress.XtraScheduler {
 		void OnChanged() { if (CollectionChanged != null) CollectionChanged(this, EventArgs.Empty); }
 	}
 	public class AppointmentLabel {
-		public AppointmentLabel(Color color, string displayName) : this(color, displayName, displayName) { }
 		public AppointmentLabel(Color color, string displayName, string menuCaption) { Color = color; DisplayName = displayName; MenuCaption = menuCaption; }
 		public Color Color { get; set; }
 		public string DisplayName { get; set; }
@@ -731,7 +694,6 @@ namespace DevExpress.XtraScheduler {
 		public AppointmentLabel this[int index] { get { return index >= 0 && index < Count ? (AppointmentLabel)InnerList[index] : null; } }
 		public int Add(AppointmentLabel label) { return List.Add(label); }
 		public int IndexOf(AppointmentLabel label) { return InnerList.IndexOf(label); }
-		public int Add(Color color, string displayName) { return Add(new AppointmentLabel(color, displayName)); }
 		public void LoadDefaults() {
 			Clear();
 			Color[] colors = { AppointmentLabelColor.None, AppointmentLabelColor.Important, AppointmentLabelColor.Business, AppointmentLabelColor.Personal, AppointmentLabelColor.Vacation, AppointmentLabelColor.MustAttend, AppointmentLabelColor.TravelRequired, AppointmentLabelColor.NeedsPreparation, AppointmentLabelColor.Birthday, AppointmentLabelColor.Anniversary, AppointmentLabelColor.PhoneCall };
@@ -783,10 +745,8 @@ namespace DevExpress.XtraScheduler {
 	public class ReminderAlertNotification {
 		public ReminderAlertNotification(Reminder reminder) { Reminder = reminder; }
 		public Reminder Reminder { get; private set; }
-		public bool Handled { get; set; }
 	}
 	public class ReminderAlertNotificationCollection : CollectionBase {
-		public ReminderAlertNotification this[int index] { get { return (ReminderAlertNotification)InnerList[index]; } }
 		public int Add(ReminderAlertNotification n) { return InnerList.Add(n); }
 	}
 	/// <summary>Watches the appointments that have reminders and raises ReminderAlert when one falls due.</summary>

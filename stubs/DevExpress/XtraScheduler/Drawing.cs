@@ -15,7 +15,7 @@ namespace DevExpress.XtraScheduler.Drawing {
 	public enum ShadowIndexes { BottomLeftCorner, BottomSide, BottomRightCorner, RightSide, TopRightCorner }
 	public enum AppointmentImageType { Custom, Recurrence, RecurrenceException, Reminder }
 	[Flags] public enum AppointmentViewInfoBorders { None = 0, Start = 1, End = 2, Both = 3 }
-	public enum SchedulerHeaderType { Day, Resource }
+	public enum SchedulerHeaderType { Day }
 
 	public partial class AppointmentViewInfo {
 		/// <summary>The text takes the rectangle left over by the images and times.</summary>
@@ -33,7 +33,6 @@ namespace DevExpress.XtraScheduler.Drawing {
 		public AppointmentViewInfoCollection AppointmentViewInfos { get; } = new AppointmentViewInfoCollection();
 		public SelectionItemsCollection AppointmentSelection { get { SelectionItemsCollection r = new SelectionItemsCollection(); foreach (AppointmentViewInfo vi in AppointmentViewInfos) if (SelectedAppointments.Contains(vi.Appointment)) r.Add(vi); return r; } }
 		public GraphicsInfo GInfo { get; private set; }
-		public Rectangle Bounds { get; set; }
 		public BaseViewAppearance PaintAppearance { get { return View.Appearance; } }
 		public virtual AppointmentViewInfo CreateAppointmentViewInfo(Appointment apt, Resource resource) { return new AppointmentViewInfo(View, apt, resource); }
 		public virtual TimeShowing GetTimeShowing(Appointment apt) { return apt.HasReminder ? TimeShowing.Bell : TimeShowing.None; }
@@ -63,7 +62,6 @@ namespace DevExpress.XtraScheduler.Drawing {
 	}
 	/// <summary>One week of a week or month view for one resource.</summary>
 	public class SimpleWeekViewInfo {
-		public SimpleWeekViewInfo(Resource resource, SchedulerHeader[] weekDays) { Resource = resource; WeekDays = weekDays; }
 		public Resource Resource { get; private set; }
 		public SchedulerHeader[] WeekDays { get; private set; }
 	}
@@ -105,7 +103,6 @@ namespace DevExpress.XtraScheduler.Drawing {
 	}
 	public class DayViewRowCollection : CollectionBase {
 		public DayViewRow this[int index] { get { return (DayViewRow)InnerList[index]; } }
-		public int Add(DayViewRow row) { return InnerList.Add(row); }
 	}
 	public class DayViewColumnCollection : SelectableIntervalViewInfoCollection {
 		public new DayViewColumn this[int index] { get { return (DayViewColumn)base[index]; } }
@@ -119,7 +116,6 @@ namespace DevExpress.XtraScheduler.Drawing {
 		public Rectangle CaptionRect { get; set; }
 		public bool Alternate { get; set; }
 		public override Resource Resource { get; set; } = Resource.Empty;
-		public Font Font { get { return HeaderCaptionAppearance.Font; } }
 		public BaseHeaderAppearance HeaderAppearance { get { return View.Appearance; } }
 		public AppearanceObject HeaderCaptionAppearance { get { return Alternate ? HeaderAppearance.AlternateHeaderCaption : HeaderAppearance.HeaderCaption; } }
 		public Rectangle FullHeaderSeparatorRect { get { return RectUtils.GetRightSideRect(Bounds); } }

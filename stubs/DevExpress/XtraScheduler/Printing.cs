@@ -15,8 +15,7 @@ namespace DevExpress.XtraScheduler.Printing {
 	public enum PeriodKind { Day, Week, Month }
 	public enum ArrangeDaysKind { TopToBottom, LeftToRight }
 	public enum PageLayout { OnePage, TwoPage }
-	/// <summary>Turns colours into those printed (kept as they are).</summary>
-	public class PrintColorConverter { public virtual Color ConvertColor(Color color) { return color; } }
+	public class PrintColorConverter { }
 	public interface IPrintCollectionElement { ObjectPainter CreatePainter(SchedulerPrinter printer); }
 	public static class SysDate { public static string ToString(string format, DateTime date) { return date.ToString(format); } }
 
@@ -64,7 +63,6 @@ namespace DevExpress.XtraScheduler.Printing {
 		protected override SchedulerPrintStyle Clone(SchedulerPrintStyle newStyle) { base.Clone(newStyle); ((DailyPrintStyle)newStyle).PrintTime = (TimeOfDayInterval)PrintTime.Clone(); return newStyle; }
 	}
 	public class TriFoldPrintStyle : PrintStyleWithDateRange {
-		public TriFoldPrintStyle() : this(true) { }
 		public TriFoldPrintStyle(bool baseStyle) : base(baseStyle) { DisplayName = "Tri-fold Style"; }
 		public PrintStyleSectionKind LeftSection { get; set; } = PrintStyleSectionKind.DailyCalendar;
 		public PrintStyleSectionKind MiddleSection { get; set; } = PrintStyleSectionKind.WeeklyCalendar;
@@ -84,7 +82,6 @@ namespace DevExpress.XtraScheduler.Printing {
 	#region printer and builders
 	/// <summary>Lays out printed pages of a scheduler within PrintBounds.</summary>
 	public class SchedulerPrinter {
-		public SchedulerPrinter(SchedulerControl control) { Control = control; GInfo = new GraphicsInfo(); GInfo.AddGraphics(null); }
 		public SchedulerControl Control { get; private set; }
 		public GraphicsInfo GInfo { get; private set; }
 		public Rectangle PrintBounds { get; set; } = new Rectangle(0, 0, 700, 1000);

@@ -71,7 +71,6 @@ namespace DevExpress.XtraTreeList.Columns {
 		public string RowFooterSummaryStrFormat { get; set; }
 		public SummaryItemType SummaryFooter { get; set; }
 		public string SummaryFooterStrFormat { get; set; }
-		public int AbsoluteIndex { get { return TreeList == null ? -1 : TreeList.Columns.IndexOf(this); } }
 		public string GetCaption() { return caption.Length > 0 ? caption : FieldName; }
 		/// <summary>Widens or narrows the column to its widest text.</summary>
 		public void BestFit() { if(TreeList != null) TreeList.BestFit(this); }
@@ -89,7 +88,6 @@ namespace DevExpress.XtraTreeList.Columns {
 		public TreeListColumn this[string fieldName] { get { return ColumnByFieldName(fieldName) ?? ColumnByName(fieldName); } }
 		public TreeListColumn ColumnByFieldName(string fieldName) { return list.Find(c => string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase)); }
 		public TreeListColumn ColumnByName(string name) { return list.Find(c => c.Name == name); }
-		public TreeListColumn Add() { TreeListColumn c = new TreeListColumn(); Add(c); return c; }
 		public void Add(TreeListColumn column) {
 			if(column == null || list.Contains(column)) return;
 			list.Add(column);
@@ -97,10 +95,7 @@ namespace DevExpress.XtraTreeList.Columns {
 			tree.LayoutChanged();
 		}
 		public void AddRange(TreeListColumn[] columns) { foreach(TreeListColumn c in columns) Add(c); }
-		public void Remove(TreeListColumn column) { if(list.Remove(column)) { column.TreeList = null; tree.LayoutChanged(); } }
-		public void Clear() { foreach(TreeListColumn c in list) c.TreeList = null; list.Clear(); tree.LayoutChanged(); }
 		public int IndexOf(TreeListColumn column) { return list.IndexOf(column); }
-		public bool Contains(TreeListColumn column) { return list.Contains(column); }
 		public IEnumerator GetEnumerator() { return list.GetEnumerator(); }
 	}
 }

@@ -10,7 +10,7 @@ using DevExpress.XtraTreeList.Nodes;
 
 namespace DevExpress.XtraTreeList {
 	public enum TreeListState { Regular, Editing, NodeDragging }
-	public enum SummaryItemType { None, Sum, Min, Max, Count, Average, Custom }
+	public enum SummaryItemType { None }
 	public enum HitInfoType { None, Empty, Column, RowIndicator, RowIndent, Button, NodeCheckBox, StateImage, SelectImage, Cell, RowPreview }
 
 	/// <summary>What lies under a point of the tree list (see TreeList.CalcHitInfo).</summary>
@@ -18,7 +18,6 @@ namespace DevExpress.XtraTreeList {
 		public HitInfoType HitInfoType { get; internal set; }
 		public TreeListNode Node { get; internal set; }
 		public TreeListColumn Column { get; internal set; }
-		public Point MousePoint { get; internal set; }
 	}
 
 	public class NodeEventArgs : EventArgs {
@@ -28,22 +27,19 @@ namespace DevExpress.XtraTreeList {
 	public delegate void NodeEventHandler(object sender, NodeEventArgs e);
 
 	public class FocusedNodeChangedEventArgs : NodeEventArgs {
-		public FocusedNodeChangedEventArgs(TreeListNode oldNode, TreeListNode node) : base(node) { OldNode = oldNode; }
-		public TreeListNode OldNode { get; private set; }
+		public FocusedNodeChangedEventArgs(TreeListNode node) : base(node) { }
 	}
 	public delegate void FocusedNodeChangedEventHandler(object sender, FocusedNodeChangedEventArgs e);
 
 	public class CellValueChangedEventArgs : NodeEventArgs {
-		public CellValueChangedEventArgs(TreeListColumn column, TreeListNode node, object value) : base(node) { Column = column; Value = value; }
+		public CellValueChangedEventArgs(TreeListColumn column, TreeListNode node) : base(node) { Column = column; }
 		public TreeListColumn Column { get; private set; }
-		public object Value { get; private set; }
 	}
 	public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
 
 	/// <summary>The appearance one cell is drawn with; a handler changes it (NodeCellStyle).</summary>
 	public class GetCustomNodeCellStyleEventArgs : NodeEventArgs {
-		public GetCustomNodeCellStyleEventArgs(TreeListColumn column, TreeListNode node, AppearanceObject appearance) : base(node) { Column = column; Appearance = appearance; }
-		public TreeListColumn Column { get; private set; }
+		public GetCustomNodeCellStyleEventArgs(TreeListNode node, AppearanceObject appearance) : base(node) { Appearance = appearance; }
 		public AppearanceObject Appearance { get; private set; }
 	}
 	public delegate void GetCustomNodeCellStyleEventHandler(object sender, GetCustomNodeCellStyleEventArgs e);
@@ -61,14 +57,11 @@ namespace DevExpress.XtraTreeList {
 	public delegate void CustomDrawEmptyAreaEventHandler(object sender, CustomDrawEmptyAreaEventArgs e);
 
 	public class CustomDrawNodeCellEventArgs : CustomDrawEventArgs {
-		public CustomDrawNodeCellEventArgs(Graphics graphics, Rectangle bounds, AppearanceObject appearance, TreeListNode node, TreeListColumn column, object cellValue, string cellText, bool focused)
-			: base(graphics, bounds) { Appearance = appearance; Node = node; Column = column; CellValue = cellValue; CellText = cellText; Focused = focused; }
+		public CustomDrawNodeCellEventArgs(Graphics graphics, Rectangle bounds, AppearanceObject appearance, TreeListNode node, string cellText)
+			: base(graphics, bounds) { Appearance = appearance; Node = node; CellText = cellText; }
 		public AppearanceObject Appearance { get; private set; }
 		public TreeListNode Node { get; private set; }
-		public TreeListColumn Column { get; private set; }
-		public object CellValue { get; private set; }
 		public string CellText { get; set; }
-		public bool Focused { get; private set; }
 	}
 	public delegate void CustomDrawNodeCellEventHandler(object sender, CustomDrawNodeCellEventArgs e);
 

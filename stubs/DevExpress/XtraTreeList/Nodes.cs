@@ -18,26 +18,20 @@ namespace DevExpress.XtraTreeList.Nodes {
 		internal bool expanded;
 		CheckState checkState;
 		int imageIndex = -1, selectImageIndex = -1, stateImageIndex = -1;
-		internal TreeListNode(TreeList tree, int id) { TreeList = tree; Id = id; Nodes = new TreeListNodes(tree, this); }
+		internal TreeListNode(TreeList tree, int id) { TreeList = tree; Id = id; Nodes = new TreeListNodes(this); }
 		public TreeList TreeList { get; private set; }
 		public int Id { get; internal set; }
 		public object Tag { get; set; }
 		public TreeListNodes Nodes { get; private set; }
-		public TreeListNodes Owner { get { return owner; } }
 		public TreeListNode ParentNode { get { return owner == null ? null : owner.ParentNode; } }
 		public int Level { get { int l = 0; for(TreeListNode p = ParentNode; p != null; p = p.ParentNode) l++; return l; } }
 		public bool HasChildren { get { return Nodes.Count > 0; } }
 		public bool Expanded { get { return expanded; } set { TreeList.SetExpanded(this, value); } }
 		public CheckState CheckState { get { return checkState; } set { checkState = value; TreeList.Invalidate(); } }
-		public bool Checked { get { return checkState == CheckState.Checked; } set { CheckState = value ? CheckState.Checked : CheckState.Unchecked; } }
 		public int ImageIndex { get { return imageIndex; } set { imageIndex = value; TreeList.Invalidate(); } }
 		public int SelectImageIndex { get { return selectImageIndex; } set { selectImageIndex = value; TreeList.Invalidate(); } }
 		public int StateImageIndex { get { return stateImageIndex; } set { stateImageIndex = value; TreeList.Invalidate(); } }
 		public bool Focused { get { return TreeList.FocusedNode == this; } }
-		public bool Selected {
-			get { return TreeList.Selection.Contains(this); }
-			set { if(value) TreeList.Selection.Add(this); else TreeList.Selection.Remove(this); }
-		}
 		public TreeListNode FirstNode { get { return Nodes.FirstNode; } }
 		public TreeListNode LastNode { get { return Nodes.LastNode; } }
 		public TreeListNode NextNode { get { return Sibling(1); } }
@@ -56,19 +50,13 @@ namespace DevExpress.XtraTreeList.Nodes {
 	/// <summary>The child nodes of a node, or the root nodes of the tree.</summary>
 	public class TreeListNodes : IEnumerable {
 		internal List<TreeListNode> list = new List<TreeListNode>();
-		internal TreeListNodes(TreeList tree, TreeListNode parent) { TreeList = tree; ParentNode = parent; }
-		public TreeList TreeList { get; private set; }
+		internal TreeListNodes(TreeListNode parent) { ParentNode = parent; }
 		public TreeListNode ParentNode { get; private set; }
 		public int Count { get { return list.Count; } }
 		public TreeListNode this[int index] { get { return index >= 0 && index < list.Count ? list[index] : null; } }
 		public TreeListNode FirstNode { get { return this[0]; } }
 		public TreeListNode LastNode { get { return this[list.Count - 1]; } }
 		public int IndexOf(TreeListNode node) { return list.IndexOf(node); }
-		public bool Contains(TreeListNode node) { return list.Contains(node); }
-		/// <summary>Adds an unbound node; nodeData holds its values, one per column.</summary>
-		public TreeListNode Add(object nodeData) { return TreeList.AppendNode(nodeData, ParentNode); }
-		public void Remove(TreeListNode node) { if(list.Contains(node)) TreeList.DeleteNode(node); }
-		public void Clear() { if(ParentNode == null) TreeList.ClearNodes(); else foreach(TreeListNode n in list.ToArray()) TreeList.DeleteNode(n); }
 		internal void Attach(TreeListNode node, int index) {
 			node.owner = this;
 			if(index < 0 || index > list.Count) list.Add(node); else list.Insert(index, node);
@@ -83,8 +71,6 @@ namespace DevExpress.XtraTreeList {
 		readonly List<TreeListNode> list = new List<TreeListNode>();
 		readonly TreeList tree;
 		internal TreeListMultiSelection(TreeList tree) { this.tree = tree; }
-		public int Count { get { return list.Count; } }
-		public TreeListNode this[int index] { get { return index >= 0 && index < list.Count ? list[index] : null; } }
 		public bool Contains(TreeListNode node) { return list.Contains(node); }
 		public void Add(TreeListNode node) { if(node != null && !list.Contains(node)) { list.Add(node); tree.OnSelectionChanged(); } }
 		public void Add(IEnumerable nodes) { foreach(TreeListNode n in nodes) if(!list.Contains(n)) list.Add(n); tree.OnSelectionChanged(); }

@@ -20,7 +20,6 @@ namespace DevExpress.XtraTreeList {
 		public bool DragNodes { get; set; }
 		public bool KeepSelectedOnClick { get; set; } = true;
 		public bool AutoFocusNewNode { get; set; }
-		public bool ImmediateEditor { get; set; } = true;
 		public bool AllowExpandOnDblClick { get; set; } = true;
 	}
 
@@ -68,8 +67,6 @@ namespace DevExpress.XtraTreeList {
 		public AppearanceObject OddRow { get { return this["OddRow"]; } }
 		public AppearanceObject HeaderPanel { get { return this["HeaderPanel"]; } }
 		public AppearanceObject Preview { get { return this["Preview"]; } }
-		public AppearanceObject HorzLine { get { return this["HorzLine"]; } }
-		public AppearanceObject VertLine { get { return this["VertLine"]; } }
 		/// <summary>
 		/// Reads appearances from an XML file whose elements are named after the appearances, e.g.
 		/// &lt;Row BackColor="White" ForeColor="Black" Font="Tahoma, 8.25pt" /&gt;. A missing file changes nothing.

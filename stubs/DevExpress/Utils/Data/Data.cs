@@ -9,24 +9,19 @@ namespace DevExpress.Data {
 	public enum ColumnSortOrder { None, Ascending, Descending }
 
 	public class ControllerRowEventArgs : EventArgs {
-		public ControllerRowEventArgs(int rowHandle, object row) { RowHandle = rowHandle; Row = row; }
 		public int RowHandle { get; private set; }
 		public object Row { get; private set; }
 	}
 	public class ValidateControllerRowEventArgs : ControllerRowEventArgs {
-		public ValidateControllerRowEventArgs(int rowHandle, object row) : base(rowHandle, row) { Valid = true; ErrorText = ""; }
 		public bool Valid { get; set; }
 		public string ErrorText { get; set; }
 	}
-	public enum ExceptionAction { ThrowException, DisplayError, NoAction, RetryAction }
+	public enum ExceptionAction { ThrowException }
 	public class ControllerRowExceptionEventArgs : ControllerRowEventArgs {
-		public ControllerRowExceptionEventArgs(int rowHandle, object row, Exception exception) : base(rowHandle, row) { Exception = exception; Action = ExceptionAction.ThrowException; }
 		public Exception Exception { get; private set; }
 		public ExceptionAction Action { get; set; }
 	}
 	public class ControllerRowCellExceptionEventArgs : ControllerRowExceptionEventArgs {
-		public ControllerRowCellExceptionEventArgs(int rowHandle, object row, int column, Exception exception) : base(rowHandle, row, exception) { Column = column; }
-		public int Column { get; private set; }
 	}
 
 	/// <summary>What a bound control is told by the object that walks its data rows.</summary>
@@ -51,7 +46,6 @@ namespace DevExpress.Data {
 	}
 
 	public class SelectionChangedEventArgs : EventArgs {
-		public SelectionChangedEventArgs() : this(CollectionChangeAction.Refresh, -1) { }
 		public SelectionChangedEventArgs(CollectionChangeAction action, int controllerRow) { Action = action; ControllerRow = controllerRow; }
 		public CollectionChangeAction Action { get; private set; }
 		public int ControllerRow { get; private set; }
@@ -59,19 +53,9 @@ namespace DevExpress.Data {
 	public delegate void SelectionChangedEventHandler(object sender, SelectionChangedEventArgs e);
 
 	public class CustomSummaryEventArgs : EventArgs {
-		public int RowHandle { get; set; }
-		public object FieldValue { get; set; }
-		public object TotalValue { get; set; }
-		public object Item { get; set; }
-		public bool IsTotalSummary { get; set; }
 	}
 	public delegate void CustomSummaryEventHandler(object sender, CustomSummaryEventArgs e);
 	public class CustomSummaryExistEventArgs : EventArgs {
-		public CustomSummaryExistEventArgs() { Exists = true; }
-		public int GroupRowHandle { get; set; }
-		public int GroupLevel { get; set; }
-		public object Item { get; set; }
-		public bool Exists { get; set; }
 	}
 	public delegate void CustomSummaryExistEventHandler(object sender, CustomSummaryExistEventArgs e);
 }
@@ -79,7 +63,6 @@ namespace DevExpress.Data {
 namespace DevExpress.Data.Details {
 	/// <summary>One detail (child list) of a master row, and what shows it.</summary>
 	public class DetailInfo {
-		public DetailInfo(MasterRowInfo masterRow, int relationIndex, IList detailList) { MasterRow = masterRow; RelationIndex = relationIndex; DetailList = detailList; }
 		public MasterRowInfo MasterRow { get; private set; }
 		public int RelationIndex { get; private set; }
 		public IList DetailList { get; set; }
@@ -89,10 +72,6 @@ namespace DevExpress.Data.Details {
 	public class MasterRowInfo {
 		readonly ArrayList details = new ArrayList();
 		DetailInfo visible;
-		public MasterRowInfo() { }
-		public MasterRowInfo(int parentControllerRow) { ParentControllerRow = parentControllerRow; }
-		public int ParentControllerRow { get; private set; }
-		public ArrayList DetailInfo { get { return details; } }
 		/// <summary>The detail of the relation, or with -1 the one shown.</summary>
 		public DetailInfo FindDetail(int relationIndex) { if(relationIndex == -1) return visible; foreach(DetailInfo d in details) if(d.RelationIndex == relationIndex) return d; return null; }
 		public void MakeDetailVisible(DetailInfo detail) { if(!details.Contains(detail)) details.Add(detail); visible = detail; }
@@ -103,7 +82,6 @@ namespace DevExpress.Data.Details {
 namespace DevExpress.Data.Filtering {
 	/// <summary>A filter condition; ToString gives its criteria text.</summary>
 	public abstract class CriteriaOperator {
-		public static string ToString(CriteriaOperator criteria) { return ReferenceEquals(criteria, null) ? "" : criteria.ToString(); }
 		protected static string ValueText(object value) {
 			if(value == null || value is DBNull) return "null";
 			if(value is string) return "'" + ((string)value).Replace("'", "''") + "'";

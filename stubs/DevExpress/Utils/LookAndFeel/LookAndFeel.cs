@@ -20,11 +20,9 @@ namespace DevExpress.LookAndFeel {
 		bool useWindowsXPTheme, useDefaultLookAndFeel = true;
 		string skinName = "Caramel";
 		UserLookAndFeel parent;
-		public UserLookAndFeel(object owner) { Owner = owner; }
+		public UserLookAndFeel(object owner) { }
 		public static UserLookAndFeel Default { get { return defaultLookAndFeel ?? (defaultLookAndFeel = new UserLookAndFeel(null) { useDefaultLookAndFeel = false }); } }
 		public event EventHandler StyleChanged;
-		[Browsable(false)]
-		public object Owner { get; private set; }
 		[Browsable(false)]
 		public UserLookAndFeel ParentLookAndFeel {
 			get { return parent; }
@@ -37,7 +35,6 @@ namespace DevExpress.LookAndFeel {
 			}
 		}
 		void OnParentStyleChanged(object sender, EventArgs e) { if(UseDefaultLookAndFeel) OnStyleChanged(); }
-		UserLookAndFeel Source { get { return !UseDefaultLookAndFeel || this == Default ? this : (parent ?? Default); } }
 		public LookAndFeelStyle Style { get { return style; } set { if(style == value) return; style = value; OnStyleChanged(); } }
 		public bool UseWindowsXPTheme { get { return useWindowsXPTheme; } set { if(useWindowsXPTheme == value) return; useWindowsXPTheme = value; OnStyleChanged(); } }
 		[DefaultValue(true)]
@@ -55,8 +52,6 @@ namespace DevExpress.LookAndFeel {
 		public void SetOffice2003Style() { SetStyle(LookAndFeelStyle.Office2003, false, false); }
 		public void SetWindowsXPStyle() { SetStyle(LookAndFeelStyle.Flat, true, false); }
 		public virtual void Assign(UserLookAndFeel source) { if(source != null) SetStyle(source.Style, source.UseWindowsXPTheme, source.UseDefaultLookAndFeel, source.SkinName); }
-		public virtual void Reset() { SetStyle(LookAndFeelStyle.Skin, false, true, "Caramel"); }
-		public bool ShouldSerialize() { return !useDefaultLookAndFeel || style != LookAndFeelStyle.Skin || useWindowsXPTheme; }
 		protected virtual void OnStyleChanged() { if(StyleChanged != null) StyleChanged(this, EventArgs.Empty); }
 		public virtual void Dispose() { ParentLookAndFeel = null; StyleChanged = null; }
 		public override string ToString() { return Style.ToString(); }
@@ -77,8 +72,7 @@ namespace DevExpress.LookAndFeel.Helpers {
 		public EmbeddedLookAndFeel() : base(null) { UseDefaultLookAndFeel = false; }
 	}
 	public class SkinEmbeddedLookAndFeel : EmbeddedLookAndFeel {
-		public SkinEmbeddedLookAndFeel(DevExpress.Skins.ISkinProvider provider) { Provider = provider; SetStyle(LookAndFeelStyle.Skin, false, false, provider.SkinName); }
-		public DevExpress.Skins.ISkinProvider Provider { get; private set; }
+		public SkinEmbeddedLookAndFeel(DevExpress.Skins.ISkinProvider provider) { SetStyle(LookAndFeelStyle.Skin, false, false, provider.SkinName); }
 	}
 }
 
@@ -107,7 +101,6 @@ namespace DevExpress.Skins {
 				return e;
 			}
 		}
-		public System.Collections.Hashtable Properties { get; } = new System.Collections.Hashtable();
 	}
 
 	/// <summary>Keeps one Skin per product and skin name.</summary>

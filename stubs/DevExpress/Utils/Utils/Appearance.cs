@@ -11,7 +11,7 @@ namespace DevExpress.Utils {
 	public enum HorzAlignment { Default, Near, Center, Far }
 	public enum VertAlignment { Default, Top, Center, Bottom }
 	public enum WordWrap { Default, Wrap, NoWrap }
-	public enum Trimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
+	public enum Trimming { Default, None, Character, Word, EllipsisCharacter }
 	public enum DefaultBoolean { True, False, Default }
 	public enum FormatType { None, Numeric, DateTime, Custom }
 
@@ -121,15 +121,12 @@ namespace DevExpress.Utils {
 			if(width <= 0) return g.MeasureString(text ?? "", Font, new PointF(0, 0), format);
 			return g.MeasureString(text ?? "", Font, width, format);
 		}
-		public SizeF CalcDefaultTextSize(Graphics g) { return CalcTextSize(g, "Wg", 0); }
 		public void FillRectangle(GraphicsCache cache, Rectangle bounds) { cache.FillRectangle(GetBackBrush(cache, bounds), bounds); }
 		public void DrawBackground(GraphicsCache cache, Rectangle bounds) { FillRectangle(cache, bounds); }
-		public void DrawBackground(Graphics g, GraphicsCache cache, Rectangle bounds) { FillRectangle(cache, bounds); }
 		public void DrawString(GraphicsCache cache, string text, Rectangle bounds) { DrawString(cache, text, bounds, Font, GetStringFormat()); }
 		public void DrawString(GraphicsCache cache, string text, Rectangle bounds, Brush foreBrush) { cache.DrawString(text, Font, foreBrush, bounds, GetStringFormat()); }
 		public void DrawString(GraphicsCache cache, string text, Rectangle bounds, StringFormat format) { DrawString(cache, text, bounds, Font, format); }
 		public void DrawString(GraphicsCache cache, string text, Rectangle bounds, Font font, StringFormat format) { cache.DrawString(text, font, GetForeBrush(cache), bounds, format); }
-		public void DrawString(GraphicsCache cache, string text, Rectangle bounds, Font font, Brush foreBrush, StringFormat format) { cache.DrawString(text, font, foreBrush, bounds, format); }
 		public override string ToString() { return Name ?? ""; }
 	}
 
@@ -147,9 +144,6 @@ namespace DevExpress.Utils {
 		}
 		public AppearanceObject GetAppearance(string name) { AppearanceObject a; appearances.TryGetValue(name, out a); return a; }
 		public AppearanceObject this[string name] { get { return GetAppearance(name); } }
-		public virtual void Assign(BaseAppearanceCollection source) { foreach(var p in source.appearances) { AppearanceObject a = GetAppearance(p.Key); if(a != null) a.Assign(p.Value); } }
-		public virtual void Reset() { foreach(AppearanceObject a in appearances.Values) a.Reset(); }
-		public virtual bool ShouldSerialize() { foreach(AppearanceObject a in appearances.Values) if(a.ShouldSerialize()) return true; return false; }
 		public virtual void Dispose() { }
 	}
 
@@ -162,7 +156,6 @@ namespace DevExpress.Utils {
 		public IFormatProvider Format { get; set; }
 		public bool IsEmpty { get { return FormatType == FormatType.None && string.IsNullOrEmpty(FormatString); } }
 		public void Assign(FormatInfo source) { FormatType = source.FormatType; FormatString = source.FormatString; Format = source.Format; }
-		public void Reset() { FormatType = FormatType.None; FormatString = ""; Format = null; }
 		public virtual string GetDisplayText(object val) {
 			if(val == null || val is DBNull) return "";
 			if(string.IsNullOrEmpty(FormatString) || !(val is IFormattable)) return Convert.ToString(val);
@@ -177,10 +170,8 @@ namespace DevExpress.Utils {
 		public static readonly KeyShortcut Empty = new KeyShortcut(Keys.None);
 		public KeyShortcut() : this(Keys.None) { }
 		public KeyShortcut(Keys key) { Key = key; }
-		public KeyShortcut(Shortcut shortcut) { Key = (Keys)(int)shortcut; }
 		public Keys Key { get; private set; }
 		public bool IsExist { get { return Key != Keys.None; } }
-		public bool IsEmpty { get { return Key == Keys.None; } }
 		public override bool Equals(object obj) { KeyShortcut k = obj as KeyShortcut; return k != null && k.Key == Key; }
 		public override int GetHashCode() { return (int)Key; }
 		public override string ToString() { return Key == Keys.None ? "" : new KeysConverter().ConvertToString(Key); }
@@ -190,14 +181,8 @@ namespace DevExpress.Utils {
 	public class ImageCollection : Component {
 		readonly ImageList list = new ImageList();
 		public ImageCollection() { }
-		public ImageCollection(IContainer container) : this() { if(container != null) container.Add(this); }
 		public ImageList.ImageCollection Images { get { return list.Images; } }
 		public Size ImageSize { get { return list.ImageSize; } set { list.ImageSize = value; } }
-		public Color TransparentColor { get { return list.TransparentColor; } set { list.TransparentColor = value; } }
-		[Browsable(false)]
-		public ImageListStreamer ImageStream { get { return list.Images.Count > 0 ? list.ImageStream : null; } set { if(value != null) list.ImageStream = value; } }
-		public ImageList ImageList { get { return list; } }
-		public static implicit operator ImageList(ImageCollection c) { return c == null ? null : c.list; }
 		public void AddImageStrip(Image image) { if(image != null) list.Images.AddStrip(image); }
 		public static Image GetImageListImage(object images, int index) {
 			ImageList il = images as ImageList ?? (images is ImageCollection ? ((ImageCollection)images).list : null);
@@ -217,7 +202,7 @@ namespace DevExpress.Utils {
 	}
 
 	public enum ToolTipLocation { Default, BottomLeft, BottomCenter, BottomRight, TopLeft, TopCenter, TopRight, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom }
-	public enum ToolTipIconType { None, Application, Asterisk, Error, Exclamation, Hand, Information, Question, Warning, WindLogo }
+	public enum ToolTipIconType { None }
 
 	/// <summary>Shows tooltips for controls through a Windows Forms ToolTip.</summary>
 	public class ToolTipController : Component {
@@ -227,20 +212,8 @@ namespace DevExpress.Utils {
 		public ToolTipController(IContainer container) : this() { if(container != null) container.Add(this); }
 		public static ToolTipController DefaultController { get { return defaultController ?? (defaultController = new ToolTipController()); } }
 		public int AutoPopDelay { get { return tip.AutoPopDelay; } set { tip.AutoPopDelay = value; } }
-		public bool Active { get { return tip.Active; } set { tip.Active = value; } }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public AppearanceObject Appearance { get; } = new AppearanceObject();
-		public object ImageList { get; set; }
 		public string GetToolTip(Control control) { return tip.GetToolTip(control); }
 		public void SetToolTip(Control control, string text) { tip.SetToolTip(control, text); }
-		public void ShowHint(string text) { ShowHint(text, Control.MousePosition); }
-		public void ShowHint(string text, Point screenPoint) {
-			Form f = Form.ActiveForm;
-			if(f == null || string.IsNullOrEmpty(text)) return;
-			Point p = f.PointToClient(screenPoint);
-			tip.Show(text, f, p.X + 10, p.Y + 16, AutoPopDelay > 0 ? AutoPopDelay : 5000);
-		}
-		public void HideHint() { Form f = Form.ActiveForm; if(f != null) tip.Hide(f); }
 		protected override void Dispose(bool disposing) { if(disposing) tip.Dispose(); base.Dispose(disposing); }
 	}
 }

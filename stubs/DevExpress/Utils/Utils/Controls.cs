@@ -19,7 +19,7 @@ namespace DevExpress.Utils.Controls {
 	public delegate void BaseOptionChangedEventHandler(object sender, BaseOptionChangedEventArgs e);
 
 	/// <summary>
-	/// A set of options. Changes are reported through Changed; between BeginUpdate and EndUpdate
+	/// A set of options. Changes are reported through ChangedCore; between BeginUpdate and EndUpdate
 	/// they are held back and reported once at the end.
 	/// </summary>
 	[TypeConverter(typeof(ExpandableObjectConverter))]
@@ -27,12 +27,9 @@ namespace DevExpress.Utils.Controls {
 		int lockUpdate;
 		bool changedWhileLocked;
 		public BaseOptions() { }
-		public BaseOptions(IComponent owner) : this() { }
 		protected internal event BaseOptionChangedEventHandler ChangedCore;
-		public event BaseOptionChangedEventHandler Changed { add { ChangedCore += value; } remove { ChangedCore -= value; } }
 		protected bool IsLockUpdate { get { return lockUpdate > 0; } }
 		public virtual void BeginUpdate() { lockUpdate++; }
-		public virtual void CancelUpdate() { lockUpdate--; }
 		public virtual void EndUpdate() {
 			if(--lockUpdate == 0 && changedWhileLocked) { changedWhileLocked = false; OnChanged(new BaseOptionChangedEventArgs()); }
 		}
@@ -40,7 +37,6 @@ namespace DevExpress.Utils.Controls {
 			if(IsLockUpdate) { changedWhileLocked = true; return; }
 			if(ChangedCore != null) ChangedCore(this, e);
 		}
-		protected void OnChanged(string name, object oldValue, object newValue) { OnChanged(new BaseOptionChangedEventArgs(name, oldValue, newValue)); }
 		/// <summary>Copies the public read-write properties of another options object of the same type.</summary>
 		public virtual void Assign(BaseOptions options) {
 			if(options == null) return;
@@ -64,7 +60,6 @@ namespace DevExpress.Utils.Controls {
 			foreach(PropertyDescriptor pd in TypeDescriptor.GetProperties(this)) if(pd.ShouldSerializeValue(this)) return true;
 			return false;
 		}
-		public virtual bool ShouldSerialize() { return ShouldSerialize(null); }
 		public override string ToString() { return ""; }
 	}
 }

@@ -9,7 +9,7 @@ using System.Windows.Forms;
 using DevExpress.Utils;
 
 namespace DevExpress.Utils.Drawing {
-	public enum ObjectState { Normal = 0, Hot = 1, Pressed = 2, Disabled = 4, Selected = 8 }
+	public enum ObjectState { Normal = 0, Pressed = 2, Disabled = 4 }
 
 	/// <summary>What a painter draws through: the Graphics plus GDI objects kept for reuse.</summary>
 	public class XPaint {
@@ -38,7 +38,6 @@ namespace DevExpress.Utils.Drawing {
 		public GraphicsClipState SaveClip() { return new GraphicsClipState { Region = cache.Graphics.Clip }; }
 		public void RestoreClipRelease(GraphicsClipState state) { RestoreClip(state); if(state != null && state.Region != null) state.Region.Dispose(); }
 		public GraphicsClipState SaveAndSetClip(Rectangle bounds) { GraphicsClipState s = SaveClip(); cache.Graphics.SetClip(Rectangle.Intersect(bounds, MaximumBounds), CombineMode.Intersect); return s; }
-		public void SetClip(Rectangle bounds) { cache.Graphics.SetClip(bounds); }
 		public void RestoreClip(GraphicsClipState state) { if(state != null && state.Region != null) cache.Graphics.Clip = state.Region; }
 	}
 
@@ -54,7 +53,6 @@ namespace DevExpress.Utils.Drawing {
 		public Graphics Graphics { get { return graphics; } set { graphics = value; clip = null; } }
 		public XPaint Paint { get; set; }
 		public GraphicsClip ClipInfo { get { return clip ?? (clip = new GraphicsClip(this)); } }
-		public Point Offset { get; set; }
 		public SolidBrush GetSolidBrush(Color color) {
 			SolidBrush b;
 			if(!brushes.TryGetValue(color, out b)) brushes[color] = b = new SolidBrush(color);
@@ -65,7 +63,6 @@ namespace DevExpress.Utils.Drawing {
 			if(!pens.TryGetValue(color, out p)) pens[color] = p = new Pen(color);
 			return p;
 		}
-		public Pen GetPen(Color color, int width) { return width == 1 ? GetPen(color) : new Pen(color, width); }
 		public Brush GetGradientBrush(Rectangle bounds, Color color1, Color color2, LinearGradientMode mode) {
 			if(bounds.Width <= 0 || bounds.Height <= 0) return GetSolidBrush(color1);
 			return new LinearGradientBrush(bounds, color1, color2, mode);
@@ -85,7 +82,6 @@ namespace DevExpress.Utils.Drawing {
 			Graphics.DrawString(text ?? "", font, brush, r, format);
 			Graphics.Restore(state);
 		}
-		public SizeF CalcTextSize(string text, Font font, StringFormat format, int maxWidth) { return Graphics.MeasureString(text ?? "", font, maxWidth <= 0 ? int.MaxValue : maxWidth, format); }
 		public void Dispose() {
 			foreach(SolidBrush b in brushes.Values) b.Dispose();
 			foreach(Pen p in pens.Values) p.Dispose();
@@ -121,21 +117,17 @@ namespace DevExpress.Utils.Drawing {
 	/// <summary>What a painter needs to draw one element.</summary>
 	public class ObjectInfoArgs {
 		public ObjectInfoArgs() { }
-		public ObjectInfoArgs(GraphicsCache cache) { Cache = cache; }
 		public ObjectInfoArgs(GraphicsCache cache, Rectangle bounds, ObjectState state) { Cache = cache; Bounds = bounds; State = state; }
 		public virtual Rectangle Bounds { get; set; }
 		public GraphicsCache Cache { get; set; }
 		public Graphics Graphics { get { return Cache == null ? null : Cache.Graphics; } }
 		public virtual ObjectState State { get; set; }
-		public bool RightToLeft { get; set; }
 		public virtual Rectangle CalcRectangle(Rectangle r) { return r; }
-		public virtual void Assign(ObjectInfoArgs info) { Bounds = info.Bounds; State = info.State; Cache = info.Cache; }
 	}
 
 	public class StyleObjectInfoArgs : ObjectInfoArgs {
 		AppearanceObject appearance;
 		public StyleObjectInfoArgs() : this(null, Rectangle.Empty, null, ObjectState.Normal) { }
-		public StyleObjectInfoArgs(GraphicsCache cache) : this(cache, Rectangle.Empty, null, ObjectState.Normal) { }
 		public StyleObjectInfoArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance) : this(cache, bounds, appearance, ObjectState.Normal) { }
 		public StyleObjectInfoArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance, ObjectState state) : base(cache, bounds, state) { this.appearance = appearance; }
 		public virtual AppearanceObject Appearance { get { return appearance ?? (appearance = new AppearanceObject()); } set { appearance = value; } }
@@ -196,13 +188,11 @@ namespace DevExpress.Utils.Drawing {
 		public ObjectInfoArgs ElementInfo { get; set; }
 		public StringAlignment Alignment { get; set; }
 		public bool Visible { get; set; }
-		public bool RequireTotalBounds { get; set; }
 	}
 	public class DrawElementInfoCollection : CollectionBase {
 		public DrawElementInfo this[int index] { get { return (DrawElementInfo)List[index]; } }
 		public int Add(DrawElementInfo info) { return List.Add(info); }
 		public int Add(ObjectPainter painter, ObjectInfoArgs info) { return Add(new DrawElementInfo(painter, info)); }
-		public int Add(ObjectPainter painter, ObjectInfoArgs info, StringAlignment alignment) { return Add(new DrawElementInfo(painter, info, alignment)); }
 	}
 
 	/// <summary>A header: a caption plus inner elements (sort glyph, filter button, image).</summary>
@@ -210,9 +200,6 @@ namespace DevExpress.Utils.Drawing {
 		public HeaderObjectInfoArgs() { Caption = ""; InnerElements = new DrawElementInfoCollection(); }
 		public string Caption { get; set; }
 		public DrawElementInfoCollection InnerElements { get; private set; }
-		public Rectangle CaptionRect { get; set; }
-		public bool IsTopMost { get; set; }
-		public bool UseHtmlTextDraw { get; set; }
 	}
 
 	public class GlyphElementInfoArgs : ObjectInfoArgs {
@@ -242,8 +229,6 @@ namespace DevExpress.Utils.Drawing {
 		public CheckObjectInfoArgs(AppearanceObject appearance) : base(null, Rectangle.Empty, appearance) { Caption = ""; }
 		public CheckState CheckState { get; set; }
 		public string Caption { get; set; }
-		public Rectangle GlyphRect { get; set; }
-		public Rectangle CaptionRect { get; set; }
 	}
 	public class CheckObjectPainter : ObjectPainter {
 		public override Rectangle CalcObjectMinBounds(ObjectInfoArgs e) { return new Rectangle(0, 0, 14, 14); }

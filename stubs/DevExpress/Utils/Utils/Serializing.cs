@@ -3,21 +3,17 @@
 using System;
 
 namespace DevExpress.Utils.Serializing {
-	public enum XtraSerializationVisibility { Hidden, Visible, Content, Collection, Reference, SimpleCollection, NameCollection }
+	public enum XtraSerializationVisibility { Hidden, Visible, Content }
 	[Flags]
-	public enum XtraSerializationFlags { None = 0, UseAssign = 1, Cached = 2, DefaultValue = 4, AutoCreateItem = 8 }
+	public enum XtraSerializationFlags { None = 0, UseAssign = 1 }
 
 	[AttributeUsage(AttributeTargets.Property)]
 	public class XtraSerializablePropertyAttribute : Attribute {
 		public XtraSerializablePropertyAttribute() : this(XtraSerializationVisibility.Visible) { }
-		public XtraSerializablePropertyAttribute(bool useCreateItem) : this(XtraSerializationVisibility.Visible) { }
 		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility) : this(visibility, XtraSerializationFlags.None) { }
-		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility, bool useCreateItem) : this(visibility, XtraSerializationFlags.None) { }
 		public XtraSerializablePropertyAttribute(XtraSerializationVisibility visibility, XtraSerializationFlags flags) { Visibility = visibility; Flags = flags; }
-		public XtraSerializablePropertyAttribute(int order) : this(XtraSerializationVisibility.Visible) { Order = order; }
 		public XtraSerializationVisibility Visibility { get; private set; }
 		public XtraSerializationFlags Flags { get; private set; }
-		public int Order { get; private set; }
 	}
 
 	[AttributeUsage(AttributeTargets.Property)]

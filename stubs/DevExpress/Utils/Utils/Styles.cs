@@ -12,13 +12,12 @@ namespace DevExpress.Utils {
 	/// <summary>Which values of a view style are in use.</summary>
 	[Flags]
 	public enum StyleOptions {
-		None = 0, UseBackColor = 1, UseForeColor = 2, UseFont = 4, UseHorzAlignment = 8, UseVertAlignment = 16,
-		UseWordWrap = 32, UseImage = 64, UseDrawFocusRect = 128, UseDrawEndEllipsis = 256, StyleEnabled = 512
+		UseBackColor = 1, UseForeColor = 2, UseFont = 4, UseHorzAlignment = 8, UseVertAlignment = 16,
+		UseWordWrap = 32, UseImage = 64
 	}
 
 	/// <summary>A named appearance that controls look up by name (for example to paint a node).</summary>
 	public class ViewStyle : AppearanceObject {
-		public ViewStyle() { }
 		public ViewStyle(string name) : base(name) { }
 		public ViewStyle(string name, string parentName, Font font, string parentStyleName, StyleOptions options, bool wordWrap, bool drawFocusRect, bool drawEndEllipsis,
 			HorzAlignment hAlignment, VertAlignment vAlignment, Image image, Color backColor, Color foreColor) : base(name) {
@@ -47,9 +46,6 @@ namespace DevExpress.Utils {
 		readonly Dictionary<string, ViewStyle> styles = new Dictionary<string, ViewStyle>(StringComparer.OrdinalIgnoreCase);
 		readonly List<ViewStyle> order = new List<ViewStyle>();
 		public event EventHandler Changed;
-		public int Count { get { return order.Count; } }
-		public ViewStyle this[string name] { get { ViewStyle s; styles.TryGetValue(name ?? "", out s); return s; } }
-		public ViewStyle this[int index] { get { return order[index]; } }
 		/// <summary>Adds the style under the name, replacing one of the same name.</summary>
 		public void AddReplace(string name, ViewStyle style) {
 			ViewStyle old;
@@ -59,10 +55,6 @@ namespace DevExpress.Utils {
 			order.Add(style);
 			if(Changed != null) Changed(this, EventArgs.Empty);
 		}
-		public void Add(ViewStyle style) { AddReplace(style.Name ?? "", style); }
-		public bool Contains(string name) { return styles.ContainsKey(name ?? ""); }
-		public void Remove(string name) { ViewStyle s; if(styles.TryGetValue(name, out s)) { styles.Remove(name); order.Remove(s); if(Changed != null) Changed(this, EventArgs.Empty); } }
-		public void Clear() { styles.Clear(); order.Clear(); if(Changed != null) Changed(this, EventArgs.Empty); }
 		public IEnumerator GetEnumerator() { return order.GetEnumerator(); }
 	}
 }
@@ -76,9 +68,7 @@ namespace DevExpress.Utils.Editors {
 namespace DevExpress.Utils.Menu {
 	/// <summary>A context menu command.</summary>
 	public class DXMenuItem {
-		public DXMenuItem() : this("") { }
 		public DXMenuItem(string caption) : this(caption, null, null) { }
-		public DXMenuItem(string caption, EventHandler click) : this(caption, click, null) { }
 		public DXMenuItem(string caption, EventHandler click, Image image) { Caption = caption ?? ""; Image = image; Enabled = true; Visible = true; if(click != null) Click += click; }
 		public string Caption { get; set; }
 		public Image Image { get; set; }
@@ -86,7 +76,6 @@ namespace DevExpress.Utils.Menu {
 		public bool Visible { get; set; }
 		public bool BeginGroup { get; set; }
 		public object Tag { get; set; }
-		public KeyShortcut Shortcut { get; set; }
 		public event EventHandler Click;
 		protected virtual void OnClick() { if(Click != null) Click(this, EventArgs.Empty); }
 		/// <summary>The Windows Forms menu item that shows this command.</summary>
@@ -100,8 +89,6 @@ namespace DevExpress.Utils.Menu {
 	/// <summary>A menu command with a check mark; clicking it turns the mark over and raises CheckedChanged.</summary>
 	public class DXMenuCheckItem : DXMenuItem {
 		bool check;
-		public DXMenuCheckItem() : this("") { }
-		public DXMenuCheckItem(string caption) : this(caption, false) { }
 		public DXMenuCheckItem(string caption, bool check) : this(caption, check, null, null) { }
 		public DXMenuCheckItem(string caption, bool check, Image image, EventHandler checkedChanged) : base(caption, null, image) { this.check = check; if(checkedChanged != null) CheckedChanged += checkedChanged; }
 		public bool Checked { get { return check; } set { if(check == value) return; check = value; OnCheckedChanged(); } }
@@ -116,11 +103,7 @@ namespace DevExpress.Utils.Menu {
 	}
 
 	public class DXMenuItemCollection : CollectionBase {
-		public DXMenuItem this[int index] { get { return (DXMenuItem)List[index]; } }
 		public int Add(DXMenuItem item) { return List.Add(item); }
-		public void Insert(int index, DXMenuItem item) { List.Insert(index, item); }
-		public void Remove(DXMenuItem item) { List.Remove(item); }
-		public int IndexOf(DXMenuItem item) { return List.IndexOf(item); }
 	}
 
 	/// <summary>A menu item that opens a sub-menu of items.</summary>
@@ -128,8 +111,6 @@ namespace DevExpress.Utils.Menu {
 		public DXSubMenuItem() : this("") { }
 		public DXSubMenuItem(string caption) : base(caption) { Items = new DXMenuItemCollection(); }
 		public DXMenuItemCollection Items { get; private set; }
-		public event EventHandler BeforePopup;
-		protected virtual void OnBeforePopup() { if(BeforePopup != null) BeforePopup(this, EventArgs.Empty); }
 		internal static void Fill(ToolStripItemCollection target, DXMenuItemCollection items) {
 			foreach(DXMenuItem item in items) {
 				if(!item.Visible) continue;
@@ -138,7 +119,6 @@ namespace DevExpress.Utils.Menu {
 			}
 		}
 		protected internal override ToolStripItem CreateToolStripItem() {
-			OnBeforePopup();
 			ToolStripMenuItem t = new ToolStripMenuItem(Caption, Image) { Enabled = Enabled };
 			Fill(t.DropDownItems, Items);
 			return t;
@@ -148,9 +128,7 @@ namespace DevExpress.Utils.Menu {
 	/// <summary>A context menu; ShowPopup shows it as a Windows Forms context menu at a point of a control.</summary>
 	public class DXPopupMenu : DXSubMenuItem {
 		public DXPopupMenu() { }
-		public DXPopupMenu(string caption) : base(caption) { }
 		public void ShowPopup(Control control, Point location) {
-			OnBeforePopup();
 			ContextMenuStrip menu = new ContextMenuStrip();
 			Fill(menu.Items, Items);
 			menu.Closed += delegate { control.BeginInvoke((MethodInvoker)menu.Dispose); };

@@ -59,8 +59,6 @@ namespace DevExpress.XtraEditors.Calendar {
 		public DateTime this[int index] { get { return (DateTime)List[index]; } }
 		public int Add(DateTime date) { date = date.Date; return List.Contains(date) ? List.IndexOf(date) : List.Add(date); }
 		public bool Contains(DateTime date) { return List.Contains(date.Date); }
-		public void Remove(DateTime date) { List.Remove(date.Date); }
-		public void Sort() { InnerList.Sort(); }
 		protected override void OnInsertComplete(int index, object value) { if(Changed != null) Changed(this, EventArgs.Empty); }
 		protected override void OnRemoveComplete(int index, object value) { if(Changed != null) Changed(this, EventArgs.Empty); }
 		protected override void OnClearComplete() { if(Changed != null) Changed(this, EventArgs.Empty); }
@@ -270,9 +268,6 @@ namespace DevExpress.XtraEditors.Controls {
 				if(moved) RaiseEditDateModified(true); else Invalidate();
 			}
 		}
-		public event EventHandler DateTimeChanged;
-		public event EventHandler EditDateModified;
-		public event EventHandler DateTimeCommit;
 		protected virtual bool RecalcStartDate { get { return true; } }
 		protected virtual bool ShouldSerializeDateTime() { return true; }
 		protected DateTime GetFirstDayOfMonth(DateTime date) { return new DateTime(date.Year, date.Month, 1); }
@@ -384,13 +379,11 @@ namespace DevExpress.XtraEditors.Controls {
 		/// <summary>The user chose a date: it becomes the edit date.</summary>
 		protected virtual void OnDateTimeCommit(object value, bool cleared) {
 			if(!cleared && value is DateTime) DateTime = (DateTime)value;
-			if(DateTimeCommit != null) DateTimeCommit(this, EventArgs.Empty);
 		}
 		protected virtual void RaiseEditDateModified(bool recalcLayout) {
 			if(recalcLayout) LayoutChanged();
-			if(EditDateModified != null) EditDateModified(this, EventArgs.Empty);
 		}
-		protected virtual void OnEditDateChanged() { if(DateTimeChanged != null) DateTimeChanged(this, EventArgs.Empty); }
+		protected virtual void OnEditDateChanged() { }
 		/// <summary>Moves the edit date (and with months, the months shown) by the given amounts.</summary>
 		protected virtual void ChangeEditDateCore(int yearOffset, int monthOffset, int daysOffset) {
 			DateTime d = editDate.AddYears(yearOffset).AddMonths(monthOffset).AddDays(daysOffset);

@@ -25,7 +25,6 @@ namespace DevExpress.XtraEditors {
 		public AppearanceObject Appearance { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public UserLookAndFeel LookAndFeel { get; private set; }
-		public BorderStyles ButtonStyle { get; set; }
 		/// <summary>False keeps the button out of the tab order and from taking focus on click.</summary>
 		[DefaultValue(true)]
 		public bool AllowFocus { get { return GetStyle(ControlStyles.Selectable); } set { SetStyle(ControlStyles.Selectable, value); TabStop = value; } }
@@ -186,15 +185,8 @@ namespace DevExpress.XtraEditors {
 			}
 		}
 		public int Add(CheckedListBoxItem item) { int i = owner.BaseItems.Add(item); owner.SetItemCheckState(i, item.CheckState); return i; }
-		public int Add(object value) { return Add(value as CheckedListBoxItem ?? new CheckedListBoxItem(value)); }
 		public int Add(object value, bool isChecked) { return Add(new CheckedListBoxItem(value, isChecked)); }
-		public int Add(object value, CheckState state, bool enabled) { return Add(new CheckedListBoxItem(value, Convert.ToString(value), state, enabled)); }
-		public void AddRange(CheckedListBoxItem[] items) { foreach(CheckedListBoxItem i in items) Add(i); }
-		public void Insert(int index, CheckedListBoxItem item) { owner.BaseItems.Insert(index, item); owner.SetItemCheckState(index, item.CheckState); }
-		public void Remove(CheckedListBoxItem item) { owner.BaseItems.Remove(item); }
-		public void RemoveAt(int index) { owner.BaseItems.RemoveAt(index); }
 		public void Clear() { owner.BaseItems.Clear(); }
-		public int IndexOf(CheckedListBoxItem item) { return owner.BaseItems.IndexOf(item); }
 		public System.Collections.IEnumerator GetEnumerator() { for(int i = 0; i < Count; i++) yield return this[i]; }
 	}
 

@@ -14,7 +14,7 @@ namespace DevExpress.XtraEditors.Controls {
 	public enum ButtonPredefines { Glyph, Close, Right, Left, Up, Down, Ellipsis, Undo, Redo, Delete, Combo, OK, Plus, Minus, SpinUp, SpinDown, SpinRight, SpinLeft, DropDown, Search, Clear, FileOpenDropDown }
 	public enum WeekNumberRule { Default, FirstDay, FirstFullWeek, FirstFourDayWeek }
 	public enum ProgressViewStyle { Broken, Solid }
-	public enum PopupCloseMode { Normal, Cancel, Immediate, CloseUpKey, ButtonClick }
+	public enum PopupCloseMode { Normal, Cancel }
 	public enum ExceptionMode { DisplayError, ThrowException, NoAction, Ignore }
 
 	/// <summary>A button shown at the edge of an editor; Tag tells handlers which one was pressed.</summary>
@@ -41,8 +41,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public object Tag { get; set; }
 		[Browsable(false)]
 		public EditorButtonCollection Collection { get; internal set; }
-		[Browsable(false)]
-		public int Index { get { return Collection == null ? -1 : Collection.IndexOf(this); } }
 		void OnChanged() { if(Collection != null) Collection.RaiseChanged(); }
 		/// <summary>The text a plain Windows Forms button shows for this kind.</summary>
 		public string DisplayCaption {
@@ -72,11 +70,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public EditorButton this[int index] { get { return (EditorButton)List[index]; } }
 		public int Add(EditorButton button) { return List.Add(button); }
 		public void AddRange(EditorButton[] buttons) { foreach(EditorButton b in buttons) Add(b); }
-		public int IndexOf(EditorButton button) { return List.IndexOf(button); }
-		public bool Contains(EditorButton button) { return List.Contains(button); }
-		public void Remove(EditorButton button) { List.Remove(button); }
-		public void Insert(int index, EditorButton button) { List.Insert(index, button); }
-		public int VisibleCount { get { int n = 0; foreach(EditorButton b in List) if(b.Visible) n++; return n; } }
 		public void Assign(EditorButtonCollection source) {
 			Clear();
 			foreach(EditorButton b in source) Add(new EditorButton(b.Kind, b.Caption, b.Width, b.Enabled, b.Visible, b.IsLeft, b.ImageAlignment, b.Image, b.Shortcut, b.ToolTip, b.Tag));
@@ -96,37 +89,23 @@ namespace DevExpress.XtraEditors.Controls {
 	/// <summary>A value about to change; handlers may cancel it or put another value in NewValue.</summary>
 	public class ChangingEventArgs : CancelEventArgs {
 		public ChangingEventArgs(object oldValue, object newValue) : this(oldValue, newValue, false) { }
-		public ChangingEventArgs(object oldValue, object newValue, bool cancel) : base(cancel) { OldValue = oldValue; NewValue = newValue; }
-		public object OldValue { get; private set; }
+		public ChangingEventArgs(object oldValue, object newValue, bool cancel) : base(cancel) { NewValue = newValue; }
 		public object NewValue { get; set; }
 	}
 	public delegate void ChangingEventHandler(object sender, ChangingEventArgs e);
 
-	public class CloseUpEventArgs : EventArgs {
-		public CloseUpEventArgs(object value) : this(value, true) { }
-		public CloseUpEventArgs(object value, bool acceptValue) : this(value, acceptValue, PopupCloseMode.Normal) { }
-		public CloseUpEventArgs(object value, bool acceptValue, PopupCloseMode closeMode) { Value = value; AcceptValue = acceptValue; CloseMode = closeMode; }
-		public object Value { get; set; }
-		public bool AcceptValue { get; set; }
-		public PopupCloseMode CloseMode { get; private set; }
-	}
-	public delegate void CloseUpEventHandler(object sender, CloseUpEventArgs e);
 	public class InvalidValueExceptionEventArgs : EventArgs {
 		public InvalidValueExceptionEventArgs(string errorText, Exception exception, object value) { ErrorText = errorText; Exception = exception; Value = value; ExceptionMode = ExceptionMode.DisplayError; }
 		public string ErrorText { get; set; }
 		public Exception Exception { get; private set; }
 		public object Value { get; private set; }
 		public ExceptionMode ExceptionMode { get; set; }
-		public string WindowCaption { get; set; }
 	}
 	public delegate void InvalidValueExceptionEventHandler(object sender, InvalidValueExceptionEventArgs e);
 
 	/// <summary>An item of an image combo box: caption, value and image index.</summary>
 	public class ImageComboBoxItem {
 		public ImageComboBoxItem() : this("", null, -1) { }
-		public ImageComboBoxItem(object value) : this(Convert.ToString(value), value, -1) { }
-		public ImageComboBoxItem(string description, object value) : this(description, value, -1) { }
-		public ImageComboBoxItem(string description, int imageIndex) : this(description, null, imageIndex) { }
 		public ImageComboBoxItem(string description, object value, int imageIndex) { Description = description ?? ""; Value = value; ImageIndex = imageIndex; }
 		public string Description { get; set; }
 		public object Value { get; set; }
@@ -141,11 +120,7 @@ namespace DevExpress.XtraEditors.Controls {
 		public object this[int index] { get { return List[index]; } set { List[index] = value; } }
 		public int Add(object item) { return List.Add(item); }
 		public void AddRange(object[] items) { BeginUpdate(); try { foreach(object o in items) Add(o); } finally { EndUpdate(); } }
-		public void AddRange(ICollection items) { BeginUpdate(); try { foreach(object o in items) Add(o); } finally { EndUpdate(); } }
-		public void Insert(int index, object item) { List.Insert(index, item); }
-		public void Remove(object item) { List.Remove(item); }
 		public int IndexOf(object item) { return List.IndexOf(item); }
-		public bool Contains(object item) { return List.Contains(item); }
 		public void BeginUpdate() { lockUpdate++; }
 		public void EndUpdate() { if(--lockUpdate == 0) RaiseChanged(); }
 		public void Assign(ComboBoxItemCollection source) { BeginUpdate(); try { Clear(); foreach(object o in source) Add(o); } finally { EndUpdate(); } }
@@ -159,7 +134,6 @@ namespace DevExpress.XtraEditors.Controls {
 	public class ImageComboBoxItemCollection : ComboBoxItemCollection {
 		public new ImageComboBoxItem this[int index] { get { return (ImageComboBoxItem)List[index]; } set { List[index] = value; } }
 		public int Add(ImageComboBoxItem item) { return base.Add(item); }
-		public void AddRange(ImageComboBoxItem[] items) { base.AddRange(items); }
 		/// <summary>The item whose Value equals the given value, or null.</summary>
 		public ImageComboBoxItem GetItem(object value) {
 			foreach(ImageComboBoxItem i in List) if(Equals(i.Value, value)) return i;
@@ -178,7 +152,6 @@ namespace DevExpress.XtraEditors.Controls {
 	}
 	public class RadioGroupItemCollection : ComboBoxItemCollection {
 		public new RadioGroupItem this[int index] { get { return (RadioGroupItem)List[index]; } }
-		public int Add(RadioGroupItem item) { return base.Add(item); }
 		public void AddRange(RadioGroupItem[] items) { base.AddRange(items); }
 		public int GetItemIndexByValue(object value) { for(int i = 0; i < Count; i++) if(Equals(this[i].Value, value)) return i; return -1; }
 	}
@@ -189,7 +162,6 @@ namespace DevExpress.XtraEditors.Controls {
 		public CheckedListBoxItem(object value) : this(value, Convert.ToString(value), CheckState.Unchecked, true) { }
 		public CheckedListBoxItem(object value, bool isChecked) : this(value, Convert.ToString(value), isChecked ? CheckState.Checked : CheckState.Unchecked, true) { }
 		public CheckedListBoxItem(object value, string description) : this(value, description, CheckState.Unchecked, true) { }
-		public CheckedListBoxItem(object value, string description, CheckState checkState) : this(value, description, checkState, true) { }
 		public CheckedListBoxItem(object value, string description, CheckState checkState, bool enabled) { Value = value; Description = description; CheckState = checkState; Enabled = enabled; }
 		public object Value { get; set; }
 		public string Description { get; set; }
@@ -216,7 +188,6 @@ namespace DevExpress.XtraEditors.Mask {
 		public bool IgnoreMaskBlank { get; set; }
 		public bool BeepOnError { get; set; }
 		public AutoCompleteType AutoComplete { get; set; }
-		public System.Globalization.CultureInfo Culture { get; set; }
-		public void Assign(MaskProperties source) { MaskType = source.MaskType; EditMask = source.EditMask; UseMaskAsDisplayFormat = source.UseMaskAsDisplayFormat; ShowPlaceHolders = source.ShowPlaceHolders; PlaceHolder = source.PlaceHolder; SaveLiteral = source.SaveLiteral; IgnoreMaskBlank = source.IgnoreMaskBlank; BeepOnError = source.BeepOnError; AutoComplete = source.AutoComplete; Culture = source.Culture; }
+		public void Assign(MaskProperties source) { MaskType = source.MaskType; EditMask = source.EditMask; UseMaskAsDisplayFormat = source.UseMaskAsDisplayFormat; ShowPlaceHolders = source.ShowPlaceHolders; PlaceHolder = source.PlaceHolder; SaveLiteral = source.SaveLiteral; IgnoreMaskBlank = source.IgnoreMaskBlank; BeepOnError = source.BeepOnError; AutoComplete = source.AutoComplete; }
 	}
 }

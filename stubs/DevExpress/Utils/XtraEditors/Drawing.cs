@@ -13,7 +13,6 @@ namespace DevExpress.XtraEditors.Drawing {
 	/// <summary>What is needed to draw one editor button.</summary>
 	public class EditorButtonObjectInfoArgs : StyleObjectInfoArgs {
 		public EditorButtonObjectInfoArgs(EditorButton button, AppearanceObject appearance) : base(null, Rectangle.Empty, appearance) { Button = button; }
-		public EditorButtonObjectInfoArgs(GraphicsCache cache, EditorButton button, AppearanceObject appearance) : base(cache, Rectangle.Empty, appearance) { Button = button; }
 		public EditorButton Button { get; set; }
 	}
 
@@ -37,30 +36,21 @@ namespace DevExpress.XtraEditors.Drawing {
 	}
 	/// <summary>The skinned editor button painter; skins are not drawn, so it paints as the plain one.</summary>
 	public class SkinEditorButtonPainter : EditorButtonPainter {
-		public SkinEditorButtonPainter(ISkinProvider provider) { Provider = provider; }
-		public ISkinProvider Provider { get; private set; }
+		public SkinEditorButtonPainter(ISkinProvider provider) { }
 	}
 	/// <summary>The skinned check painter; skins are not drawn, so it paints as the plain one.</summary>
 	public class SkinCheckObjectPainter : CheckObjectPainter {
-		public SkinCheckObjectPainter(ISkinProvider provider) { Provider = provider; }
-		public ISkinProvider Provider { get; private set; }
+		public SkinCheckObjectPainter(ISkinProvider provider) { }
 	}
 
 	/// <summary>The filter drop-down button in a column header.</summary>
 	public class GridFilterButtonInfoArgs : StyleObjectInfoArgs {
-		public bool Filtered { get; set; }
 	}
 }
 
 namespace DevExpress.XtraEditors {
 	/// <summary>A message box; shows the Windows Forms one.</summary>
 	public static class XtraMessageBox {
-		public static DialogResult Show(string text) { return MessageBox.Show(text); }
-		public static DialogResult Show(string text, string caption) { return MessageBox.Show(text, caption); }
-		public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) { return MessageBox.Show(text, caption, buttons, icon); }
-		public static DialogResult Show(IWin32Window owner, string text) { return MessageBox.Show(owner, text); }
-		public static DialogResult Show(IWin32Window owner, string text, string caption) { return MessageBox.Show(owner, text, caption); }
 		public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) { return MessageBox.Show(owner, text, caption, buttons, icon); }
-		public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon, MessageBoxDefaultButton defaultButton) { return MessageBox.Show(owner, text, caption, buttons, icon, defaultButton); }
 	}
 }

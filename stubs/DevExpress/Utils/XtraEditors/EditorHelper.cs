@@ -42,7 +42,7 @@ namespace DevExpress.XtraEditors {
 			InvalidValueExceptionEventArgs a = new InvalidValueExceptionEventArgs("Invalid value", null, value);
 			properties.RaiseInvalidValue(a);
 			switch(a.ExceptionMode) {
-				case ExceptionMode.DisplayError: MessageBox.Show(c.FindForm(), a.ErrorText, string.IsNullOrEmpty(a.WindowCaption) ? Application.ProductName : a.WindowCaption, MessageBoxButtons.OK, MessageBoxIcon.Error); break;
+				case ExceptionMode.DisplayError: MessageBox.Show(c.FindForm(), a.ErrorText, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error); break;
 				case ExceptionMode.ThrowException: throw new ArgumentException(a.ErrorText);
 				case ExceptionMode.Ignore: e.Cancel = false; if(revert != null) revert(); break;
 			}

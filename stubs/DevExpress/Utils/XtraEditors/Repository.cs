@@ -20,7 +20,6 @@ namespace DevExpress.XtraEditors.Registrator {
 		public string Name { get; private set; }
 		public Type EditorType { get; private set; }
 		public Type PropertiesType { get; private set; }
-		public Image Image { get; set; }
 		public RepositoryItemBase CreateRepositoryItem() { return (RepositoryItemBase)Activator.CreateInstance(PropertiesType); }
 		public Control CreateEditor() { return (Control)Activator.CreateInstance(EditorType); }
 	}
@@ -28,7 +27,6 @@ namespace DevExpress.XtraEditors.Registrator {
 		public EditorClassInfo this[int index] { get { return (EditorClassInfo)List[index]; } }
 		public EditorClassInfo this[string name] { get { foreach(EditorClassInfo i in List) if(i.Name == name) return i; return null; } }
 		public int Add(EditorClassInfo info) { EditorClassInfo old = this[info.Name]; if(old != null) List.Remove(old); return List.Add(info); }
-		public bool Contains(string name) { return this[name] != null; }
 		public EditorClassInfo FindByPropertiesType(Type t) { foreach(EditorClassInfo i in List) if(i.PropertiesType == t) return i; return null; }
 	}
 	/// <summary>The registry of editors; editors that derive from the stock ones register here.</summary>
@@ -106,8 +104,6 @@ namespace DevExpress.XtraEditors.Repository {
 				return n.StartsWith("RepositoryItem") ? n.Substring("RepositoryItem".Length) + (n == "RepositoryItemComboBox" ? "Edit" : "") : n;
 			}
 		}
-		[Browsable(false)]
-		public bool IsLockUpdate { get { return lockUpdate > 0; } }
 		protected EventHandlerList EventsList { get { return events; } }
 
 		public event EventHandler EditValueChanged { add { events.AddHandler(editValueChanged, value); } remove { events.RemoveHandler(editValueChanged, value); } }
@@ -121,7 +117,6 @@ namespace DevExpress.XtraEditors.Repository {
 			if(d is EventHandler) ((EventHandler)d)(sender, e);
 			else if(d is ChangingEventHandler) ((ChangingEventHandler)d)(sender, (ChangingEventArgs)e);
 			else if(d is ButtonPressedEventHandler) ((ButtonPressedEventHandler)d)(sender, (ButtonPressedEventArgs)e);
-			else if(d is CloseUpEventHandler) ((CloseUpEventHandler)d)(sender, (CloseUpEventArgs)e);
 			else if(d is CancelEventHandler) ((CancelEventHandler)d)(sender, (CancelEventArgs)e);
 			else if(d is InvalidValueExceptionEventHandler) ((InvalidValueExceptionEventHandler)d)(sender, (InvalidValueExceptionEventArgs)e);
 			else d.DynamicInvoke(sender, e);
@@ -135,7 +130,6 @@ namespace DevExpress.XtraEditors.Repository {
 		/// <summary>Designer code brackets the settings with these; changes are shown once at the end.</summary>
 		public virtual void BeginInit() { BeginUpdate(); }
 		public virtual void EndInit() { EndUpdate(); }
-		public virtual void CancelUpdate() { lockUpdate--; }
 		/// <summary>Tells the editor to show the new settings.</summary>
 		protected internal virtual void OnPropertiesChanged() {
 			if(lockUpdate > 0) return;
@@ -169,11 +163,6 @@ namespace DevExpress.XtraEditors.Repository {
 			return edit;
 		}
 		protected virtual Control CreateDefaultEditor() { return new TextEdit(); }
-		public virtual RepositoryItem Clone() {
-			RepositoryItem item = (RepositoryItem)Activator.CreateInstance(GetType());
-			item.Assign(this);
-			return item;
-		}
 	}
 
 	/// <summary>Implemented by editors so their settings can push changes to them.</summary>
@@ -216,9 +205,9 @@ namespace DevExpress.XtraEditors.Repository {
 		}
 	}
 
-	/// <summary>A text editor with buttons; ButtonClick and ButtonPressed are raised when one is clicked.</summary>
+	/// <summary>A text editor with buttons; ButtonClick is raised when one is clicked.</summary>
 	public class RepositoryItemButtonEdit : RepositoryItemTextEdit {
-		static readonly object buttonClick = new object(), buttonPressed = new object();
+		static readonly object buttonClick = new object();
 		TextEditStyles textEditStyle;
 		public RepositoryItemButtonEdit() {
 			Buttons = new EditorButtonCollection();
@@ -240,8 +229,6 @@ namespace DevExpress.XtraEditors.Repository {
 		public EditorButtonCollection Buttons { get; private set; }
 		public TextEditStyles TextEditStyle { get { return textEditStyle; } set { textEditStyle = value; OnPropertiesChanged(); } }
 		public event ButtonPressedEventHandler ButtonClick { add { EventsList.AddHandler(buttonClick, value); } remove { EventsList.RemoveHandler(buttonClick, value); } }
-		public event ButtonPressedEventHandler ButtonPressed { add { EventsList.AddHandler(buttonPressed, value); } remove { EventsList.RemoveHandler(buttonPressed, value); } }
-		protected internal void RaiseButtonPressed(ButtonPressedEventArgs e) { RaiseEvent(buttonPressed, OwnerEdit ?? (object)this, e); }
 		protected internal void RaiseButtonClick(ButtonPressedEventArgs e) { RaiseEvent(buttonClick, OwnerEdit ?? (object)this, e); }
 		protected override Control CreateDefaultEditor() { return new ButtonEdit(); }
 		public override void Assign(RepositoryItem item) {
@@ -253,15 +240,11 @@ namespace DevExpress.XtraEditors.Repository {
 
 	/// <summary>Settings of editors with a drop-down part.</summary>
 	public class RepositoryItemPopupBase : RepositoryItemButtonEdit {
-		static readonly object popup = new object(), closeUp = new object(), queryPopUp = new object();
+		static readonly object queryPopUp = new object();
 		protected override EditorButton CreateDefaultButton() { return new EditorButton(ButtonPredefines.Combo); }
 		public bool ShowPopupCloseButton { get; set; } = true;
 		public bool PopupSizeable { get; set; } = true;
-		public event EventHandler Popup { add { EventsList.AddHandler(popup, value); } remove { EventsList.RemoveHandler(popup, value); } }
-		public event CloseUpEventHandler CloseUp { add { EventsList.AddHandler(closeUp, value); } remove { EventsList.RemoveHandler(closeUp, value); } }
 		public event CancelEventHandler QueryPopUp { add { EventsList.AddHandler(queryPopUp, value); } remove { EventsList.RemoveHandler(queryPopUp, value); } }
-		protected internal void RaisePopup(EventArgs e) { RaiseEvent(popup, OwnerEdit ?? (object)this, e); }
-		protected internal void RaiseCloseUp(CloseUpEventArgs e) { RaiseEvent(closeUp, OwnerEdit ?? (object)this, e); }
 		protected internal void RaiseQueryPopUp(CancelEventArgs e) { RaiseEvent(queryPopUp, OwnerEdit ?? (object)this, e); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
@@ -292,12 +275,11 @@ namespace DevExpress.XtraEditors.Repository {
 
 	/// <summary>A combo box of ImageComboBoxItems; the edit value is the chosen item's Value.</summary>
 	public class RepositoryItemImageComboBox : RepositoryItemComboBox {
-		object smallImages, largeImages;
+		object smallImages;
 		protected override ComboBoxItemCollection CreateItemCollection() { return new ImageComboBoxItemCollection(); }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public new ImageComboBoxItemCollection Items { get { return (ImageComboBoxItemCollection)base.Items; } }
 		public object SmallImages { get { return smallImages; } set { smallImages = value; OnPropertiesChanged(); } }
-		public object LargeImages { get { return largeImages; } set { largeImages = value; OnPropertiesChanged(); } }
 		public override string EditorTypeName { get { EditorClassInfo i = EditorRegistrationInfo.Default.Editors.FindByPropertiesType(GetType()); return i != null ? i.Name : "ImageComboBoxEdit"; } }
 		protected override Control CreateDefaultEditor() { return new ImageComboBoxEdit(); }
 		public override string GetDisplayText(FormatInfo format, object editValue) {
@@ -307,7 +289,7 @@ namespace DevExpress.XtraEditors.Repository {
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemImageComboBox s = item as RepositoryItemImageComboBox;
-			if(s != null) { smallImages = s.smallImages; largeImages = s.largeImages; }
+			if(s != null) smallImages = s.smallImages;
 		}
 	}
 
@@ -343,22 +325,19 @@ namespace DevExpress.XtraEditors.Repository {
 		PopupContainerControl popupControl;
 		public PopupContainerControl PopupControl { get { return popupControl; } set { popupControl = value; OnPropertiesChanged(); } }
 		public bool CloseOnOuterMouseClick { get; set; } = true;
-		public bool CloseOnLostFocus { get; set; } = true;
 		protected override Control CreateDefaultEditor() { return new PopupContainerEdit(); }
 		public override void Assign(RepositoryItem item) {
 			base.Assign(item);
 			RepositoryItemPopupContainerEdit s = item as RepositoryItemPopupContainerEdit;
-			if(s != null) { popupControl = s.popupControl; CloseOnOuterMouseClick = s.CloseOnOuterMouseClick; CloseOnLostFocus = s.CloseOnLostFocus; }
+			if(s != null) { popupControl = s.popupControl; CloseOnOuterMouseClick = s.CloseOnOuterMouseClick; }
 		}
 	}
 
 	public class RepositoryItemImageEdit : RepositoryItemPopupBase {
-		public PictureBoxSizeMode SizeMode { get; set; } = PictureBoxSizeMode.Zoom;
 	}
 
 	public class RepositoryItemHyperLinkEdit : RepositoryItemButtonEdit {
 		protected override EditorButton CreateDefaultButton() { return null; }
-		public string Caption { get; set; } = "";
 	}
 
 	/// <summary>Settings of numeric up-down editors.</summary>
@@ -454,21 +433,10 @@ namespace DevExpress.XtraEditors.Repository {
 
 	/// <summary>Settings objects kept by a control for its cells or columns.</summary>
 	public class RepositoryItemCollection : CollectionBase {
-		public RepositoryItemCollection() { }
-		public RepositoryItemCollection(object owner) { Owner = owner; }
-		public object Owner { get; private set; }
+		public RepositoryItemCollection(object owner) { }
 		public RepositoryItem this[int index] { get { return (RepositoryItem)List[index]; } }
 		public RepositoryItem this[string name] { get { foreach(RepositoryItem i in List) if(i.Name == name) return i; return null; } }
 		public int Add(RepositoryItem item) { return List.Contains(item) ? List.IndexOf(item) : List.Add(item); }
-		public RepositoryItem Add(string editorName) {
-			EditorClassInfo info = EditorRegistrationInfo.Default.Editors[editorName];
-			RepositoryItem item = info != null ? (RepositoryItem)info.CreateRepositoryItem() : new RepositoryItemTextEdit();
-			Add(item);
-			return item;
-		}
 		public void AddRange(RepositoryItem[] items) { foreach(RepositoryItem i in items) Add(i); }
-		public void Remove(RepositoryItem item) { List.Remove(item); }
-		public bool Contains(RepositoryItem item) { return List.Contains(item); }
-		public int IndexOf(RepositoryItem item) { return List.IndexOf(item); }
 	}
 }

@@ -48,7 +48,6 @@ namespace DevExpress.XtraEditors {
 		[DefaultValue("")]
 		public string ToolTip { get { return EditorHelper.GetToolTip(this); } set { EditorHelper.SetToolTip(this, value); } }
 		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
-		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		protected virtual string GetDisplayText(object value) {
 			if(value == null || value is DBNull) return "";
@@ -85,11 +84,10 @@ namespace DevExpress.XtraEditors {
 			if(PropertiesCore.Appearance.Options.UseTextOptions) TextAlign = EditorHelper.ToHorizontal(PropertiesCore.Appearance.TextOptions.HAlignment, HorizontalAlignment.Left);
 			if(editValue != null) ShowValue(editValue);
 		}
-		public virtual void Reset() { EditValue = null; }
 		public override string ToString() { return Text; }
 	}
 
-	/// <summary>A text box with buttons; clicking one raises ButtonPressed and ButtonClick.</summary>
+	/// <summary>A text box with buttons; clicking one raises ButtonClick.</summary>
 	public class ButtonEdit : TextEdit {
 		EditorButtonsHost host;
 		public ButtonEdit() {
@@ -101,15 +99,11 @@ namespace DevExpress.XtraEditors {
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public new RepositoryItemButtonEdit Properties { get { return (RepositoryItemButtonEdit)PropertiesCore; } }
 		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
-		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
 		protected virtual bool IsDrawnByControl(EditorButton button) { return false; }
 		void OnClickButton(EditorButton button) { if(Enabled) OnEditorButtonClick(button); }
 		protected virtual void OnEditorButtonClick(EditorButton button) {
-			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
-			Properties.RaiseButtonPressed(e);
-			Properties.RaiseButtonClick(e);
+			Properties.RaiseButtonClick(new ButtonPressedEventArgs(button));
 		}
-		public void PerformClick(EditorButton button) { if(button != null) OnEditorButtonClick(button); }
 		/// <summary>A button's shortcut key clicks it.</summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
 			foreach(EditorButton b in Properties.Buttons)
@@ -141,8 +135,8 @@ namespace DevExpress.XtraEditors {
 	}
 
 	/// <summary>
-	/// A button editor whose drop-down button opens a popup. QueryPopUp may cancel the opening; Popup
-	/// follows; on closing QueryCloseUp may keep it open, then CloseUp and Closed are raised.
+	/// A button editor whose drop-down button opens a popup. QueryPopUp may cancel the opening; a
+	/// popup closed without cancelling gives its value to the editor.
 	/// </summary>
 	public class PopupBaseEdit : ButtonEdit {
 		ToolStripDropDown dropDown;
@@ -151,14 +145,11 @@ namespace DevExpress.XtraEditors {
 		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemPopupBase(); }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public new RepositoryItemPopupBase Properties { get { return (RepositoryItemPopupBase)PropertiesCore; } }
-		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
-		public event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
 		public event CancelEventHandler QueryPopUp { add { Properties.QueryPopUp += value; } remove { Properties.QueryPopUp -= value; } }
 		[Browsable(false)]
 		public bool IsPopupOpen { get { return dropDown != null && dropDown.Visible; } }
 		static bool IsPopupButton(EditorButton b) { return b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown; }
 		protected override void OnEditorButtonClick(EditorButton button) {
-			Properties.RaiseButtonPressed(new ButtonPressedEventArgs(button));
 			if(IsPopupButton(button) && !Properties.ReadOnly) { if(IsPopupOpen) ClosePopup(); else ShowPopup(); return; }
 			Properties.RaiseButtonClick(new ButtonPressedEventArgs(button));
 		}
@@ -188,13 +179,10 @@ namespace DevExpress.XtraEditors {
 				dropDown = null;
 				hostItem.Dispose();
 				OnPopupClosed(content);
-				bool accept = closeMode != PopupCloseMode.Cancel;
-				CloseUpEventArgs e = new CloseUpEventArgs(GetPopupValue(), accept, closeMode);
-				Properties.RaiseCloseUp(e);
-				if(e.AcceptValue && !Equals(e.Value, EditValue)) EditValue = e.Value;
+				object value = GetPopupValue();
+				if(closeMode != PopupCloseMode.Cancel && !Equals(value, EditValue)) EditValue = value;
 				d.Dispose();
 			};
-			Properties.RaisePopup(EventArgs.Empty);
 			content.Visible = true;
 			dropDown.Show(this, new Point(0, Height));
 		}
@@ -270,13 +258,8 @@ namespace DevExpress.XtraEditors {
 			CancelEventArgs q = new CancelEventArgs();
 			Properties.RaiseQueryPopUp(q);
 			if(q.Cancel) return;
-			Properties.RaisePopup(EventArgs.Empty);
 			using(ColorDialog dlg = new ColorDialog { Color = Color, FullOpen = true }) {
-				bool ok = dlg.ShowDialog(FindForm()) == DialogResult.OK;
-				object value = dlg.Color;
-				CloseUpEventArgs e = new CloseUpEventArgs(value, ok, ok ? PopupCloseMode.Normal : PopupCloseMode.Cancel);
-				Properties.RaiseCloseUp(e);
-				if(e.AcceptValue) EditValue = e.Value;
+				if(dlg.ShowDialog(FindForm()) == DialogResult.OK) EditValue = dlg.Color;
 			}
 		}
 	}

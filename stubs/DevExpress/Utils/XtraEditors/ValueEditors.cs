@@ -50,9 +50,6 @@ namespace DevExpress.XtraEditors {
 		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
-		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
-		public event EventHandler Popup { add { Properties.Popup += value; } remove { Properties.Popup -= value; } }
-		public event CloseUpEventHandler CloseUp { add { Properties.CloseUp += value; } remove { Properties.CloseUp -= value; } }
 		public event CancelEventHandler QueryPopUp { add { Properties.QueryPopUp += value; } remove { Properties.QueryPopUp -= value; } }
 		[Bindable(true), DefaultValue(null)]
 		public virtual object EditValue {
@@ -96,22 +93,12 @@ namespace DevExpress.XtraEditors {
 			Properties.RaiseQueryPopUp(q);
 			if(q.Cancel) { BeginInvoke((MethodInvoker)delegate { DroppedDown = false; }); return; }
 			base.OnDropDown(e);
-			Properties.RaisePopup(e);
-		}
-		protected override void OnDropDownClosed(EventArgs e) {
-			base.OnDropDownClosed(e);
-			Properties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
 		}
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
-			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
-			Properties.RaiseButtonPressed(e);
-			Properties.RaiseButtonClick(e);
+			Properties.RaiseButtonClick(new ButtonPressedEventArgs(button));
 		}
 		public void ShowPopup() { if(!PropertiesCore.ReadOnly) DroppedDown = true; }
-		public void ClosePopup() { DroppedDown = false; }
-		[Browsable(false)]
-		public bool IsPopupOpen { get { return DroppedDown; } }
 		/// <summary>Shows Properties.Items and the other settings, keeping the current value chosen.</summary>
 		public virtual void ApplyProperties() {
 			if(host == null) return;
@@ -147,8 +134,6 @@ namespace DevExpress.XtraEditors {
 		/// <summary>The chosen item's value (the same as EditValue).</summary>
 		[Browsable(false)]
 		public object Value { get { return EditValue; } set { EditValue = value; } }
-		[Browsable(false)]
-		public new ImageComboBoxItem SelectedItem { get { return base.SelectedItem as ImageComboBoxItem; } set { base.SelectedItem = value; } }
 		protected override int IndexOfValue(object value) {
 			ImageComboBoxItemCollection items = Properties.Items;
 			for(int i = 0; i < items.Count; i++) if(Equals(items[i].Value, value)) return i;
@@ -190,13 +175,8 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
-		[DefaultValue("")]
-		public string ToolTip { get { return EditorHelper.GetToolTip(this); } set { EditorHelper.SetToolTip(this, value); } }
-		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
-		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		public event ButtonPressedEventHandler ButtonClick { add { Properties.ButtonClick += value; } remove { Properties.ButtonClick -= value; } }
-		public event ButtonPressedEventHandler ButtonPressed { add { Properties.ButtonPressed += value; } remove { Properties.ButtonPressed -= value; } }
 		[Bindable(true)]
 		public object EditValue { get { return Value; } set { SetValue(value == null || value is DBNull ? Minimum : Convert.ToDecimal(value)); } }
 		void SetValue(decimal v) { syncing = true; try { Value = Math.Max(Minimum, Math.Min(Maximum, v)); } finally { syncing = false; } Commit(); }
@@ -217,9 +197,7 @@ namespace DevExpress.XtraEditors {
 		public override void DownButton() { if(!PropertiesCore.ReadOnly) base.DownButton(); }
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
-			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
-			Properties.RaiseButtonPressed(e);
-			Properties.RaiseButtonClick(e);
+			Properties.RaiseButtonClick(new ButtonPressedEventArgs(button));
 		}
 		/// <summary>Equal MinValue and MaxValue leave the range open.</summary>
 		public void ApplyProperties() {
@@ -270,12 +248,8 @@ namespace DevExpress.XtraEditors {
 		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		public event ButtonPressedEventHandler ButtonClick { add { ButtonProperties.ButtonClick += value; } remove { ButtonProperties.ButtonClick -= value; } }
-		public event ButtonPressedEventHandler ButtonPressed { add { ButtonProperties.ButtonPressed += value; } remove { ButtonProperties.ButtonPressed -= value; } }
-		public event EventHandler Popup { add { if(PopupProperties != null) PopupProperties.Popup += value; } remove { if(PopupProperties != null) PopupProperties.Popup -= value; } }
-		public new event CloseUpEventHandler CloseUp { add { if(PopupProperties != null) PopupProperties.CloseUp += value; } remove { if(PopupProperties != null) PopupProperties.CloseUp -= value; } }
-		// A TimeEdit's settings are a spin editor's, not a date editor's: the events reach whichever the settings are.
+		// A TimeEdit's settings are a spin editor's, not a date editor's: ButtonClick reaches whichever the settings are.
 		RepositoryItemButtonEdit ButtonProperties { get { return (RepositoryItemButtonEdit)PropertiesCore; } }
-		RepositoryItemPopupBase PopupProperties { get { return PropertiesCore as RepositoryItemPopupBase; } }
 		[Bindable(true), DefaultValue(null)]
 		public virtual object EditValue {
 			get { return editValue; }
@@ -316,18 +290,14 @@ namespace DevExpress.XtraEditors {
 			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && ((RepositoryItemTextEdit)PropertiesCore).AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
 			base.OnKeyDown(e);
 		}
-		protected override void OnDropDown(EventArgs e) { base.OnDropDown(e); if(PopupProperties != null) PopupProperties.RaisePopup(e); }
 		/// <summary>An empty editor takes the day picked even when it equals the hidden value.</summary>
 		protected override void OnCloseUp(EventArgs e) {
 			base.OnCloseUp(e);
 			if((editValue == null || Equals(editValue, DateTime.MinValue)) && !PropertiesCore.ReadOnly) { object v = Value; EditorHelper.ChangeValue(PropertiesCore, editValue, ref v, ShowValue); }
-			if(PopupProperties != null) PopupProperties.RaiseCloseUp(new CloseUpEventArgs(editValue, true));
 		}
 		void OnEditorButtonClick(EditorButton button) {
 			if(!Enabled) return;
-			ButtonPressedEventArgs e = new ButtonPressedEventArgs(button);
-			ButtonProperties.RaiseButtonPressed(e);
-			ButtonProperties.RaiseButtonClick(e);
+			ButtonProperties.RaiseButtonClick(new ButtonPressedEventArgs(button));
 		}
 		public virtual void ApplyProperties() {
 			if(host == null) return;
@@ -378,7 +348,6 @@ namespace DevExpress.XtraEditors {
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
 		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
-		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		[Bindable(true)]
 		public object EditValue {
@@ -442,10 +411,6 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
 		public event EventHandler EditValueChanged { add { PropertiesCore.EditValueChanged += value; } remove { PropertiesCore.EditValueChanged -= value; } }
 		public event ChangingEventHandler EditValueChanging { add { PropertiesCore.EditValueChanging += value; } remove { PropertiesCore.EditValueChanging -= value; } }
-		[DefaultValue("")]
-		public string ToolTip { get { return EditorHelper.GetToolTip(this); } set { EditorHelper.SetToolTip(this, value); } }
-		public ToolTipIconType ToolTipIconType { get { return EditorHelper.GetToolTipIcon(this); } set { EditorHelper.SetToolTipIcon(this, value); } }
-		public event InvalidValueExceptionEventHandler InvalidValue { add { PropertiesCore.InvalidValue += value; } remove { PropertiesCore.InvalidValue -= value; } }
 		protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); EditorHelper.AfterValidating(this, PropertiesCore, e, EditValue, null); }
 		public event EventHandler SelectedIndexChanged { add { Properties.SelectedIndexChanged += value; } remove { Properties.SelectedIndexChanged -= value; } }
 		[Bindable(true)]
@@ -511,8 +476,6 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get { return PropertiesCore.LookAndFeel; } }
 		public int Position { get { return Value; } set { Value = Math.Max(Minimum, Math.Min(Maximum, value)); } }
 		public object EditValue { get { return Position; } set { Position = value == null ? Minimum : Convert.ToInt32(value); } }
-		public void Increment(int step) { Position += step; }
-		public new void PerformStep() { Position += Properties.Step; }
 		public void ApplyProperties() {
 			RepositoryItemProgressBar p = Properties;
 			Minimum = p.Minimum; Maximum = Math.Max(p.Minimum, p.Maximum); Step = p.Step;

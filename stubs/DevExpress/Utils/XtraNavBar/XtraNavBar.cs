@@ -5,10 +5,9 @@ using System.Collections;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using DevExpress.LookAndFeel;
 
 namespace DevExpress.XtraNavBar {
-	public enum NavBarGroupStyle { Default, LargeIconsText, SmallIconsText, LargeIconsList, SmallIconsList, ControlContainer }
+	public enum NavBarGroupStyle { Default, LargeIconsText, SmallIconsText }
 
 	/// <summary>An item that groups show through links: caption, images, tag.</summary>
 	[DesignTimeVisible(false), ToolboxItem(false)]
@@ -33,7 +32,6 @@ namespace DevExpress.XtraNavBar {
 		public NavBarGroup Group { get; internal set; }
 		public string Caption { get { return Item.Caption; } }
 		public bool Visible { get { return Item.Visible; } }
-		public NavBarControl NavBar { get { return Group == null ? null : Group.NavBar; } }
 	}
 
 	public class NavLinkCollection : CollectionBase {
@@ -41,7 +39,6 @@ namespace DevExpress.XtraNavBar {
 		internal NavLinkCollection(NavBarGroup group) { this.group = group; }
 		public NavBarItemLink this[int index] { get { return (NavBarItemLink)List[index]; } }
 		public int Add(NavBarItemLink link) { return List.Add(link); }
-		public NavBarItemLink Add(NavBarItem item) { NavBarItemLink l = new NavBarItemLink(item); Add(l); return l; }
 		public void AddRange(NavBarItemLink[] links) { foreach(NavBarItemLink l in links) Add(l); }
 		public int IndexOf(NavBarItemLink link) { return List.IndexOf(link); }
 		protected override void OnInsertComplete(int index, object value) { ((NavBarItemLink)value).Group = group; group.Changed(); }
@@ -57,7 +54,6 @@ namespace DevExpress.XtraNavBar {
 		public NavBarGroup() { ItemLinks = new NavLinkCollection(this); }
 		public string Caption { get { return caption; } set { caption = value ?? ""; Changed(); } }
 		public string Name { get; set; }
-		public object Tag { get; set; }
 		public bool Visible { get; set; } = true;
 		public bool Expanded { get { return expanded; } set { expanded = value; Changed(); } }
 		public NavBarGroupStyle GroupStyle { get; set; }
@@ -78,10 +74,8 @@ namespace DevExpress.XtraNavBar {
 	public class NavBarGroupCollection : CollectionBase {
 		readonly NavBarControl owner;
 		internal NavBarGroupCollection(NavBarControl owner) { this.owner = owner; }
-		public NavBarGroup this[int index] { get { return (NavBarGroup)List[index]; } }
 		public int Add(NavBarGroup group) { return List.Add(group); }
 		public void AddRange(NavBarGroup[] groups) { foreach(NavBarGroup g in groups) Add(g); }
-		public int IndexOf(NavBarGroup group) { return List.IndexOf(group); }
 		protected override void OnInsertComplete(int index, object value) { ((NavBarGroup)value).NavBar = owner; owner.Rebuild(); }
 		protected override void OnRemoveComplete(int index, object value) { ((NavBarGroup)value).NavBar = null; owner.Rebuild(); }
 		protected override void OnClearComplete() { owner.Rebuild(); }
@@ -89,7 +83,6 @@ namespace DevExpress.XtraNavBar {
 	public class NavItemCollection : CollectionBase {
 		readonly NavBarControl owner;
 		internal NavItemCollection(NavBarControl owner) { this.owner = owner; }
-		public NavBarItem this[int index] { get { return (NavBarItem)List[index]; } }
 		public int Add(NavBarItem item) { return List.Add(item); }
 		public void AddRange(NavBarItem[] items) { foreach(NavBarItem i in items) Add(i); }
 		protected override void OnInsertComplete(int index, object value) { ((NavBarItem)value).NavBar = owner; }
@@ -105,7 +98,6 @@ namespace DevExpress.XtraNavBar {
 		public NavBarControl() {
 			Groups = new NavBarGroupCollection(this);
 			Items = new NavItemCollection(this);
-			LookAndFeel = new UserLookAndFeel(this);
 			ShowLines = false; ShowRootLines = false; HideSelection = false; FullRowSelect = true; ItemHeight = 20;
 			ImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit, ImageSize = new Size(16, 16) };
 		}
@@ -113,8 +105,6 @@ namespace DevExpress.XtraNavBar {
 		public NavBarGroupCollection Groups { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public NavItemCollection Items { get; private set; }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public UserLookAndFeel LookAndFeel { get; private set; }
 		public bool AllowSelectedLink { get; set; }
 		NavBarGroup activeGroup;
 		public NavBarGroup ActiveGroup { get { return activeGroup; } set { activeGroup = value; Rebuild(); } }

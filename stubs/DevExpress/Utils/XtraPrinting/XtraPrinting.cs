@@ -26,8 +26,6 @@ namespace DevExpress.XtraPrinting {
 		public PaperKind PaperKind { get { return paperKind; } set { if(paperKind == value) return; paperKind = value; OnChanged(); } }
 		public int LeftMargin { get { return margins.Left; } set { margins.Left = value; OnChanged(); } }
 		public int RightMargin { get { return margins.Right; } set { margins.Right = value; OnChanged(); } }
-		public int TopMargin { get { return margins.Top; } set { margins.Top = value; OnChanged(); } }
-		public int BottomMargin { get { return margins.Bottom; } set { margins.Bottom = value; OnChanged(); } }
 		public Margins Margins { get { return margins; } set { margins = value ?? new Margins(); OnChanged(); } }
 		public bool Landscape { get { return landscape; } set { landscape = value; OnChanged(); } }
 		/// <summary>Settings for a printer (needs one installed): the printer's paper of this kind, these margins.</summary>
@@ -85,7 +83,6 @@ namespace DevExpress.XtraPrinting {
 			PageSettings = new XtraPageSettings();
 			PageSettings.Changed += delegate { OnPageSettingsChanged(EventArgs.Empty); };
 		}
-		public PrintingSystem(IContainer container) : this() { if(container != null) container.Add(this); }
 		public XtraPageSettings PageSettings { get; private set; }
 		public event EventHandler PageSettingsChanged;
 		protected virtual void OnPageSettingsChanged(EventArgs e) { if(PageSettingsChanged != null) PageSettingsChanged(this, e); }
@@ -211,7 +208,6 @@ namespace DevExpress.XtraReports.UI {
 			ps.ContentStart = delegate { nextRow = 0; page = 0; };
 			ps.Content = OnPrintPage;
 		}
-		public void ShowPreview() { CreateDocument(); PrintingSystem.ShowPreview(); }
 		/// <summary>Draws one page: the title (Name) on the first, the column captions, then as many rows as fit.</summary>
 		protected virtual void OnPrintPage(PrintPageEventArgs e) {
 			Graphics g = e.Graphics;

@@ -30,9 +30,7 @@ namespace DevExpress.XtraTab {
 	/// <summary>A tab page; its Image is shown on the tab.</summary>
 	public class XtraTabPage : TabPage {
 		Image image;
-		public XtraTabPage() { Appearance = new AppearanceObject(); }
-		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-		public AppearanceObject Appearance { get; private set; }
+		public XtraTabPage() { }
 		public Image Image { get { return image; } set { image = value; ShowImage(); } }
 		internal void ShowImage() {
 			TabControl tc = Parent as TabControl;

@@ -4,7 +4,6 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
-using System.Data;
 using System.Drawing;
 using System.Reflection;
 using System.Runtime.ExceptionServices;
@@ -17,7 +16,7 @@ using DevExpress.XtraGrid.Columns;
 using DevExpress.XtraGrid.Views.Grid;
 
 namespace DevExpress.XtraGrid.Views.Base {
-	public enum ShowButtonModeEnum { Default, ShowAlways, ShowForFocusedRow, ShowForFocusedCell, ShowOnlyInEditor }
+	public enum ShowButtonModeEnum { Default, ShowAlways }
 	public enum RowVisibleState { Hidden, Visible, Partially }
 
 	/// <summary>The tab strip of detail views; plain lists show no details, so nothing is on it.</summary>
@@ -25,11 +24,11 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public void Populate() { }
 	}
 
-	/// <summary>A view of a GridControl: it is told the user's mouse and keys and raises them as its own events.</summary>
+	/// <summary>A view of a GridControl: it is told the user's mouse and keys and raises some of them (mouse down, double click, key up) as its own events.</summary>
 	[DesignTimeVisible(false), ToolboxItem(false)]
 	public class BaseView : Component, ISupportInitialize {
 		public const int InvalidRowHandle = GridControl.InvalidRowHandle;
-		static readonly object mouseDown = new object(), mouseUp = new object(), doubleClick = new object(), keyDown = new object(), keyUp = new object();
+		static readonly object mouseDown = new object(), doubleClick = new object(), keyUp = new object();
 		GridControl gridControl;
 		int lockUpdate, loading;
 		public BaseView() { Name = ""; PaintStyleName = "Default"; ViewCaption = ""; AllowSynchronization = true; }
@@ -84,9 +83,7 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public virtual void RefreshData() { }
 
 		public event MouseEventHandler MouseDown { add { Events.AddHandler(mouseDown, value); } remove { Events.RemoveHandler(mouseDown, value); } }
-		public event MouseEventHandler MouseUp { add { Events.AddHandler(mouseUp, value); } remove { Events.RemoveHandler(mouseUp, value); } }
 		public event EventHandler DoubleClick { add { Events.AddHandler(doubleClick, value); } remove { Events.RemoveHandler(doubleClick, value); } }
-		public event KeyEventHandler KeyDown { add { Events.AddHandler(keyDown, value); } remove { Events.RemoveHandler(keyDown, value); } }
 		public event KeyEventHandler KeyUp { add { Events.AddHandler(keyUp, value); } remove { Events.RemoveHandler(keyUp, value); } }
 		/// <summary>Raises the view's event of the given key with the view as sender.</summary>
 		protected void Raise(object key, EventArgs e) {
@@ -96,11 +93,11 @@ namespace DevExpress.XtraGrid.Views.Base {
 		}
 		// The grid control passes its mouse and keys on to its main view through these.
 		protected internal virtual void OnMouseDown(MouseEventArgs e) { Raise(mouseDown, e); }
-		protected internal virtual void OnMouseUp(MouseEventArgs e) { Raise(mouseUp, e); }
+		protected internal virtual void OnMouseUp(MouseEventArgs e) { }
 		protected internal virtual void OnMouseMove(MouseEventArgs e) { }
 		protected internal virtual void OnMouseWheel(MouseEventArgs e) { }
 		protected internal virtual void OnDoubleClick(EventArgs e) { Raise(doubleClick, e); }
-		protected internal virtual void OnKeyDown(KeyEventArgs e) { Raise(keyDown, e); }
+		protected internal virtual void OnKeyDown(KeyEventArgs e) { }
 		protected internal virtual void OnKeyUp(KeyEventArgs e) { Raise(keyUp, e); }
 		protected internal virtual void Draw(GraphicsCache cache) { }
 		protected internal virtual void OnResize() { LayoutChanged(); }
@@ -112,8 +109,7 @@ namespace DevExpress.XtraGrid.Views.Base {
 	/// selected rows, and answers the program's questions about rows through its data controller.
 	/// </summary>
 	public class ColumnView : BaseView {
-		static readonly object focusedRowChanged = new object(), selectionChanged = new object(), columnFilterChanged = new object(),
-			initNewRow = new object(), rowUpdated = new object(), validateRow = new object(), focusedColumnChanged = new object();
+		static readonly object focusedRowChanged = new object(), selectionChanged = new object(), columnFilterChanged = new object();
 		readonly ColumnViewOptionsBehavior optionsBehavior;
 		readonly ColumnViewOptionsSelection optionsSelection;
 		readonly ColumnViewOptionsView optionsView;
@@ -201,8 +197,6 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public bool IsNewItemRow(int rowHandle) { return rowHandle == -999998; }
 		public bool IsValidRowHandle(int rowHandle) { return IsGroupRow(rowHandle) || IsDataRow(rowHandle); }
 		public object GetRow(int rowHandle) { return DataController.GetRow(rowHandle); }
-		public DataRow GetDataRow(int rowHandle) { DataRowView v = GetRow(rowHandle) as DataRowView; return v == null ? GetRow(rowHandle) as DataRow : v.Row; }
-		public object GetFocusedRow() { return GetRow(FocusedRowHandle); }
 		/// <summary>The row handle of a row of the data source, by its index there.</summary>
 		public int GetRowHandle(int dataSourceIndex) { int h = DataController.GetControllerRow(dataSourceIndex); return h < 0 ? InvalidRowHandle : h; }
 		public int GetDataSourceRowIndex(int rowHandle) { return DataController.GetListSourceRowIndex(rowHandle); }
@@ -322,17 +316,13 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public event FocusedRowChangedEventHandler FocusedRowChanged { add { Events.AddHandler(focusedRowChanged, value); } remove { Events.RemoveHandler(focusedRowChanged, value); } }
 		public event SelectionChangedEventHandler SelectionChanged { add { Events.AddHandler(selectionChanged, value); } remove { Events.RemoveHandler(selectionChanged, value); } }
 		public event EventHandler ColumnFilterChanged { add { Events.AddHandler(columnFilterChanged, value); } remove { Events.RemoveHandler(columnFilterChanged, value); } }
-		public event InitNewRowEventHandler InitNewRow { add { Events.AddHandler(initNewRow, value); } remove { Events.RemoveHandler(initNewRow, value); } }
-		public event RowObjectEventHandler RowUpdated { add { Events.AddHandler(rowUpdated, value); } remove { Events.RemoveHandler(rowUpdated, value); } }
-		public event ValidateRowEventHandler ValidateRow { add { Events.AddHandler(validateRow, value); } remove { Events.RemoveHandler(validateRow, value); } }
-		public event FocusedColumnChangedEventHandler FocusedColumnChanged { add { Events.AddHandler(focusedColumnChanged, value); } remove { Events.RemoveHandler(focusedColumnChanged, value); } }
 		protected void RaiseFocusedRowChanged(int prev, int focused) { Raise(focusedRowChanged, new FocusedRowChangedEventArgs(prev, focused)); }
 		protected void RaiseSelectionChanged(CollectionChangeAction action, int rowHandle) { Raise(selectionChanged, new SelectionChangedEventArgs(action, rowHandle)); }
 		protected void RaiseColumnFilterChanged() { Raise(columnFilterChanged, EventArgs.Empty); }
-		protected void RaiseInitNewRow(InitNewRowEventArgs e) { Raise(initNewRow, e); }
-		protected void RaiseRowUpdated(RowObjectEventArgs e) { Raise(rowUpdated, e); }
-		protected void RaiseValidateRow(ValidateRowEventArgs e) { Raise(validateRow, e); }
-		protected void DoFocusedColumnChanged(GridColumn prev, GridColumn focused) { LayoutChanged(); Raise(focusedColumnChanged, new FocusedColumnChangedEventArgs(prev, focused)); }
+		protected void RaiseInitNewRow(InitNewRowEventArgs e) { }
+		protected void RaiseRowUpdated(RowObjectEventArgs e) { }
+		protected void RaiseValidateRow(ValidateRowEventArgs e) { }
+		protected void DoFocusedColumnChanged(GridColumn prev, GridColumn focused) { LayoutChanged(); }
 		protected void OnPostRowException(ControllerRowExceptionEventArgs e) { if(e.Action == ExceptionAction.ThrowException) throw e.Exception; }
 		#endregion
 	}
@@ -352,7 +342,6 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public RowObjectEventArgs(int rowHandle, object row) : base(rowHandle) { Row = row; }
 		public object Row { get; private set; }
 	}
-	public delegate void RowObjectEventHandler(object sender, RowObjectEventArgs e);
 
 
 	public class ValidateRowEventArgs : RowObjectEventArgs {
@@ -360,31 +349,18 @@ namespace DevExpress.XtraGrid.Views.Base {
 		public bool Valid { get; set; }
 		public string ErrorText { get; set; }
 	}
-	public delegate void ValidateRowEventHandler(object sender, ValidateRowEventArgs e);
 	public class FocusedRowChangedEventArgs : EventArgs {
 		public FocusedRowChangedEventArgs(int prevFocusedRowHandle, int focusedRowHandle) { PrevFocusedRowHandle = prevFocusedRowHandle; FocusedRowHandle = focusedRowHandle; }
 		public int PrevFocusedRowHandle { get; private set; }
 		public int FocusedRowHandle { get; private set; }
 	}
 	public delegate void FocusedRowChangedEventHandler(object sender, FocusedRowChangedEventArgs e);
-	public class FocusedColumnChangedEventArgs : EventArgs {
-		public FocusedColumnChangedEventArgs(GridColumn prevFocusedColumn, GridColumn focusedColumn) { PrevFocusedColumn = prevFocusedColumn; FocusedColumn = focusedColumn; }
-		public GridColumn PrevFocusedColumn { get; private set; }
-		public GridColumn FocusedColumn { get; private set; }
-	}
-	public delegate void FocusedColumnChangedEventHandler(object sender, FocusedColumnChangedEventArgs e);
 	public class ColumnEventArgs : EventArgs {
 		public ColumnEventArgs(GridColumn column) { Column = column; }
 		public GridColumn Column { get; private set; }
 	}
 	public delegate void ColumnEventHandler(object sender, ColumnEventArgs e);
-	public class CustomColumnSortEventArgs : EventArgs {
-		public GridColumn Column { get; set; }
-		public object Value1 { get; set; }
-		public object Value2 { get; set; }
-		public int Result { get; set; }
-		public bool Handled { get; set; }
-	}
+	public class CustomColumnSortEventArgs : EventArgs { }
 	public delegate void CustomColumnSortEventHandler(object sender, CustomColumnSortEventArgs e);
 
 	/// <summary>What a custom-draw handler gets: where to draw, with what, and a flag to skip the default drawing.</summary>
@@ -413,18 +389,13 @@ namespace DevExpress.XtraGrid.Views.Base {
 	public delegate void RowObjectCustomDrawEventHandler(object sender, RowObjectCustomDrawEventArgs e);
 
 	public class DragObjectStartEventArgs : EventArgs {
-		public DragObjectStartEventArgs(object dragObject) { DragObject = dragObject; Allow = true; }
-		public object DragObject { get; private set; }
+		public DragObjectStartEventArgs() { Allow = true; }
 		public bool Allow { get; set; }
 	}
 	public delegate void DragObjectStartEventHandler(object sender, DragObjectStartEventArgs e);
-	public class DragObjectOverEventArgs : EventArgs {
-		public DragObjectOverEventArgs(object dragObject, object dropInfo) { DragObject = dragObject; DropInfo = dropInfo; }
-		public object DragObject { get; private set; }
-		public object DropInfo { get; set; }
-	}
+	public class DragObjectOverEventArgs : EventArgs { }
 	public delegate void DragObjectOverEventHandler(object sender, DragObjectOverEventArgs e);
-	public class DragObjectDropEventArgs : DragObjectOverEventArgs { public DragObjectDropEventArgs(object dragObject, object dropInfo) : base(dragObject, dropInfo) { } }
+	public class DragObjectDropEventArgs : DragObjectOverEventArgs { }
 	public delegate void DragObjectDropEventHandler(object sender, DragObjectDropEventArgs e);
 	#endregion
 }

@@ -154,7 +154,7 @@ namespace DevExpress.XtraGrid.Dragging {
 		/// <summary>True once the mouse has moved far enough to drag, when dragging is allowed.</summary>
 		public bool OnMove(Point p) {
 			if(column == null || Math.Abs(p.X - start.X) + Math.Abs(p.Y - start.Y) < 5) return false;
-			if(!View.RaiseDragObjectStart(new DragObjectStartEventArgs(column))) { column = null; return false; }
+			if(!View.RaiseDragObjectStart(new DragObjectStartEventArgs())) { column = null; return false; }
 			if(View.GridControl != null) View.GridControl.Cursor = Cursors.Hand;
 			return true;
 		}
@@ -165,7 +165,7 @@ namespace DevExpress.XtraGrid.Dragging {
 			if(c == null) return;
 			GridHitInfo hit = View.CalcHitInfo(p);
 			if(!dragged) { Sort(c); return; }
-			View.RaiseDragObjectDrop(new DragObjectDropEventArgs(c, hit));
+			View.RaiseDragObjectDrop(new DragObjectDropEventArgs());
 			bool allowGroup = View.OptionsCustomization.AllowGroup && c.OptionsColumn.AllowGroup;
 			if(!fromGroupPanel && hit.InGroupPanel && allowGroup) Group(c, hit.InGroupColumn ? hit.Column.GroupIndex : View.GroupCount);
 			else if(fromGroupPanel && !hit.InGroupPanel) Group(c, -1);

@@ -67,7 +67,7 @@ namespace DevExpress.XtraGrid.Views.Grid.Drawing {
 			levelAppearances = new AppearanceObject[view.GroupCount];
 			for(int i = 0; i < levelAppearances.Length; i++) {
 				levelAppearances[i] = Merge(Default(SystemColors.Control, SystemColors.ControlText), Ap.GroupRow);
-				view.RaiseGroupLevelStyle(new GroupLevelStyleEventArgs(i, levelAppearances[i]));
+				view.RaiseGroupLevelStyle(new GroupLevelStyleEventArgs(levelAppearances[i]));
 			}
 			DrawGroupPanel(cache);
 			DrawHeaders(cache);
@@ -112,7 +112,7 @@ namespace DevExpress.XtraGrid.Views.Grid.Drawing {
 			if(indent > 0) ControlPaint.DrawBorder3D(cache.Graphics, new Rectangle(panel.X, panel.Y, indent, panel.Height), Border3DStyle.RaisedInner);
 			foreach(GridColumnInfoArgs ci in Info.ColumnsInfo) {
 				ci.Cache = cache;
-				ColumnHeaderCustomDrawEventArgs e = new ColumnHeaderCustomDrawEventArgs(cache, ci.Column, ci);
+				ColumnHeaderCustomDrawEventArgs e = new ColumnHeaderCustomDrawEventArgs(cache, ci);
 				view.RaiseCustomDrawColumnHeader(e);
 				if(e.Handled) continue;
 				DrawHeader(cache, ci.Bounds, ci.Caption, ci.Appearance, ci.Column.SortOrder);
@@ -155,7 +155,7 @@ namespace DevExpress.XtraGrid.Views.Grid.Drawing {
 		void DrawIndicator(GraphicsCache cache, GridRowInfo ri) {
 			Rectangle r = ri.IndicatorBounds;
 			if(r.Width == 0) return;
-			RowIndicatorCustomDrawEventArgs e = new RowIndicatorCustomDrawEventArgs(cache, ri.RowHandle, r, HeaderDefault);
+			RowIndicatorCustomDrawEventArgs e = new RowIndicatorCustomDrawEventArgs(cache, r, HeaderDefault);
 			view.RaiseCustomDrawRowIndicator(e);
 			if(e.Handled) return;
 			cache.FillRectangle(SystemColors.Control, r);

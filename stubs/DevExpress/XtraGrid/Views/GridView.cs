@@ -10,7 +10,6 @@ using DevExpress.Data;
 using DevExpress.Utils;
 using DevExpress.Utils.Controls;
 using DevExpress.Utils.Drawing;
-using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraGrid.Columns;
 using DevExpress.XtraGrid.Drawing;
 using DevExpress.XtraGrid.Scrolling;
@@ -180,7 +179,7 @@ namespace DevExpress.XtraGrid.Views.Grid {
 			object v = IsDataRow(rowHandle) ? GetRowCellValue(rowHandle, PreviewFieldName) : null;
 			string text = v == null || v is DBNull ? "" : Convert.ToString(v);
 			CalcPreviewTextEventHandler handler = (CalcPreviewTextEventHandler)Events[calcPreviewText];
-			if(handler != null) { CalcPreviewTextEventArgs e = new CalcPreviewTextEventArgs(rowHandle, GetRow(rowHandle), text); handler(this, e); text = e.PreviewText; }
+			if(handler != null) { CalcPreviewTextEventArgs e = new CalcPreviewTextEventArgs(rowHandle, text); handler(this, e); text = e.PreviewText; }
 			return text ?? "";
 		}
 		internal int RaiseCalcRowHeight(int rowHandle, int height) {
@@ -247,12 +246,12 @@ namespace DevExpress.XtraGrid.Views.Grid {
 
 	public interface IGridDesignTime { }
 
-	public enum GridState { Normal, ColumnDown, ColumnDragging, ColumnSizing, RowDetailSizing, RowSizing, Editing, Selection }
-	public enum DrawFocusRectStyle { None, CellFocus, RowFocus, RowFullFocus }
-	[Flags] public enum ScrollStyleFlags { None = 0, LiveVertScroll = 1, LiveHorzScroll = 2 }
-	public enum GroupDrawMode { Default, Standard, Office2003 }
+	public enum GridState { Normal, ColumnDown, ColumnDragging, ColumnSizing, RowDetailSizing, RowSizing, Editing }
+	public enum DrawFocusRectStyle { None, CellFocus, RowFocus }
+	[Flags] public enum ScrollStyleFlags { LiveVertScroll = 1, LiveHorzScroll = 2 }
+	public enum GroupDrawMode { Default }
 	public enum NewItemRowPosition { None, Top, Bottom }
-	public enum GroupFooterShowMode { Hidden, VisibleIfExpanded, VisibleAlways }
+	public enum GroupFooterShowMode { VisibleIfExpanded }
 	[Flags] public enum BehaviorOptionsFlags { None = 0, AllowFilter = 1, AllowGroup = 2, AllowRowSizing = 4, AllowSort = 8, RowAutoHeight = 16, MultiSelect = 32, Editable = 64, AutoFocusNewRow = 128, EnableMasterViewMode = 256 }
 	[Flags] public enum ViewOptionsFlags { None = 0, AutoCalcPreviewLineCount = 1, AutoWidth = 2, ShowChildrenInGroupPanel = 4, ShowColumns = 8, ShowDetailButtons = 16, ShowFilterPanel = 32, ShowFooter = 64, ShowGroupedColumns = 128, ShowGroupPanel = 256, ShowHorzLines = 512, ShowIndicator = 1024, ShowNewItemRow = 2048, ShowPreview = 4096, ShowVertLines = 8192 }
 	[Flags] public enum PrintOptionsFlags { None = 0, AutoWidth = 1, ExpandAllDetails = 2, ExpandAllGroups = 4, PrintDetails = 8, PrintFilterInfo = 16, PrintFooter = 32, PrintGroupFooter = 64, PrintHeader = 128, PrintHorzLines = 256, PrintPreview = 512, PrintVertLines = 1024, UsePrintStyles = 2048 }
@@ -331,42 +330,28 @@ namespace DevExpress.XtraGrid.Views.Grid {
 	}
 	public delegate void RowCellStyleEventHandler(object sender, RowCellStyleEventArgs e);
 	public class InitNewRowEventArgs : RowEventArgs { public InitNewRowEventArgs(int rowHandle) : base(rowHandle) { } }
-	public delegate void InitNewRowEventHandler(object sender, InitNewRowEventArgs e);
 	public class RowStyleEventArgs : RowEventArgs {
 		public RowStyleEventArgs(int rowHandle, AppearanceObject appearance) : base(rowHandle) { Appearance = appearance; }
 		public AppearanceObject Appearance { get; private set; }
 	}
 	public delegate void RowStyleEventHandler(object sender, RowStyleEventArgs e);
 	public class GroupLevelStyleEventArgs : EventArgs {
-		public GroupLevelStyleEventArgs(int level, AppearanceObject appearance) { Level = level; LevelAppearance = appearance; }
-		public int Level { get; private set; }
+		public GroupLevelStyleEventArgs(AppearanceObject appearance) { LevelAppearance = appearance; }
 		public AppearanceObject LevelAppearance { get; private set; }
 	}
 	public delegate void GroupLevelStyleEventHandler(object sender, GroupLevelStyleEventArgs e);
-	public class CellMergeEventArgs : EventArgs {
-		public CellMergeEventArgs(GridColumn column, int rowHandle1, int rowHandle2) { Column = column; RowHandle1 = rowHandle1; RowHandle2 = rowHandle2; }
-		public GridColumn Column { get; private set; }
-		public int RowHandle1 { get; private set; }
-		public int RowHandle2 { get; private set; }
-		public bool Merge { get; set; }
-		public bool Handled { get; set; }
-	}
+	public class CellMergeEventArgs : EventArgs { }
 	public delegate void CellMergeEventHandler(object sender, CellMergeEventArgs e);
 	public class ColumnHeaderCustomDrawEventArgs : CustomDrawEventArgs {
-		public ColumnHeaderCustomDrawEventArgs(GraphicsCache cache, GridColumn column, GridColumnInfoArgs info) : base(cache, info.Bounds, info.Appearance) { Column = column; Info = info; }
-		public GridColumn Column { get; private set; }
-		public GridColumnInfoArgs Info { get; private set; }
+		public ColumnHeaderCustomDrawEventArgs(GraphicsCache cache, GridColumnInfoArgs info) : base(cache, info.Bounds, info.Appearance) { }
 	}
 	public delegate void ColumnHeaderCustomDrawEventHandler(object sender, ColumnHeaderCustomDrawEventArgs e);
 	public class RowIndicatorCustomDrawEventArgs : CustomDrawEventArgs {
-		public RowIndicatorCustomDrawEventArgs(GraphicsCache cache, int rowHandle, Rectangle bounds, AppearanceObject appearance) : base(cache, bounds, appearance) { RowHandle = rowHandle; }
-		public int RowHandle { get; private set; }
+		public RowIndicatorCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance) : base(cache, bounds, appearance) { }
 	}
 	public delegate void RowIndicatorCustomDrawEventHandler(object sender, RowIndicatorCustomDrawEventArgs e);
 	public class FooterCellCustomDrawEventArgs : CustomDrawEventArgs {
-		public FooterCellCustomDrawEventArgs(GraphicsCache cache, int rowHandle, GridColumn column, Rectangle bounds, AppearanceObject appearance) : base(cache, bounds, appearance) { RowHandle = rowHandle; Column = column; }
-		public int RowHandle { get; private set; }
-		public GridColumn Column { get; private set; }
+		public FooterCellCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance) : base(cache, bounds, appearance) { }
 	}
 	public delegate void FooterCellCustomDrawEventHandler(object sender, FooterCellCustomDrawEventArgs e);
 	public class MasterRowEventArgs : EventArgs {
@@ -408,24 +393,11 @@ namespace DevExpress.XtraGrid.Views.Grid {
 		public int RelationCount { get; set; }
 	}
 	public delegate void MasterRowGetRelationCountEventHandler(object sender, MasterRowGetRelationCountEventArgs e);
-	public class CustomRowCellEditEventArgs : EventArgs {
-		public CustomRowCellEditEventArgs(int rowHandle, GridColumn column, RepositoryItem item) { RowHandle = rowHandle; Column = column; RepositoryItem = item; }
-		public int RowHandle { get; private set; }
-		public GridColumn Column { get; private set; }
-		public RepositoryItem RepositoryItem { get; set; }
-	}
+	public class CustomRowCellEditEventArgs : EventArgs { }
 	public delegate void CustomRowCellEditEventHandler(object sender, CustomRowCellEditEventArgs e);
-	public enum GridMenuType { Column, Footer, Group, Row, User }
-	public class GridMenuEventArgs : EventArgs {
-		public GridMenuType MenuType { get; set; }
-		public GridHitInfo HitInfo { get; set; }
-		public bool Allow { get; set; }
-	}
+	public class GridMenuEventArgs : EventArgs { }
 	public delegate void GridMenuEventHandler(object sender, GridMenuEventArgs e);
-	public class GridMenuItemClickEventArgs : EventArgs {
-		public GridColumn Column { get; set; }
-		public bool Handled { get; set; }
-	}
+	public class GridMenuItemClickEventArgs : EventArgs { }
 	public delegate void GridMenuItemClickEventHandler(object sender, GridMenuItemClickEventArgs e);
 	public class RowHeightEventArgs : RowEventArgs {
 		public RowHeightEventArgs(int rowHandle, int rowHeight) : base(rowHandle) { RowHeight = rowHeight; }
@@ -433,8 +405,7 @@ namespace DevExpress.XtraGrid.Views.Grid {
 	}
 	public delegate void RowHeightEventHandler(object sender, RowHeightEventArgs e);
 	public class CalcPreviewTextEventArgs : RowEventArgs {
-		public CalcPreviewTextEventArgs(int rowHandle, object row, string previewText) : base(rowHandle) { Row = row; PreviewText = previewText; }
-		public object Row { get; private set; }
+		public CalcPreviewTextEventArgs(int rowHandle, string previewText) : base(rowHandle) { PreviewText = previewText; }
 		public string PreviewText { get; set; }
 	}
 	public delegate void CalcPreviewTextEventHandler(object sender, CalcPreviewTextEventArgs e);

@@ -71,10 +71,8 @@ namespace DevExpress.XtraGrid.Views.Grid.ViewInfo {
 		public bool InRow { get { return HitTest == GridHitTest.Row || HitTest == GridHitTest.RowCell || HitTest == GridHitTest.RowPreview || HitTest == GridHitTest.RowIndicator || HitTest == GridHitTest.RowGroupButton; } }
 		public bool InRowCell { get { return HitTest == GridHitTest.RowCell; } }
 		public bool InColumn { get { return HitTest == GridHitTest.Column || HitTest == GridHitTest.ColumnEdge; } }
-		public bool InColumnPanel { get { return InColumn || HitTest == GridHitTest.ColumnPanel; } }
 		public bool InGroupPanel { get { return HitTest == GridHitTest.GroupPanel || HitTest == GridHitTest.GroupPanelColumn; } }
 		public bool InGroupColumn { get { return HitTest == GridHitTest.GroupPanelColumn; } }
-		public bool InFilterPanel { get { return HitTest == GridHitTest.FilterPanel || HitTest == GridHitTest.FilterPanelCloseButton; } }
 	}
 
 	/// <summary>Lays out a grid view: group panel, headers, filter row, rows (from TopRowIndex on) and filter panel.</summary>
