@@ -62,7 +62,6 @@ Partial Public Class MainForm
         ' The window's own events.
         AddHandler Me.Load, AddressOf MainForm_Load
         AddHandler Me.Activated, AddressOf MainForm_Activated
-        AddHandler Me.Layout, AddressOf MainForm_Layout
 
         ' Every bar item reaches the Tag dispatcher through its manager; the items joined here
         ' to a handler of their own have no case in the dispatcher.

@@ -179,8 +179,10 @@ Partial Public Class MainForm
 #Region " PlugIn Handling "
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
-        ' After the form's own scaling, so the kept sizes are not scaled again.
+        ' After the form's own scaling, so the kept sizes are not scaled again; the kept window
+        ' position comes back on the next layout event.
         RestoreLayout()
+        AddHandler Me.Layout, AddressOf MainForm_Layout
         InitMostRecentFiles(liMostRecentFiles)
         SetButtons()
 

@@ -2813,16 +2813,13 @@ Partial Public Class TaskTreeList
     ''' list's place, so the Calendar tab sits beside it.
     ''' </summary>
     Private Sub TabChange_TEMP_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles TabChange_TEMP.Elapsed
-        ' The move waits until the control has its window, and then runs on its thread.
+        ' The move waits until the control has its window, and then always runs on its thread:
+        ' under Mono this handler can run on the timer's thread.
         If Not Me.IsHandleCreated Then
             If Not Me.IsDisposed Then TabChange_TEMP.Start()
             Return
         End If
-        If Me.InvokeRequired Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf MoveListIntoTabs))
-        Else
-            MoveListIntoTabs()
-        End If
+        Me.BeginInvoke(New MethodInvoker(AddressOf MoveListIntoTabs))
     End Sub
 
     Private Sub MoveListIntoTabs()
