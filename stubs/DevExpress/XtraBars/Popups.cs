@@ -92,6 +92,8 @@ namespace DevExpress.XtraBars {
 				Location = Point.Empty;
 			}
 			Visible = true;
+			// The container grows to the controls it holds, which may stand beyond its designer size.
+			foreach(Control c in Controls) Size = new Size(Math.Max(Width, c.Right), Math.Max(Height, c.Bottom));
 			window.ClientSize = Size;
 			Rectangle area = Screen.FromPoint(screenPoint).WorkingArea;
 			window.Location = new Point(Math.Max(area.Left, Math.Min(screenPoint.X, area.Right - window.Width)), Math.Max(area.Top, Math.Min(screenPoint.Y, area.Bottom - window.Height)));
