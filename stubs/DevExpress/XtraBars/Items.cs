@@ -284,7 +284,8 @@ namespace DevExpress.XtraBars {
 	}
 
 	/// <summary>
-	/// An editor in a bar: each link hosts an editor made from the Edit repository item. EditValue is
+	/// An editor in a bar: each link hosts an editor made from the Edit repository item, a combo showing
+	/// the item's list as it changes. EditValue is
 	/// shared by all links; EditValueChanged is raised when it changes, by code or by the user.
 	/// </summary>
 	public class BarEditItem : BarItem {
@@ -307,6 +308,7 @@ namespace DevExpress.XtraBars {
 			editor.Width = w;
 			ToolStripControlHost t = new ToolStripControlHost(editor) { AutoSize = false, Width = w };
 			EditorFactory.WatchValue(editor, delegate { if(!syncing) EditValue = EditorFactory.GetValue(editor); });
+			EditorFactory.FollowItems(editor, Edit, t);
 			return t;
 		}
 		protected override void UpdateItem(ToolStripItem t) {
@@ -360,5 +362,18 @@ namespace DevExpress.XtraBars {
 		public static object GetValue(Control c) { return ((DevExpress.XtraEditors.BaseEdit)c).EditValue; }
 		public static void SetValue(Control c, object value) { ((DevExpress.XtraEditors.BaseEdit)c).EditValue = value; }
 		public static void WatchValue(Control c, EventHandler changed) { ((DevExpress.XtraEditors.BaseEdit)c).EditValueChanged += changed; }
+		/// <summary>A combo made from a copy of the repository item shows the item's list (and images) as the program fills it later.</summary>
+		public static void FollowItems(Control c, DevExpress.XtraEditors.Repository.RepositoryItem item, ToolStripItem link) {
+			DevExpress.XtraEditors.Repository.RepositoryItemComboBox source = item as DevExpress.XtraEditors.Repository.RepositoryItemComboBox;
+			DevExpress.XtraEditors.ComboBoxEdit combo = c as DevExpress.XtraEditors.ComboBoxEdit;
+			if(source == null || combo == null) return;
+			CollectionChangeEventHandler follow = delegate {
+				DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox images = source as DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox;
+				if(images != null && combo is DevExpress.XtraEditors.ImageComboBoxEdit) ((DevExpress.XtraEditors.ImageComboBoxEdit)combo).Properties.SmallImages = images.SmallImages;
+				combo.Properties.Items.Assign(source.Items);
+			};
+			source.Items.CollectionChanged += follow;
+			link.Disposed += delegate { source.Items.CollectionChanged -= follow; };
+		}
 	}
 }
