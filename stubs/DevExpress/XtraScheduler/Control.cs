@@ -117,7 +117,11 @@ namespace DevExpress.XtraScheduler {
 			if (interval.Start >= visibleIntervals.Start && interval.End <= visibleIntervals.End) return;
 			visibleIntervals.SetContent(CalcVisibleInterval(start ? interval.Start : interval.End));
 		}
-		protected internal void TimeParametersChanged() { LayoutChanged(); }
+		/// <summary>A change of the day count or time settings recomputes the visible days from the first one, and so redraws.</summary>
+		protected internal void TimeParametersChanged() {
+			TimeInterval days = CalcVisibleInterval(VisibleStart);
+			if (days.Start != visibleIntervals.Start || days.End != visibleIntervals.End) visibleIntervals.SetContent(days); else LayoutChanged();
+		}
 		protected internal void UpdateLayout() { LayoutChanged(); }
 		public void LayoutChanged() { if (control != null && !IsLoading && ShouldRecalc()) control.Invalidate(); }
 		protected internal void SetSelection(TimeInterval interval, Resource resource) { SelectedInterval = interval; SelectedResource = resource ?? Resource.Empty; LayoutChanged(); }
@@ -172,9 +176,17 @@ namespace DevExpress.XtraScheduler {
 			get { return weekCount; }
 			set { value = Math.Max(1, value); if (weekCount == value) return; weekCount = value; VisibleIntervals.SetContent(CalcVisibleInterval(VisibleStart)); }
 		}
-		/// <summary>Weekend options the task list sets; stored, the plain month grid always shows seven days.</summary>
-		public bool ShowWeekend { get; set; } = true;
-		public bool CompressWeekend { get; set; } = true;
+		bool showWeekend = true, compressWeekend = true;
+		/// <summary>Without the weekend the grid shows the five work days of each week.</summary>
+		public bool ShowWeekend { get { return showWeekend; } set { if (showWeekend == value) return; showWeekend = value; WeekendChanged(); } }
+		/// <summary>Saturday and Sunday share one column, Sunday beneath; the weeks then start on Monday.</summary>
+		public bool CompressWeekend { get { return compressWeekend; } set { if (compressWeekend == value) return; compressWeekend = value; WeekendChanged(); } }
+		internal bool WeekendCompressed { get { return showWeekend && compressWeekend; } }
+		/// <summary>The weeks are laid out anew from the second visible day, so that a change of the first day of the week keeps the dates in view.</summary>
+		void WeekendChanged() { VisibleIntervals.SetContent(CalcVisibleInterval(VisibleStart.AddDays(1))); }
+		protected internal override TimeInterval CalcVisibleInterval(DateTime date) {
+			return WeekendCompressed ? new TimeInterval(DateTimeHelper.GetStartOfWeekUI(date, DayOfWeek.Monday), TimeSpan.FromDays(7 * weekCount)) : base.CalcVisibleInterval(date);
+		}
 	}
 	public class WorkWeekView : DayView {
 		public WorkWeekView(SchedulerControl control) : base(control) { }

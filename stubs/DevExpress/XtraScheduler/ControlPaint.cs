@@ -41,7 +41,17 @@ namespace DevExpress.XtraScheduler {
 			TimeOfDayInterval time = view.VisibleTime;
 			TimeSpan scale = view.TimeScale;
 			int rows = Math.Max(1, (int)Math.Ceiling((time.End - time.Start).Ticks / (double)scale.Ticks));
-			int allDayHeight = view.ShowAllDayArea ? RowHeight + 2 : 0;
+			// Each all-day appointment has a row of the all-day area, the first not taken on its days.
+			Hashtable lanes = new Hashtable();
+			int laneCount = 0;
+			foreach (Appointment a in apts) {
+				if (!a.LongerThanADay) continue;
+				int lane = 0;
+				while (LaneTaken(lanes, lane, a)) lane++;
+				lanes[a] = lane;
+				laneCount = Math.Max(laneCount, lane + 1);
+			}
+			int allDayHeight = view.ShowAllDayArea ? Math.Max(1, laneCount) * RowHeight + 2 : 0;
 			int top = HeaderHeight + allDayHeight, visibleRows = Math.Max(1, (Height - top) / RowHeight);
 			if (firstRow < 0) firstRow = (int)Math.Max(0, (view.WorkTime.Start - time.Start).Ticks / scale.Ticks);
 			firstRow = Math.Max(0, Math.Min(firstRow, rows - visibleRows));
@@ -69,7 +79,7 @@ namespace DevExpress.XtraScheduler {
 				foreach (Appointment a in apts) {
 					if (!a.Interval.IntersectsWithExcludingBounds(days[d]) && a.Start != days[d].Start) continue;
 					if (a.LongerThanADay) {
-						if (allDayHeight > 0) DrawApt(g, a, new Rectangle(x + 1, HeaderHeight + 1, colWidth - 2, RowHeight), a.Subject);
+						if (allDayHeight > 0) DrawApt(g, a, new Rectangle(x + 1, HeaderHeight + 1 + (int)lanes[a] * RowHeight, colWidth - 2, RowHeight), a.Subject);
 						continue;
 					}
 					DateTime dayStart = days[d].Start + time.Start;
@@ -80,17 +90,35 @@ namespace DevExpress.XtraScheduler {
 				}
 			}
 		}
-		/// <summary>Week and month views: a grid of seven columns, one row per week.</summary>
-		void PaintWeeks(Graphics g, TimeIntervalCollection days, AppointmentBaseCollection apts) {
-			int weeks = Math.Max(1, (days.Count + 6) / 7);
-			int cw = Math.Max(1, Width / 7), rh = Math.Max(1, (Height - HeaderHeight) / weeks);
-			for (int c = 0; c < 7; c++) {
-				Rectangle hr = new Rectangle(c * cw, 0, cw, HeaderHeight);
-				g.FillRectangle(SystemBrushes.Control, hr);
-				TextRenderer.DrawText(g, System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetDayName(days[Math.Min(c, days.Count - 1)].Start.DayOfWeek), Font, hr, ForeColor, TextFormatFlags.HorizontalCenter | TextFormatFlags.EndEllipsis);
+		static bool LaneTaken(Hashtable lanes, int lane, Appointment a) {
+			foreach (DictionaryEntry e in lanes) {
+				Appointment b = (Appointment)e.Key;
+				if ((int)e.Value == lane && (b.Interval.IntersectsWithExcludingBounds(a.Interval) || b.Start == a.Start)) return true;
 			}
-			for (int i = 0; i < days.Count; i++) {
-				Rectangle rc = new Rectangle((i % 7) * cw, HeaderHeight + (i / 7) * rh, cw, rh);
+			return false;
+		}
+		/// <summary>Week and month views: one row per week, a column per day; the month view leaves the
+		/// weekend out without ShowWeekend, and puts Sunday beneath Saturday with CompressWeekend.</summary>
+		void PaintWeeks(Graphics g, TimeIntervalCollection days, AppointmentBaseCollection apts) {
+			MonthView month = ActiveView as MonthView;
+			bool showWeekend = month == null || month.ShowWeekend, compress = month != null && month.WeekendCompressed;
+			int weeks = Math.Max(1, (days.Count + 6) / 7), cols = !showWeekend ? 5 : compress ? 6 : 7;
+			int cw = Math.Max(1, Width / cols), rh = Math.Max(1, (Height - HeaderHeight) / weeks);
+			for (int i = 0, col = 0; i < days.Count; i++) {
+				DayOfWeek dow = days[i].Start.DayOfWeek;
+				bool weekend = dow == DayOfWeek.Saturday || dow == DayOfWeek.Sunday;
+				if (i % 7 == 0) col = 0;
+				if (weekend && !showWeekend) continue;
+				if (compress && dow == DayOfWeek.Sunday && col > 0) col--;
+				Rectangle rc = new Rectangle(col * cw, HeaderHeight + (i / 7) * rh, cw, rh);
+				if (compress && weekend) rc = dow == DayOfWeek.Saturday ? new Rectangle(rc.X, rc.Y, cw, rh / 2) : new Rectangle(rc.X, rc.Y + rh / 2, cw, rh - rh / 2);
+				if (i < 7) {
+					Rectangle hr = new Rectangle(rc.X, 0, cw, HeaderHeight);
+					System.Globalization.DateTimeFormatInfo f = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat;
+					g.FillRectangle(SystemBrushes.Control, hr);
+					TextRenderer.DrawText(g, compress && weekend ? f.GetAbbreviatedDayName(DayOfWeek.Saturday) + "/" + f.GetAbbreviatedDayName(DayOfWeek.Sunday) : f.GetDayName(dow), Font, hr, ForeColor, TextFormatFlags.HorizontalCenter | TextFormatFlags.EndEllipsis);
+				}
+				col++;
 				TimeInterval day = days[i];
 				g.FillRectangle(IsSelected(day) ? SystemBrushes.Highlight : day.Start.Month % 2 == 0 ? Brushes.White : Brushes.LightYellow, rc);
 				g.DrawRectangle(SystemPens.ControlDark, rc);
