@@ -1,0 +1,248 @@
+Imports System.Reflection
+
+''' <summary>
+''' What the task list's bars and Calendar tab and the folder tree's icon popup show a user (jobs
+''' 23, 38, 39 and 52): the icon pickers' popups show the whole picker, the tool bar's Category
+''' combo lists the categories of a database opened after the list was made and assigns the one
+''' picked, and the calendar shows each all-day task of a day, leaves out or compresses the month
+''' view's weekend as its check boxes say, and shows a new day count at once. The task list sits
+''' on a shown window (xvfb-run); the calendar is read as a user reads it, by clicking along it
+''' and seeing what each click selects.
+''' </summary>
+<TestFixture(), Apartment(System.Threading.ApartmentState.STA)> _
+Public Class BarsAndCalendarTests
+
+    Private _DatabasePath As String
+    Private _Window As System.Windows.Forms.Form
+    Private _Tree As Global.TaskPilot.ProjectTree
+    Private _List As Global.TaskPilot.TaskTreeList
+
+#Region " Set up "
+
+    ''' <summary>
+    ''' An empty database, the task list on a shown window, and a folder tree.
+    ''' </summary>
+    <SetUp()> _
+    Public Sub MakeDatabaseAndWindow()
+        _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "BarsAndCalendarTests-" & Guid.NewGuid().ToString("N") & ".tpt")
+        Global.TaskPilot.DB4.Instance.OpenNew(_DatabasePath)
+        GetType(Global.TaskPilot.TaskTreeList).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New Global.TaskPilot.DatabaseSettings)
+        Global.TaskPilot.FilterManager.Instance.Clear()
+        Global.TaskPilot.CategoryManager.Reset()
+
+        _Window = New System.Windows.Forms.Form
+        _Window.Size = New System.Drawing.Size(1000, 700)
+        _List = New Global.TaskPilot.TaskTreeList
+        _List.Dock = System.Windows.Forms.DockStyle.Fill
+        _Window.Controls.Add(_List)
+        _Window.Show()
+        ' The folder tree stays off the window: its Load wants the main form.
+        _Tree = New Global.TaskPilot.ProjectTree
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    <TearDown()> _
+    Public Sub RemoveDatabase()
+        If _Window IsNot Nothing Then
+            _Window.Close()
+            _Window.Dispose()
+        End If
+        If _Tree IsNot Nothing Then _Tree.Dispose()
+        Global.TaskPilot.DB4.Instance.Close()
+        Global.TaskPilot.CategoryManager.Reset()
+        Try
+            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
+        Catch ex As IO.IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A bar item or control by its field name.
+    ''' </summary>
+    Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(owner, Nothing)
+        Return owner.GetType().GetField(name, flags).GetValue(owner)
+    End Function
+
+    ''' <summary>
+    ''' A stored task of the master list with a start date, shown in the list.
+    ''' </summary>
+    Private Function StoredTask(ByVal name As String, ByVal start As Date) As Global.TaskPilot.Task
+        Dim t As New Global.TaskPilot.Task
+        t.LoadingExisting = True
+        t.Name = name
+        t.Created = start
+        t.StartDate = start
+        t.LoadingExisting = False
+        Global.TaskPilot.DB4.Instance.Save(t)
+        Return t
+    End Function
+
+    ''' <summary>
+    ''' The task list's Calendar tab on the master list, once the list has moved into its tabs.
+    ''' </summary>
+    Private Sub ShowCalendar()
+        _List.LoadFolder(New Global.TaskPilot.SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
+        Dim waited As Date = Date.Now
+        Do While _List.tabMain.Parent Is Nothing OrElse Not _List.tabMain.Visible
+            If Date.Now > waited.AddSeconds(10) Then Exit Do
+            System.Windows.Forms.Application.DoEvents()
+            System.Threading.Thread.Sleep(20)
+        Loop
+        _List.tabMain.SelectedTabPage = _List.tabCalendar
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' What left clicks on the calendar select, clicking every 6 pixels across and down within the
+    ''' bounds given: the subjects of the appointments hit and the days of the cells hit (a click
+    ''' beside every cell leaves the selection as it was).
+    ''' </summary>
+    Private Sub ClickAlong(ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer, ByVal subjects As ArrayList, ByVal days As ArrayList)
+        Dim cal As DevExpress.XtraScheduler.SchedulerControl = _List.cal
+        cal.Refresh()
+        Dim mouseDown As MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For y As Integer = Math.Max(1, top) To Math.Min(bottom, cal.Height - 2) Step 6
+            For x As Integer = Math.Max(1, left) To Math.Min(right, cal.Width - 2) Step 6
+                Dim before As Object = cal.SelectedInterval
+                mouseDown.Invoke(cal, New Object() {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, x, y, 0)})
+                If cal.SelectedAppointments.Count > 0 Then
+                    If Not subjects.Contains(cal.SelectedAppointments(0).Subject) Then subjects.Add(cal.SelectedAppointments(0).Subject)
+                ElseIf cal.SelectedInterval IsNot before AndAlso Not days.Contains(cal.SelectedInterval.Start.Date) Then
+                    days.Add(cal.SelectedInterval.Start.Date)
+                End If
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The days of the week of the cells that clicks within the bounds reach.
+    ''' </summary>
+    Private Function WeekdaysAlong(ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer) As ArrayList
+        Dim days As New ArrayList
+        ClickAlong(left, top, right, bottom, New ArrayList, days)
+        Dim list As New ArrayList
+        For Each d As Date In days
+            If Not list.Contains(d.DayOfWeek) Then list.Add(d.DayOfWeek)
+        Next
+        list.Sort()
+        Return list
+    End Function
+
+    ''' <summary>
+    ''' The editor that a tool bar among the control's children shows for the bar item of this hint.
+    ''' </summary>
+    Private Shared Function ShownCombo(ByVal parent As System.Windows.Forms.Control, ByVal hint As String) As System.Windows.Forms.ComboBox
+        For Each c As System.Windows.Forms.Control In parent.Controls
+            Dim strip As System.Windows.Forms.ToolStrip = TryCast(c, System.Windows.Forms.ToolStrip)
+            If strip IsNot Nothing Then
+                For Each i As System.Windows.Forms.ToolStripItem In strip.Items
+                    If TypeOf i Is System.Windows.Forms.ToolStripControlHost AndAlso i.ToolTipText = hint Then Return CType(CType(i, System.Windows.Forms.ToolStripControlHost).Control, System.Windows.Forms.ComboBox)
+                Next
+            End If
+            Dim found As System.Windows.Forms.ComboBox = ShownCombo(c, hint)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+#End Region
+
+    ''' <summary>
+    ''' Jobs 23 and 38: Change Icon of the folder tree and of the task list opens a popup that
+    ''' shows the whole icon picker, not the strip of its designer size.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job23_38_IconPopupsShowTheWholePicker()
+        For Each pair As Object() In New Object()() {New Object() {_Tree, "changeIconMenu", "iconPicker2"}, New Object() {_List, "menuChangeIcon", "iconPicker1"}}
+            Dim item As DevExpress.XtraBars.BarButtonItem = CType(Member(pair(0), CStr(pair(1))), DevExpress.XtraBars.BarButtonItem)
+            Dim picker As System.Windows.Forms.Control = CType(Member(pair(0), CStr(pair(2))), System.Windows.Forms.Control)
+            ' What a click on the menu entry does.
+            item.DropDownControl.ShowPopup(item.Manager, _Window.PointToScreen(New System.Drawing.Point(250, 50)))
+            System.Windows.Forms.Application.DoEvents()
+            Dim popup As System.Windows.Forms.Form = picker.FindForm()
+            Assert.AreNotSame(_Window, popup, CStr(pair(1)) & " opens a popup of its own")
+            Dim shown As System.Drawing.Rectangle = popup.RectangleToClient(picker.RectangleToScreen(picker.ClientRectangle))
+            Assert.IsTrue(popup.ClientRectangle.Contains(shown), CStr(pair(1)) & ": the picker " & shown.ToString() & " lies within the popup " & popup.ClientRectangle.ToString())
+            item.DropDownControl.HidePopup()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Job 39: the tool bar's Category combo lists the categories of a database opened after the
+    ''' list was made, and the one picked in it is the focused task's category.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job39_ToolbarComboListsAndAssignsTheCategories()
+        Dim errands As New Global.TaskPilot.Category
+        errands.UID = Guid.NewGuid().ToString()
+        errands.Title = "Errands"
+        errands.CatType = Global.TaskPilot.eCategoryType.Category
+        Global.TaskPilot.DB4.Instance.Save(errands)
+        Global.TaskPilot.CategoryManager.Reset()
+        StoredTask("Task", Date.Today)
+        _List.DatabaseChanged(True)
+        _List.LoadFolder(New Global.TaskPilot.SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
+        _List.FocusTask(CType(_List.Tasks(0), Global.TaskPilot.Task))
+        System.Windows.Forms.Application.DoEvents()
+
+        ' The combo the tool bar shows for the item.
+        Dim combo As System.Windows.Forms.ComboBox = ShownCombo(_List, "Category Combo")
+        Assert.IsNotNull(combo, "the tool bar shows the Category combo")
+        Dim texts As New ArrayList
+        For Each o As Object In combo.Items
+            texts.Add(o.ToString())
+        Next
+        Assert.AreEqual("-None-, Errands, Custom...", String.Join(", ", CType(texts.ToArray(GetType(String)), String())))
+
+        combo.SelectedIndex = texts.IndexOf("Errands")
+        Assert.AreEqual(errands.UID, CType(_List.Tasks(0), Global.TaskPilot.Task).CategoryUID)
+    End Sub
+
+    ''' <summary>
+    ''' Job 52: two all-day tasks of one day are both in the day view, each where a click reaches
+    ''' it; a new day count shows that many days at once.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_DayViewShowsEachTaskOfADayAndANewDayCountAtOnce()
+        StoredTask("First", Date.Today)
+        StoredTask("Second", Date.Today)
+        ShowCalendar()
+        _List.cboCalViewType.SelectedIndex = 0
+        _List.cal.GoToToday()
+        Dim subjects As New ArrayList
+        ClickAlong(0, 0, Integer.MaxValue, 120, subjects, New ArrayList)
+        subjects.Sort()
+        Assert.AreEqual("First, Second", String.Join(", ", CType(subjects.ToArray(GetType(String)), String())))
+
+        _List.spinDaysCount.Value = 3
+        Dim days As New ArrayList
+        ClickAlong(0, 150, Integer.MaxValue, 150, New ArrayList, days)
+        Assert.AreEqual(3, days.Count, "the day view shows three days")
+    End Sub
+
+    ''' <summary>
+    ''' Job 52: the month view shows the seven days of a week side by side; Compress Weekend puts
+    ''' Sunday beneath Saturday; without Show Weekend only the work days show.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_MonthViewFollowsTheWeekendOptions()
+        ShowCalendar()
+        _List.chkShowWeekend.Checked = True
+        _List.chkCompressWeekEnd.Checked = True
+        _List.chkCompressWeekEnd.Checked = False
+        _List.cboCalViewType.SelectedIndex = 2
+        Dim wide As Integer = Integer.MaxValue
+        Assert.AreEqual(7, WeekdaysAlong(0, 25, wide, 25).Count, "a week's seven days side by side")
+
+        _List.chkCompressWeekEnd.Checked = True
+        Assert.AreEqual(6, WeekdaysAlong(0, 25, wide, 25).Count, "six columns")
+        Assert.AreEqual(New DayOfWeek() {DayOfWeek.Sunday, DayOfWeek.Saturday}, WeekdaysAlong(_List.cal.Width - 10, 0, _List.cal.Width - 10, wide).ToArray(), "the last column holds Saturday and Sunday")
+
+        _List.chkShowWeekend.Checked = False
+        Assert.AreEqual(New DayOfWeek() {DayOfWeek.Monday, DayOfWeek.Tuesday, DayOfWeek.Wednesday, DayOfWeek.Thursday, DayOfWeek.Friday}, WeekdaysAlong(0, 0, wide, wide).ToArray(), "only the work days")
+    End Sub
+
+End Class
