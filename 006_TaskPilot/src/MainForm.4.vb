@@ -91,8 +91,9 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Every two seconds: counts the minutes since the last backup (DataManager.Backup resets the
-    ''' count) and backs the open database up when DB_BACKUP_INTERVAL minutes have passed. A
-    ''' backup waits while a command or dialog holds CancelReminderPopup.
+    ''' count) and backs the open database up when DB_BACKUP_INTERVAL minutes have passed and it
+    ''' changed since (DB4 sets DB_Backup_Trigger on every write). A backup waits while a command
+    ''' or dialog holds CancelReminderPopup.
     ''' </summary>
     Private Sub tmrDBBackup_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrDBBackup.Elapsed
         If Not Me.IsHandleCreated OrElse Me.InvokeRequired OrElse IsClosing Then Exit Sub
@@ -101,14 +102,12 @@ Partial Public Class MainForm
         If DateTime.Now.Minute <> GlobalVariables.DB_CurrentBackupMinute Then
             GlobalVariables.DB_CurrentBackupMinute = DateTime.Now.Minute
             GlobalVariables.DB_Backup_Counter += 1
-            If GlobalVariables.DB_Backup_Counter >= Options.DB_BACKUP_INTERVAL Then GlobalVariables.DB_Backup_Trigger = True
         End If
 
-        If GlobalVariables.DB_Backup_Trigger AndAlso Not GlobalVariables.CancelReminderPopup Then
+        If GlobalVariables.DB_Backup_Trigger AndAlso GlobalVariables.DB_Backup_Counter >= Options.DB_BACKUP_INTERVAL AndAlso Not GlobalVariables.CancelReminderPopup Then
             If DataManager.Instance.Backup() Is Nothing Then
                 ' No backup folder or a failed copy: the next try waits a whole interval again.
                 GlobalVariables.DB_Backup_Counter = 0
-                GlobalVariables.DB_Backup_Trigger = False
             End If
         End If
     End Sub

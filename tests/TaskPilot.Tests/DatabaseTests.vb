@@ -672,6 +672,7 @@ Public Class DatabaseMainWindowTests
 
     <TearDown()> _
     Public Sub CloseWindow()
+        [Global].applicationSettings("DB_BACKUP_ENABLED") = False
         Try
             _Window.Close()
             _Window.Dispose()
@@ -854,6 +855,46 @@ Public Class DatabaseMainWindowTests
         Assert.AreEqual(1, exported)
         Assert.AreEqual(1, imported)
         Assert.AreEqual(DevExpress.XtraBars.BarItemVisibility.Always, _Window.BarButtonItem11.Visibility)
+    End Sub
+
+    ''' <summary>
+    ''' Backups on, as File > Backup/Restore's OK leaves them: in the settings, which every form
+    ''' reads into the options as it is made.
+    ''' </summary>
+    Private Shared Sub TurnBackupsOn(ByVal folder As String, ByVal interval As Integer, ByVal count As Integer)
+        Directory.CreateDirectory(folder)
+        [Global].applicationSettings("DB_BACKUP_FOLDER_PATH") = folder
+        [Global].applicationSettings("DB_BACKUP_ENABLED") = True
+        [Global].applicationSettings("DB_BACKUP_INTERVAL") = interval
+        [Global].applicationSettings("DB_BACKUP_COUNT") = count
+        Options.Load()
+    End Sub
+
+    ''' <summary>
+    ''' The backup timer (tmrDBBackup) backs a change up only once the interval has passed since the
+    ''' last backup.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job10_TheTimerBacksAChangeUpWhenTheIntervalHasPassed()
+        Dim file As String = _Data.PathOf("Timed.tpt")
+        _Data.MakeDatabase(file, "Timed", "Folder", "Task")
+        Dim backups As String = _Data.PathOf("Backups")
+        TurnBackupsOn(backups, 2, 5)
+        _Window.OpenDatabase(file)
+        ' A backup made now (File > Backup/Restore's or the start's) starts the count.
+        Assert.IsNotNull(DataManager.Instance.Backup())
+        Dim setFolder As String = Path.Combine(backups, "Timed")
+
+        Dim tick As Reflection.MethodInfo = GetType(MainForm).GetMethod("tmrDBBackup_Elapsed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        DB4.Instance.Save(DatabaseFixture.NewTask("Changed", Nothing))
+        tick.Invoke(_Window, New Object() {Nothing, Nothing})
+        Assert.AreEqual(1, Directory.GetFiles(setFolder).Length, "a change was backed up before the interval passed")
+        ' Two minutes pass: the timer sees the minute change twice.
+        For minute As Integer = 1 To 2
+            GlobalVariables.DB_CurrentBackupMinute = -1
+            tick.Invoke(_Window, New Object() {Nothing, Nothing})
+        Next
+        Assert.AreEqual(2, Directory.GetFiles(setFolder).Length, "no backup when the interval had passed")
     End Sub
 
 End Class
