@@ -63,6 +63,9 @@ Partial Public Class MainForm
             ' being swapped.
             GlobalVariables.DB_DISABLE_SHRINKING = True
             dbPath = DB4.Instance.FileName
+            ' The chosen file is read first: the backup below deletes the oldest file of a full set,
+            ' which with one backup kept is the very file chosen.
+            Dim restoreData As Byte() = File.ReadAllBytes(restorePath)
             ' The backup is taken while the database is still open, before CloseDatabase, so
             ' there is a copy of the current file to put back if the restore fails after the
             ' delete.
@@ -76,12 +79,11 @@ Partial Public Class MainForm
             restoringBackup = False
             restoredFromBkup = True
 
-            ' File.Copy without overwrite throws if the target exists, so the old file has to
-            ' be deleted first. If the copy fails, restoredFromBkup is still True and the
-            ' catch copies the backup taken above back into dbPath.
-            File.Copy(restorePath, dbPath)
-            restoredFromBkup = False
+            ' If the write or the open of the restored file fails, restoredFromBkup is still True
+            ' and the catch copies the backup taken above back into dbPath and opens it.
+            File.WriteAllBytes(dbPath, restoreData)
             OpenDatabase(dbPath)
+            restoredFromBkup = False
         Catch ex As Exception
             Helper.HideMessage()
             ShowMessageDialog("Unable to restore from backup. Opening last database.", "TaskPilot Info", MessageBoxIcon.Information, MessageBoxButtons.OK, False, False, False, Nothing, False)
@@ -90,7 +92,8 @@ Partial Public Class MainForm
             If restoringBackup Then
                 OpenDatabase(dbPath)
             ElseIf restoredFromBkup Then
-                File.Copy(bkup, dbPath)
+                File.Copy(bkup, dbPath, True)
+                OpenDatabase(dbPath)
             End If
         Finally
             ' Shrinking is turned off for the whole restore and is always turned back on here,

@@ -459,7 +459,7 @@ Public Class DatabaseJobTests
         CollectionAssert.AreEqual(New String() {"Current later", "Later task", "Remote later", "Remote task", "Shared task"}, DatabaseFixture.TaskNames(remote))
     End Sub
 
-    Private Shared Function NamesInOpenDatabase() As ArrayList
+    Friend Shared Function NamesInOpenDatabase() As ArrayList
         Dim names As New ArrayList
         For Each t As Task In DB4.Instance.GetItems(GetType(Task))
             names.Add(t.Name)
@@ -895,6 +895,44 @@ Public Class DatabaseMainWindowTests
             tick.Invoke(_Window, New Object() {Nothing, Nothing})
         Next
         Assert.AreEqual(2, Directory.GetFiles(setFolder).Length, "no backup when the interval had passed")
+    End Sub
+
+    ''' <summary>
+    ''' Restore to Current of the only backup (one kept, the default) brings its tasks back; a
+    ''' backup that fails to open leaves the database as it was, open again.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job12_RestoreOfTheOnlyBackupWorksAndAFailureReopens()
+        Dim file As String = _Data.PathOf("Only.tpt")
+        _Data.MakeDatabase(file, "Only", "Folder", "Task")
+        Dim backups As String = _Data.PathOf("Backups")
+        TurnBackupsOn(backups, 30, 1)
+        _Window.OpenDatabase(file)
+        Assert.IsNotNull(DataManager.Instance.Backup())
+        Dim setFolder As String = Path.Combine(backups, "Only")
+        DB4.Instance.Save(DatabaseFixture.NewTask("After the backup", Nothing))
+        Dim handler As Reflection.MethodInfo = GetType(MainForm).GetMethod("RestoreDatabaseHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        Using answers As New DialogAnswers
+            answers.AddOK()
+            handler.Invoke(_Window, New Object() {Directory.GetFiles(setFolder)(0)})
+            Assert.AreEqual(1, answers.Pending, "the restore failed")
+        End Using
+        Assert.IsTrue(DataManager.Instance.Opened, "the restored database is not open")
+        CollectionAssert.AreEqual(New String() {"Task"}, DatabaseJobTests.NamesInOpenDatabase())
+
+        ' A backup that is no database: the message, then the database as it was, open.
+        DB4.Instance.Save(DatabaseFixture.NewTask("Kept", Nothing))
+        Dim broken As String = Directory.GetFiles(setFolder)(0)
+        System.IO.File.WriteAllText(broken, "no database")
+        Using answers As New DialogAnswers
+            answers.AddOK()
+            handler.Invoke(_Window, New Object() {broken})
+            Assert.AreEqual(0, answers.Pending, "no failure message")
+        End Using
+        Assert.IsTrue(DataManager.Instance.Opened, "the database was not opened again")
+        Assert.AreEqual(file, DB4.Instance.FileName)
+        CollectionAssert.AreEqual(New String() {"Kept", "Task"}, DatabaseJobTests.NamesInOpenDatabase())
     End Sub
 
 End Class
