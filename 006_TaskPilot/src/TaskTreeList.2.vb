@@ -112,6 +112,8 @@ Partial Public Class TaskTreeList
         AddHandler MainForm.TasksViewUnCompleted, AddressOf TasksViewUnCompletedHandler
         AddHandler MainForm.TasksExportOutlook, AddressOf TasksExportOutlookHandler
         AddHandler MainForm.TasksImportOutlook, AddressOf TasksImportOutlookHandler
+        AddHandler MainForm.TaskReportSimple, AddressOf PrintList
+        AddHandler MainForm.TaskReportDetailed, AddressOf PrintList
         AddHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
         AddHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
         AddHandler TaskManager.TaskUpdatedFromEditForm, AddressOf TaskUpdatedFromEditFormHandler
@@ -153,6 +155,8 @@ Partial Public Class TaskTreeList
         RemoveHandler MainForm.TasksViewUnCompleted, AddressOf TasksViewUnCompletedHandler
         RemoveHandler MainForm.TasksExportOutlook, AddressOf TasksExportOutlookHandler
         RemoveHandler MainForm.TasksImportOutlook, AddressOf TasksImportOutlookHandler
+        RemoveHandler MainForm.TaskReportSimple, AddressOf PrintList
+        RemoveHandler MainForm.TaskReportDetailed, AddressOf PrintList
         RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
         RemoveHandler CategoryManager.CategoriesUpdated, AddressOf CategoriesUpdatedHandler
         RemoveHandler TaskManager.TaskUpdatedFromEditForm, AddressOf TaskUpdatedFromEditFormHandler

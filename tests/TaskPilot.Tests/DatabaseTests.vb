@@ -935,4 +935,24 @@ Public Class DatabaseMainWindowTests
         CollectionAssert.AreEqual(New String() {"Kept", "Task"}, DatabaseJobTests.NamesInOpenDatabase())
     End Sub
 
+    ''' <summary>File > Print (as Ctrl+P and the main tool bar's Print) previews the task list shown.</summary>
+    <Test()> _
+    Public Sub Job13_FilePrintPreviewsTheListShown()
+        Dim file As String = _Data.PathOf("Print.tpt")
+        _Data.MakeDatabase(file, "Print", "Printed folder", "Printed task")
+        _Window.OpenDatabase(file)
+        Dim folder As Project = CType(DB4.Instance.GetItems(GetType(Project))(0), Project)
+        Dim tree As DevExpress.XtraTreeList.TreeList = _Window.projectTree1.treeList1
+        tree.FocusedNode = tree.FindNodeByKeyID(folder.UID)
+        DatabaseFixture.Pump(200)
+
+        Click(_Window.menuReportsTasksSimple)
+        Dim preview As Form = Nothing
+        For Each f As Form In Application.OpenForms
+            If f.Text.Contains("Printed folder") AndAlso f.Visible Then preview = f
+        Next
+        Assert.IsNotNull(preview, "no preview")
+        preview.Close()
+    End Sub
+
 End Class
