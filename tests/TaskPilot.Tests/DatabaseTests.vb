@@ -459,7 +459,7 @@ Public Class DatabaseJobTests
         CollectionAssert.AreEqual(New String() {"Current later", "Later task", "Remote later", "Remote task", "Shared task"}, DatabaseFixture.TaskNames(remote))
     End Sub
 
-    Private Shared Function NamesInOpenDatabase() As ArrayList
+    Friend Shared Function NamesInOpenDatabase() As ArrayList
         Dim names As New ArrayList
         For Each t As Task In DB4.Instance.GetItems(GetType(Task))
             names.Add(t.Name)
@@ -672,6 +672,7 @@ Public Class DatabaseMainWindowTests
 
     <TearDown()> _
     Public Sub CloseWindow()
+        [Global].applicationSettings("DB_BACKUP_ENABLED") = False
         Try
             _Window.Close()
             _Window.Dispose()
@@ -854,6 +855,104 @@ Public Class DatabaseMainWindowTests
         Assert.AreEqual(1, exported)
         Assert.AreEqual(1, imported)
         Assert.AreEqual(DevExpress.XtraBars.BarItemVisibility.Always, _Window.BarButtonItem11.Visibility)
+    End Sub
+
+    ''' <summary>
+    ''' Backups on, as File > Backup/Restore's OK leaves them: in the settings, which every form
+    ''' reads into the options as it is made.
+    ''' </summary>
+    Private Shared Sub TurnBackupsOn(ByVal folder As String, ByVal interval As Integer, ByVal count As Integer)
+        Directory.CreateDirectory(folder)
+        [Global].applicationSettings("DB_BACKUP_FOLDER_PATH") = folder
+        [Global].applicationSettings("DB_BACKUP_ENABLED") = True
+        [Global].applicationSettings("DB_BACKUP_INTERVAL") = interval
+        [Global].applicationSettings("DB_BACKUP_COUNT") = count
+        Options.Load()
+    End Sub
+
+    ''' <summary>
+    ''' The backup timer (tmrDBBackup) backs a change up only once the interval has passed since the
+    ''' last backup.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job10_TheTimerBacksAChangeUpWhenTheIntervalHasPassed()
+        Dim file As String = _Data.PathOf("Timed.tpt")
+        _Data.MakeDatabase(file, "Timed", "Folder", "Task")
+        Dim backups As String = _Data.PathOf("Backups")
+        TurnBackupsOn(backups, 2, 5)
+        _Window.OpenDatabase(file)
+        ' A backup made now (File > Backup/Restore's or the start's) starts the count.
+        Assert.IsNotNull(DataManager.Instance.Backup())
+        Dim setFolder As String = Path.Combine(backups, "Timed")
+
+        Dim tick As Reflection.MethodInfo = GetType(MainForm).GetMethod("tmrDBBackup_Elapsed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        DB4.Instance.Save(DatabaseFixture.NewTask("Changed", Nothing))
+        tick.Invoke(_Window, New Object() {Nothing, Nothing})
+        Assert.AreEqual(1, Directory.GetFiles(setFolder).Length, "a change was backed up before the interval passed")
+        ' Two minutes pass: the timer sees the minute change twice.
+        For minute As Integer = 1 To 2
+            GlobalVariables.DB_CurrentBackupMinute = -1
+            tick.Invoke(_Window, New Object() {Nothing, Nothing})
+        Next
+        Assert.AreEqual(2, Directory.GetFiles(setFolder).Length, "no backup when the interval had passed")
+    End Sub
+
+    ''' <summary>
+    ''' Restore to Current of the only backup (one kept, the default) brings its tasks back; a
+    ''' backup that fails to open leaves the database as it was, open again.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job12_RestoreOfTheOnlyBackupWorksAndAFailureReopens()
+        Dim file As String = _Data.PathOf("Only.tpt")
+        _Data.MakeDatabase(file, "Only", "Folder", "Task")
+        Dim backups As String = _Data.PathOf("Backups")
+        TurnBackupsOn(backups, 30, 1)
+        _Window.OpenDatabase(file)
+        Assert.IsNotNull(DataManager.Instance.Backup())
+        Dim setFolder As String = Path.Combine(backups, "Only")
+        DB4.Instance.Save(DatabaseFixture.NewTask("After the backup", Nothing))
+        Dim handler As Reflection.MethodInfo = GetType(MainForm).GetMethod("RestoreDatabaseHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        Using answers As New DialogAnswers
+            answers.AddOK()
+            handler.Invoke(_Window, New Object() {Directory.GetFiles(setFolder)(0)})
+            Assert.AreEqual(1, answers.Pending, "the restore failed")
+        End Using
+        Assert.IsTrue(DataManager.Instance.Opened, "the restored database is not open")
+        CollectionAssert.AreEqual(New String() {"Task"}, DatabaseJobTests.NamesInOpenDatabase())
+
+        ' A backup that is no database: the message, then the database as it was, open.
+        DB4.Instance.Save(DatabaseFixture.NewTask("Kept", Nothing))
+        Dim broken As String = Directory.GetFiles(setFolder)(0)
+        System.IO.File.WriteAllText(broken, "no database")
+        Using answers As New DialogAnswers
+            answers.AddOK()
+            handler.Invoke(_Window, New Object() {broken})
+            Assert.AreEqual(0, answers.Pending, "no failure message")
+        End Using
+        Assert.IsTrue(DataManager.Instance.Opened, "the database was not opened again")
+        Assert.AreEqual(file, DB4.Instance.FileName)
+        CollectionAssert.AreEqual(New String() {"Kept", "Task"}, DatabaseJobTests.NamesInOpenDatabase())
+    End Sub
+
+    ''' <summary>File > Print (as Ctrl+P and the main tool bar's Print) previews the task list shown.</summary>
+    <Test()> _
+    Public Sub Job13_FilePrintPreviewsTheListShown()
+        Dim file As String = _Data.PathOf("Print.tpt")
+        _Data.MakeDatabase(file, "Print", "Printed folder", "Printed task")
+        _Window.OpenDatabase(file)
+        Dim folder As Project = CType(DB4.Instance.GetItems(GetType(Project))(0), Project)
+        Dim tree As DevExpress.XtraTreeList.TreeList = _Window.projectTree1.treeList1
+        tree.FocusedNode = tree.FindNodeByKeyID(folder.UID)
+        DatabaseFixture.Pump(200)
+
+        Click(_Window.menuReportsTasksSimple)
+        Dim preview As Form = Nothing
+        For Each f As Form In Application.OpenForms
+            If f.Text.Contains("Printed folder") AndAlso f.Visible Then preview = f
+        Next
+        Assert.IsNotNull(preview, "no preview")
+        preview.Close()
     End Sub
 
 End Class
