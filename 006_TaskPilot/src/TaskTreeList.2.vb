@@ -876,6 +876,8 @@ Partial Public Class TaskTreeList
         End If
         If TypeOf dueDate Is Date AndAlso CType(dueDate, Date) <> Date.MinValue Then item.DueDate = CType(dueDate, Date)
         item.Save()
+        ' The folder tree counts the new task, as after the Task Editor's save.
+        TaskManager.TaskChangedHandler()
         GlobalVariables.TasksUpdated = True
         If _Datasource IsNot Nothing AndAlso Not _Datasource Is tc AndAlso Not _Datasource Is _tasks Then BindTasks(_tasks)
         treeList1.RefreshDataSource()
@@ -891,7 +893,10 @@ Partial Public Class TaskTreeList
         txtQuickAdd.Focus()
     End Sub
 
-    Private Sub txtQuickAdd_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQuickAdd.Enter
+    ''' <summary>
+    ''' The hint goes when the box gets the keyboard, also when its window gets it back (no Enter).
+    ''' </summary>
+    Private Sub txtQuickAdd_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQuickAdd.Enter, txtQuickAdd.GotFocus
         If IsQuickAddHint() Then
             _LoadingCombo = True
             txtQuickAdd.Text = String.Empty
@@ -1332,9 +1337,8 @@ Partial Public Class TaskTreeList
         If t Is Nothing OrElse Not t.IsRecurring Then Return
         Dim newTask As Task = t.CreateNextRecurringTask()
         If newTask Is Nothing Then Return
-        treeList1.RefreshDataSource()
-        FocusTask(newTask)
-        UpdateCounts()
+        ' Shown as a task saved in the editor: a view lists it once reloaded.
+        AfterEdit(newTask)
     End Sub
 
 #End Region
@@ -2840,15 +2844,35 @@ Partial Public Class TaskTreeList
     End Sub
 
     ''' <summary>
-    ''' The calendar shows the listed tasks from their start to their completion.
+    ''' The tasks listed under Unspecified Tasks.
+    ''' </summary>
+    Private lstUnspecifiedTasks As New DevExpress.XtraEditors.ListBoxControl With {.Dock = DockStyle.Fill, .DisplayMember = "Name"}
+
+    ''' <summary>
+    ''' The calendar shows the listed tasks from their start to their completion; those with no
+    ''' start date, which it cannot place, are listed under Unspecified Tasks.
     ''' </summary>
     Private Sub LoadCalendar()
         If _DisableCalView Then Return
         calStorage.Appointments.DataSource = _Datasource
+        ' The tasks are read again, as their dates may have changed since the calendar was shown.
+        calStorage.RefreshData()
         ' The first time it is shown, the calendar opens on today rather than on the day its
-        ' designer saved.
-        If _CalendarCounter = 0 Then cal.GoToToday()
+        ' designer saved, and the weekend boxes say what the month view starts with.
+        If _CalendarCounter = 0 Then
+            cal.GoToToday()
+            chkShowWeekend.Checked = True
+            chkCompressWeekEnd.Checked = True
+            groupControl1.Controls.Add(lstUnspecifiedTasks)
+        End If
         _CalendarCounter += 1
+        Dim unplaced As New ArrayList
+        If _Datasource IsNot Nothing Then
+            For Each t As Task In _Datasource
+                If t.StartDate = Date.MinValue Then unplaced.Add(t)
+            Next
+        End If
+        lstUnspecifiedTasks.DataSource = unplaced
         SetCalendarView()
     End Sub
 

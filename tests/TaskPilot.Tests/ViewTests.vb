@@ -4,7 +4,8 @@
 ''' system tree and the calendar tab. Each view is loaded through the task list's own LoadFolder,
 ''' which runs DB4's query for the folder's type, on nine tasks made in the test with different
 ''' due, start, completion and creation dates, priorities, owners and statuses; each list must
-''' hold exactly the tasks that match. The list sits on a shown window (xvfb-run).
+''' hold exactly the tasks that match. On the same list: the quick-add box (job 29) and Create
+''' Next Recurring Task in a view (job 43). The list sits on a shown window (xvfb-run).
 ''' </summary>
 <TestFixture(), Apartment(System.Threading.ApartmentState.STA)> _
 Public Class ViewTests
@@ -248,6 +249,153 @@ Public Class ViewTests
         ' A folder chosen while the calendar is shown replaces its appointments.
         _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
         Assert.AreEqual("Done on time, Loose, Loose due soon", Subjects(storage.Appointments.Items))
+    End Sub
+
+    ''' <summary>
+    ''' The Calendar tab, once the list has moved into the Tree View tab beside it.
+    ''' </summary>
+    Private Sub ShowCalendar()
+        Dim waited As Date = Date.Now
+        Do While Not _List.tabMain.IsHandleCreated AndAlso Date.Now < waited.AddSeconds(10)
+            System.Windows.Forms.Application.DoEvents()
+            System.Threading.Thread.Sleep(20)
+        Loop
+        _List.tabMain.SelectedTabPage = _List.tabCalendar
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Job 52: the tasks that the calendar cannot place, having no start date, are listed under
+    ''' Unspecified Tasks beside it.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_CalendarListsTheTasksItCannotPlace()
+        _List.LoadFolder(_Folder)
+        ShowCalendar()
+        Assert.AreEqual("Due in 20 days, Due in 40 days, Due today, Overdue", Unspecified())
+
+        ' Given a start date, a task leaves the list for its day when the calendar is shown again.
+        For Each t As Task In _List.Tasks
+            If t.Name = "Overdue" Then t.StartDate = Date.Today.AddDays(9)
+        Next
+        _List.tabMain.SelectedTabPage = _List.tabTreeView
+        ShowCalendar()
+        Assert.AreEqual("Due in 20 days, Due in 40 days, Due today", Unspecified())
+        Assert.AreEqual("Overdue", Subjects(_List.calStorage.GetAppointments(Date.Today.AddDays(9), Date.Today.AddDays(10))))
+    End Sub
+
+    ''' <summary>
+    ''' The names listed under Unspecified Tasks, sorted.
+    ''' </summary>
+    Private Function Unspecified() As String
+        Dim shown As New ArrayList
+        For Each c As System.Windows.Forms.Control In _List.groupControl1.Controls
+            Dim box As System.Windows.Forms.ListBox = TryCast(c, System.Windows.Forms.ListBox)
+            If box IsNot Nothing AndAlso box.Visible Then
+                For Each item As Object In box.Items
+                    shown.Add(box.GetItemText(item))
+                Next
+            End If
+        Next
+        shown.Sort()
+        Return String.Join(", ", CType(shown.ToArray(GetType(String)), String()))
+    End Function
+
+    ''' <summary>
+    ''' Job 52: the month view's Show Weekend and Compress Weekend boxes say what the view does.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_WeekendBoxesAgreeWithTheMonthView()
+        ShowCalendar()
+        _List.cboCalViewType.SelectedIndex = 2
+        Assert.AreEqual(_List.cal.Views.MonthView.ShowWeekend, _List.chkShowWeekend.Checked, "Show Weekend")
+        Assert.AreEqual(_List.cal.Views.MonthView.CompressWeekend, _List.chkCompressWeekEnd.Checked, "Compress Weekend")
+    End Sub
+
+    ''' <summary>
+    ''' Types a subject into the quick-add box and presses Enter there.
+    ''' </summary>
+    Private Sub QuickAddByKeyboard(ByVal subject As String)
+        _List.txtQuickAdd.AppendText(subject)
+        GetType(System.Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_List.txtQuickAdd, New Object() {New System.Windows.Forms.KeyPressEventArgs(ChrW(13))})
+    End Sub
+
+    ''' <summary>
+    ''' Job 29: the list reloaded (a database opened) while a dialog has the keyboard puts the hint
+    ''' back into the quick-add box; when the box has the keyboard again, what is typed there is
+    ''' the new task's whole subject.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job29_QuickAddHintNeverJoinsTheSubject()
+        _List.LoadFolder(_Folder)
+        _List.txtQuickAdd.Focus()
+        System.Windows.Forms.Application.DoEvents()
+        Dim dialog As New System.Windows.Forms.Form
+        Dim field As New System.Windows.Forms.TextBox
+        dialog.Controls.Add(field)
+        Try
+            dialog.Show()
+            field.Focus()
+            System.Windows.Forms.Application.DoEvents()
+            _List.LoadFolder(_Folder)
+        Finally
+            dialog.Dispose()
+        End Try
+        _List.txtQuickAdd.Focus()
+        System.Windows.Forms.Application.DoEvents()
+        QuickAddByKeyboard("Exit task")
+        Assert.AreEqual("Exit task", _List.SelectedTask.Name)
+    End Sub
+
+    ''' <summary>
+    ''' Job 29: a quick-added task makes the folder tree draw its folders' task counts again, as the Task
+    ''' Editor's save of a new task does.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job29_QuickAddRedrawsTheFolderCounts()
+        Dim tree As New ProjectTree
+        Try
+            ' The tree has its window, as on screen.
+            Dim created As IntPtr = tree.treeList1.Handle
+            _List.LoadFolder(_Folder)
+            _List.txtQuickAdd.Focus()
+            System.Windows.Forms.Application.DoEvents()
+            Dim redrawn As Boolean = False
+            AddHandler tree.treeList1.Invalidated, Sub(sender As Object, e As System.Windows.Forms.InvalidateEventArgs) redrawn = True
+            QuickAddByKeyboard("Added in the box")
+            Assert.AreEqual("Added in the box", _List.SelectedTask.Name)
+            Assert.IsTrue(redrawn, "the folder tree draws its counts again")
+        Finally
+            tree.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Job 43: Create Next Recurring Task while All Tasks is shown lists the new occurrence in it.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job43_NextRecurringTaskShowsInTheShownView()
+        Dim t As Task = StoredTask("Water the plants", _Folder.UID, Date.Today.AddDays(2), Date.MinValue, Date.Today, 0)
+        Dim info As New RecurringInfo
+        info.RecurrenceType = eRecurrenceType.Daily
+        info.Range = eRecurrenceRange.NoEndDate
+        info.StartDate = Date.Today.AddDays(2)
+        info.Daily = New DailyRecurring
+        info.Daily.IsXamountOfDays = True
+        info.Daily.Interval = 7
+        t.RecurrenceInfo = info
+        t.Save()
+        _List.LoadFolder(New SpecialProject(Nothing, "All Tasks", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks))
+        For Each x As Task In _List.Tasks
+            If x.Name = "Water the plants" Then _List.FocusTask(x)
+        Next
+        System.Windows.Forms.Application.DoEvents()
+        _List.popupCreateNextRecurringTask.PerformClick()
+        Dim listed As Integer = 0
+        For Each x As Task In _List.Tasks
+            If x.Name = "Water the plants" Then listed += 1
+        Next
+        Assert.AreEqual(2, listed)
     End Sub
 
     ''' <summary>
