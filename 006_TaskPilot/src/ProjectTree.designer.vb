@@ -83,6 +83,8 @@ Partial Class ProjectTree
         Me.SetStyle(ControlStyles.DoubleBuffer Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint, True)
         Me.UpdateStyles()
         SetButtons()
+        ' The saved colours and font are loaded: from here on a change is the user's.
+        _Loading = False
     End Sub
 
     'UserControl overrides dispose to clean up the component list.

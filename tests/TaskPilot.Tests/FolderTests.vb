@@ -365,5 +365,37 @@ Public Class FolderTests
 
 #End Region
 
+#Region " Folder list properties "
+
+    ''' <summary>
+    ''' Jobs 22 and 24: in Folder List Properties, choosing the other sort order offers Apply, which
+    ''' sorts the tree by it; a colour chosen in the drop-downs colours the tree and is kept.
+    ''' </summary>
+    <Test()> _
+    Public Sub FolderListPropertiesTakeTheChosenSortAndColours()
+        Dim appSettings As Global.TaskPilot.AppSettings = Global.TaskPilot.Settings.Values()
+        Dim backColor As Object = appSettings.DefaultItem("FOLDERS_DATABASE_BACKCOLOR", System.Drawing.Color.Empty)
+        Dim fontColor As Object = appSettings.DefaultItem("FOLDERS_PROJECTS_FONTCOLOR", System.Drawing.Color.Empty)
+        Dim apply As DevExpress.XtraEditors.SimpleButton = CType(Member(_Tree, "cmdApplySorting"), DevExpress.XtraEditors.SimpleButton)
+        Try
+            CType(Member(_Tree, "optSortAlpha"), DevExpress.XtraEditors.CheckEdit).Checked = True
+            Assert.IsTrue(apply.Enabled, "Apply is not offered")
+            ' The popup is not on screen, so its button's click is raised as a click would.
+            GetType(System.Windows.Forms.Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(apply, New Object() {EventArgs.Empty})
+            Assert.AreEqual(Global.TaskPilot.eProjectSortType.Alpha, _Tree.SortType)
+
+            CType(Member(_Tree, "colorPropFolders"), DevExpress.XtraEditors.ColorEdit).Color = System.Drawing.Color.Khaki
+            CType(Member(_Tree, "colorFontColorProjects"), DevExpress.XtraEditors.ColorEdit).Color = System.Drawing.Color.Navy
+            Assert.AreEqual(System.Drawing.Color.Khaki, _Tree.treeList1.Appearance.Empty.BackColor)
+            Assert.AreEqual(System.Drawing.Color.Navy, _Tree.treeList1.Appearance.Row.ForeColor)
+            Assert.AreEqual(System.Drawing.Color.Khaki, appSettings("FOLDERS_DATABASE_BACKCOLOR"))
+            Assert.AreEqual(System.Drawing.Color.Navy, appSettings("FOLDERS_PROJECTS_FONTCOLOR"))
+        Finally
+            appSettings("FOLDERS_DATABASE_BACKCOLOR") = backColor
+            appSettings("FOLDERS_PROJECTS_FONTCOLOR") = fontColor
+        End Try
+    End Sub
+
+#End Region
 
 End Class
