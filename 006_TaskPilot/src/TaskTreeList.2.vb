@@ -2951,6 +2951,14 @@ Partial Public Class TaskTreeList
         ViewDateRange(dateNavigator1.SelectionStart, dateNavigator1.SelectionEnd)
     End Sub
 
+    ''' <summary>
+    ''' The days picked in the navigator become the days of its scheduler, whose selection moves
+    ''' to them: while the panel is open, their tasks are listed at once.
+    ''' </summary>
+    Private Sub _ReminderDates_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _ReminderDates.SelectionChanged
+        If dockDateRange.Visible Then ViewDateRange(_ReminderDates.ActiveView.VisibleIntervals.Start, _ReminderDates.ActiveView.VisibleIntervals.End.AddDays(-1))
+    End Sub
+
     Public Sub ViewDateRange(ByVal startDate As Date, ByVal endDate As Date)
         If endDate < startDate Then
             Dim d As Date = startDate

@@ -398,4 +398,66 @@ Public Class FolderTests
 
 #End Region
 
+#Region " Date Range panel "
+
+    ''' <summary>
+    ''' Job 49: a day picked in the Date Range panel's navigator, as the mouse picks it, lists the
+    ''' tasks due that day at once.
+    ''' </summary>
+    <Test()> _
+    Public Sub ADayPickedInTheDateRangePanelListsItsTasks()
+        Dim folder As Global.TaskPilot.Project = NewRootFolder("Dated")
+        For Each due As Date In New Date() {Date.Today, Date.Today.AddDays(1)}
+            Dim t As New Global.TaskPilot.Task
+            t.Name = "Due " & due.ToShortDateString
+            t.Created = Date.Now
+            t.DueDate = due
+            t.FolderUID = folder.UID
+            folder.Tasks.AddExisting(t)
+            t.Save()
+        Next
+
+        Dim window As New System.Windows.Forms.Form
+        Dim list As New Global.TaskPilot.TaskTreeList
+        window.Size = New System.Drawing.Size(900, 600)
+        list.Dock = System.Windows.Forms.DockStyle.Fill
+        window.Controls.Add(list)
+        Try
+            window.Show()
+            list.ShowDateRange(True)
+            System.Windows.Forms.Application.DoEvents()
+            For Each day As Date In New Date() {Date.Today.AddDays(1), Date.Today}
+                PickDay(list.dateNavigator1, day)
+                Assert.IsNotNull(list.CurrentFolder, "the pick listed nothing")
+                Assert.AreEqual(QUAVELOR.TaskPilotPlugin.eSpecialFolderType.DateRange_DueDate, list.CurrentFolder.SpecialFoldterType)
+                Assert.AreEqual(1, list.Tasks.Count)
+                Assert.AreEqual("Due " & day.ToShortDateString, list.Tasks(0).Name)
+            Next
+        Finally
+            window.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A click on the navigator's cell of the day.
+    ''' </summary>
+    Private Shared Sub PickDay(ByVal navigator As DevExpress.XtraScheduler.DateNavigator, ByVal day As Date)
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim cellAt As MethodInfo = GetType(DevExpress.XtraEditors.Controls.DateControl).GetMethod("CellAt", flags)
+        For y As Integer = 0 To navigator.Height - 1 Step 3
+            For x As Integer = 0 To navigator.Width - 1 Step 3
+                Dim cell As Object = cellAt.Invoke(navigator, New Object() {New System.Drawing.Point(x, y)})
+                If cell IsNot Nothing AndAlso CDate(cell.GetType().GetProperty("Date").GetValue(cell, Nothing)) = day Then
+                    Dim click As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, x, y, 0)
+                    GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(navigator, New Object() {click})
+                    GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", flags).Invoke(navigator, New Object() {click})
+                    Return
+                End If
+            Next
+        Next
+        Assert.Fail("the navigator shows no cell for " & day.ToShortDateString)
+    End Sub
+
+#End Region
+
 End Class

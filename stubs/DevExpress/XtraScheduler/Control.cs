@@ -105,9 +105,10 @@ namespace DevExpress.XtraScheduler {
 		protected virtual TimeIntervalCollection CreateTimeIntervalCollection() { return new DayIntervalCollection(); }
 		protected internal virtual TimeInterval CalcVisibleInterval(DateTime date) { return new TimeInterval(date.Date, DateTimeHelper.DaySpan); }
 		protected virtual bool ShouldRecalc() { return true; }
-		/// <summary>A change of the visible days is reported by the control when this is its active view.</summary>
+		/// <summary>A change of the visible days is reported by the control when this is its active view; the selection
+		/// moves to the first of them, at its time of day.</summary>
 		protected virtual void OnVisibleIntervalsChanged(object sender, EventArgs e) {
-			if (control != null && control.ActiveView == this) control.RaiseVisibleIntervalChanged();
+			if (control != null && control.ActiveView == this) { control.RaiseVisibleIntervalChanged(); SetSelection(new TimeInterval(VisibleStart + SelectedInterval.Start.TimeOfDay, SelectedInterval.Duration), SelectedResource); }
 			LayoutChanged();
 		}
 		protected internal virtual void GotoMoreButtonDate(MoreButton more) { GotoTimeInterval(more.Interval); }
@@ -124,7 +125,7 @@ namespace DevExpress.XtraScheduler {
 		}
 		protected internal void UpdateLayout() { LayoutChanged(); }
 		public void LayoutChanged() { if (control != null && !IsLoading && ShouldRecalc()) control.Invalidate(); }
-		protected internal void SetSelection(TimeInterval interval, Resource resource) { SelectedInterval = interval; SelectedResource = resource ?? Resource.Empty; LayoutChanged(); }
+		protected internal void SetSelection(TimeInterval interval, Resource resource) { SelectedInterval = interval; SelectedResource = resource ?? Resource.Empty; LayoutChanged(); if (control != null) control.RaiseSelectionChanged(); }
 		public void SelectAppointment(Appointment apt) { ChangeAppointmentSelection(apt); GotoTimeInterval(apt.Interval); }
 		protected internal void ChangeAppointmentSelection(Appointment apt) { ViewInfo.SelectedAppointments.Clear(); ViewInfo.SelectedAppointments.Add(apt); LayoutChanged(); }
 		protected internal void AddAppointmentSelection(Appointment apt) { ViewInfo.SelectedAppointments.Add(apt); LayoutChanged(); }
@@ -223,7 +224,7 @@ namespace DevExpress.XtraScheduler {
 		Hashtable inputHandlers = new Hashtable();
 		SchedulerControlContextMenuHelper menuHelper;
 		SchedulerEditController editController;
-		public event EventHandler StorageChanged, ActiveViewChanged, VisibleIntervalChanged;
+		public event EventHandler StorageChanged, ActiveViewChanged, VisibleIntervalChanged, SelectionChanged;
 		public event CustomDrawObjectEventHandler CustomDrawAppointment, CustomDrawDayViewAllDayArea;
 		public event AppointmentImagesEventHandler InitAppointmentImages;
 		public SchedulerControl() {
@@ -305,6 +306,7 @@ namespace DevExpress.XtraScheduler {
 		void OnAppointmentsChanged(object sender, PersistentObjectsEventArgs e) { Invalidate(); }
 		void OnStorageReloaded(object sender, EventArgs e) { Invalidate(); }
 		internal void RaiseVisibleIntervalChanged() { if (VisibleIntervalChanged != null) VisibleIntervalChanged(this, EventArgs.Empty); }
+		internal void RaiseSelectionChanged() { if (SelectionChanged != null) SelectionChanged(this, EventArgs.Empty); }
 		internal InputHandler InputHandlerFor(SchedulerViewBase view) { InputHandler h = (InputHandler)inputHandlers[view]; if (h == null) inputHandlers[view] = h = new InputHandler(view); return h; }
 		public void GoToToday() { Start = DateTime.Today; }
 		protected override void Dispose(bool disposing) {
