@@ -562,8 +562,8 @@ Public Class ApplicationOptions
     Private Sub LoadLayout(ByVal layoutName As String)
         Dim sPath As String
 
-        ' The list name maps back to "<name>.xml", e.g. item "Blue" loads layouts\Blue.xml.
-        sPath = IO.Path.Combine(([Global].appInfo.Path & "layouts\"), layoutName & ".xml")
+        ' The list name maps back to "<name>.xml", e.g. item "Blue" loads Layouts\Blue.xml.
+        sPath = IO.Path.Combine(([Global].appInfo.Path & "Layouts\"), layoutName & ".xml")
         treeListTaskStyles.Appearance.RestoreLayoutFromXml(sPath)
 
     End Sub

@@ -570,6 +570,7 @@ Imports System.Drawing
     Public ReadOnly Property Folder() As String
         Get
             If FolderUID Is Nothing OrElse FolderUID = "2C2FDB4D-CBB6-4cda-A048-A7CCC9102988" Then Return "Master List"
+            If CBool([Global].applicationSettings.DefaultItem("SHOW_FULL_FOLDER_PATH", True)) Then Return FolderPath
             Return FolderName
         End Get
     End Property

@@ -269,6 +269,72 @@ Public Class ToolsAndHelpTests
     End Sub
 
     ''' <summary>
+    ''' Job 67: "Show full Folder path" decides whether the task list's Folder column shows where
+    ''' the task's folder sits or its name alone. Appearance > Tasks offers the styles shipped
+    ''' beside the program: the one chosen shows in the preview and, applied, is chosen again the
+    ''' next time the options open.
+    ''' </summary>
+    <Test()> _
+    Public Sub FullFolderPathAndTaskStylesTakeEffect()
+        Dim mainWindow As MainForm = StartMainWindow()
+        Try
+            Dim tree As ProjectTree = mainWindow.projectTree1
+            tree.NewRoot()
+            tree.treeList1.CloseEditor()
+            tree.SelectedProject.Name = "Work"
+            tree.NewSubfolder()
+            tree.treeList1.CloseEditor()
+            Dim q3 As Project = tree.SelectedProject
+            q3.Name = "Q3"
+            Dim t As New Task
+            t.Name = "Plan"
+            t.Created = Date.Now
+            t.FolderUID = q3.UID
+            q3.Tasks.AddExisting(t)
+            t.Save()
+            Dim list As TaskTreeList = mainWindow.WorkArea1.taskTreeList1
+            list.LoadFolder(q3)
+
+            Dim frm As ApplicationOptions
+            For Each full As Boolean In New Boolean() {False, True}
+                frm = New ApplicationOptions
+                frm.Show()
+                frm.chkFullFolderPath.Checked = full
+                frm.cmdOK.PerformClick()
+                frm.Dispose()
+                Assert.AreEqual(If(full, "Work > Q3", "Q3"), list.treeList1.Nodes(0).GetDisplayText(list.treeListFolder))
+            Next
+
+            ' Appearance > Tasks, picked in the navigation bar.
+            frm = New ApplicationOptions
+            frm.Show()
+            For Each group As TreeNode In frm.NavBarControl1.Nodes
+                For Each node As TreeNode In group.Nodes
+                    If CType(node.Tag, DevExpress.XtraNavBar.NavBarItemLink).Item Is frm.navAppearanceTasks Then frm.NavBarControl1.SelectedNode = node
+                Next
+            Next
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.NavBarControl1, New Object() {New KeyEventArgs(Keys.Enter)})
+            Assert.IsTrue(frm.cmdApplyStyle.Visible, "the Tasks page is shown")
+            CollectionAssert.AreEqual(New String() {"Blue", "Default"}, frm.listStyles.Items)
+            frm.listStyles.SelectedItem = "Blue"
+            Assert.AreEqual(Drawing.Color.AliceBlue, frm.treeListTaskStyles.Appearance.Row.BackColor)
+            frm.cmdApplyStyle.PerformClick()
+            frm.cmdOK.PerformClick()
+            frm.Dispose()
+            frm = New ApplicationOptions
+            frm.Show()
+            Assert.AreEqual("Blue", frm.listStyles.SelectedItem)
+            Assert.AreEqual(Drawing.Color.AliceBlue, frm.treeListTaskStyles.Appearance.Row.BackColor)
+            frm.listStyles.SelectedItem = "Default"
+            Assert.AreEqual(Drawing.SystemColors.Window, frm.treeListTaskStyles.Appearance.Row.BackColor)
+            frm.Dispose()
+        Finally
+            mainWindow.Close()
+            mainWindow.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 68: a skin picked in the options reaches the main window, every open form and the
     ''' plug-ins, Cancel takes it back, OK keeps it for the next start; View > Toolbar Captions
     ''' shows or hides the captions of the system tool bar and is kept.
