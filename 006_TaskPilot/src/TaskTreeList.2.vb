@@ -2188,6 +2188,8 @@ Partial Public Class TaskTreeList
     Private Sub OptionsChangedHandler()
         InPlaceEditing = TaskManager.Instance.InlineEditing
         treeList1.OptionsView.EnableAppearanceEvenRow = TaskManager.Instance.AlternatingRows
+        ' The style chosen in Options is a file of the Layouts folder; none leaves the list as it is.
+        treeList1.Appearance.RestoreLayoutFromXml(IO.Path.Combine([Global].appInfo.Path & "Layouts", TaskManager.Instance.AppearanceStyle & ".xml"))
         treeList1.Invalidate()
     End Sub
 
@@ -2669,6 +2671,7 @@ Partial Public Class TaskTreeList
                 _FontColor = Color.FromArgb(CInt(fore))
                 colorFontColor.Color = _FontColor
             End If
+            OptionsChangedHandler()
             ApplyListColors()
             Dim font As Object = _App.DefaultItem("TASKS_FONT", "")
             If font IsNot Nothing AndAlso font.ToString.Length <> 0 Then

@@ -271,8 +271,8 @@ Public Class ToolsAndHelpTests
     ''' <summary>
     ''' Job 67: "Show full Folder path" decides whether the task list's Folder column shows where
     ''' the task's folder sits or its name alone. Appearance > Tasks offers the styles shipped
-    ''' beside the program: the one chosen shows in the preview and, applied, is chosen again the
-    ''' next time the options open.
+    ''' beside the program: the one chosen shows in the preview and, applied, in the task list, and
+    ''' is chosen again the next time the options open.
     ''' </summary>
     <Test()> _
     Public Sub FullFolderPathAndTaskStylesTakeEffect()
@@ -321,6 +321,7 @@ Public Class ToolsAndHelpTests
             frm.cmdApplyStyle.PerformClick()
             frm.cmdOK.PerformClick()
             frm.Dispose()
+            Assert.AreEqual(Drawing.Color.AliceBlue, list.treeList1.Appearance.Row.BackColor, "the task list takes the style")
             frm = New ApplicationOptions
             frm.Show()
             Assert.AreEqual("Blue", frm.listStyles.SelectedItem)
