@@ -169,15 +169,20 @@ namespace DevExpress.XtraEditors {
 			if(q.Cancel) return;
 			Control content = GetPopupContent();
 			if(content == null) return;
-			dropDown = new ToolStripDropDown { AutoClose = true, Padding = Padding.Empty };
-			ToolStripControlHost hostItem = new ToolStripControlHost(content) { AutoSize = false, Size = content.Size, Margin = Padding.Empty, Padding = Padding.Empty };
+			// A host item disposes what it hosts, and Mono leaves a hosted control where it stood: the
+			// content sits at the origin of a holder of its own, which goes with the drop-down.
+			Panel holder = new Panel { Size = content.Size };
+			content.Location = Point.Empty;
+			holder.Controls.Add(content);
+			dropDown = new PopupDropDown { AutoClose = true, Padding = Padding.Empty };
+			ToolStripControlHost hostItem = new ToolStripControlHost(holder) { AutoSize = false, Size = content.Size, Margin = Padding.Empty, Padding = Padding.Empty };
 			dropDown.Items.Add(hostItem);
 			closeMode = PopupCloseMode.Normal;
 			dropDown.Closing += OnDropDownClosing;
 			dropDown.Closed += delegate {
 				ToolStripDropDown d = dropDown;
 				dropDown = null;
-				hostItem.Dispose();
+				holder.Controls.Remove(content);
 				OnPopupClosed(content);
 				object value = GetPopupValue();
 				if(closeMode != PopupCloseMode.Cancel && !Equals(value, EditValue)) EditValue = value;
@@ -192,6 +197,14 @@ namespace DevExpress.XtraEditors {
 		void Close(PopupCloseMode mode) { if(!IsPopupOpen) return; closeMode = mode; dropDown.Close(ToolStripDropDownCloseReason.CloseCalled); }
 		public void ClosePopup() { Close(PopupCloseMode.Normal); }
 		protected override void Dispose(bool disposing) { if(disposing && dropDown != null) dropDown.Dispose(); base.Dispose(disposing); }
+		/// <summary>
+		/// A drop-down that lets go of the keyboard however it closes. Closed by Close (as the program
+		/// closes popups from inside their content), Mono's stays the keyboard's owner, so the next
+		/// click went to the closed drop-down, and once it was disposed, ended the program.
+		/// </summary>
+		sealed class PopupDropDown : ToolStripDropDown {
+			protected override void OnClosed(ToolStripDropDownClosedEventArgs e) { base.OnClosed(e); ProcessDialogKey(Keys.Escape); }
+		}
 	}
 
 	/// <summary>A panel that a PopupContainerEdit shows as its popup; it goes back to its place when the popup closes.</summary>
@@ -208,6 +221,7 @@ namespace DevExpress.XtraEditors {
 	/// <summary>An editor whose popup is a PopupContainerControl placed elsewhere on the form.</summary>
 	public class PopupContainerEdit : PopupBaseEdit {
 		Control homeParent;
+		Point homeLocation;
 		public override string EditorTypeName { get { return "PopupContainerEdit"; } }
 		protected override RepositoryItem CreateDefaultProperties() { return new RepositoryItemPopupContainerEdit(); }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
@@ -217,12 +231,14 @@ namespace DevExpress.XtraEditors {
 			if(c == null) return null;
 			c.OwnerEdit = this;
 			homeParent = c.Parent;
+			homeLocation = c.Location;
 			if(homeParent != null) homeParent.Controls.Remove(c);
 			if(c.Width < Width) c.Width = Width;
 			return c;
 		}
 		protected override void OnPopupClosed(Control content) {
 			content.Visible = false;
+			content.Location = homeLocation;
 			if(homeParent != null && !homeParent.IsDisposed) homeParent.Controls.Add(content);
 			homeParent = null;
 		}
