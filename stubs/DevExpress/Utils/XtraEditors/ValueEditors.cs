@@ -80,10 +80,18 @@ namespace DevExpress.XtraEditors {
 			base.OnSelectedIndexChanged(e);
 			Properties.RaiseSelectedIndexChanged(e);
 		}
+		/// <summary>
+		/// The chosen item's text, else the value's, whatever the items are. Set, it chooses the item
+		/// of that text, or else becomes the value (a list-only box included).
+		/// </summary>
+		public override string Text {
+			get { return SelectedIndex < 0 && editValue != null ? PropertiesCore.GetDisplayText(editValue) : base.Text; }
+			set { base.Text = value; if(!syncing && SelectedIndex < 0) EditValue = value; }
+		}
 		/// <summary>Text typed into an editable combo box that matches no item becomes the value.</summary>
 		protected override void OnTextChanged(EventArgs e) {
 			if(!syncing && DropDownStyle == ComboBoxStyle.DropDown && SelectedIndex < 0 && Focused) {
-				object old = editValue, v = Text;
+				object old = editValue, v = base.Text;
 				if(!EditorHelper.ChangeValue(PropertiesCore, old, ref v, x => editValue = x)) { ShowValue(old); return; }
 			}
 			base.OnTextChanged(e);
@@ -150,7 +158,7 @@ namespace DevExpress.XtraEditors {
 				if(img != null) e.Graphics.DrawImage(img, x, e.Bounds.Y + (e.Bounds.Height - sz.Height) / 2, sz.Width, sz.Height);
 				if(!sz.IsEmpty) x += sz.Width + 3;
 				TextRenderer.DrawText(e.Graphics, Convert.ToString(Items[e.Index]), e.Font, new Rectangle(x, e.Bounds.Y, e.Bounds.Right - x, e.Bounds.Height), e.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
-			}
+			} else if(e.Index < 0) TextRenderer.DrawText(e.Graphics, Text, e.Font, e.Bounds, e.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
 			e.DrawFocusRectangle();
 			base.OnDrawItem(e);
 		}
