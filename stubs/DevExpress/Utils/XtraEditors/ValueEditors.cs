@@ -239,7 +239,23 @@ namespace DevExpress.XtraEditors {
 			Format = DateTimePickerFormat.Custom;
 			host = new EditorButtonsHost(this, b => b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown || b.Kind == ButtonPredefines.Down, OnEditorButtonClick) { ReservedWidth = SystemInformation.VerticalScrollBarWidth + 2 };
 			ApplyProperties();
+			FitCalendarFont();
 		}
+		/// <summary>
+		/// Mono's drop-down calendar draws a day only if its line fits the day's cell, which is as
+		/// tall as the font's Height: the calendar takes the largest size, from the editor's down, that fits.
+		/// </summary>
+		void FitCalendarFont() {
+			using(Bitmap b = new Bitmap(1, 1)) using(Graphics g = Graphics.FromImage(b)) using(StringFormat f = new StringFormat(StringFormat.GenericTypographic)) {
+				f.FormatFlags |= StringFormatFlags.MeasureTrailingSpaces | StringFormatFlags.NoWrap;
+				for(float size = Font.SizeInPoints; size > 1; size -= 0.25f) {
+					Font c = new Font(Font.FontFamily, size, Font.Style);
+					if(g.MeasureString("30", c, PointF.Empty, f).Height <= c.Height) { CalendarFont = c; return; }
+					c.Dispose();
+				}
+			}
+		}
+		protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitCalendarFont(); }
 		public virtual string EditorTypeName { get { return "DateEdit"; } }
 		protected RepositoryItem PropertiesCore { get { return properties ?? (properties = EditorSettings.Create(this, EditorTypeName, CreateDefaultProperties)); } }
 		protected virtual RepositoryItem CreateDefaultProperties() { return new RepositoryItemDateEdit(); }
@@ -285,6 +301,7 @@ namespace DevExpress.XtraEditors {
 					CustomFormat = DisplayPattern;
 				} else CustomFormat = " ";
 			} finally { syncing = false; }
+			Invalidate(); // Mono's picker redraws on a new date, not on a new format
 		}
 		protected override void OnValueChanged(EventArgs e) {
 			if(!syncing) {
@@ -292,6 +309,15 @@ namespace DevExpress.XtraEditors {
 				if(PropertiesCore.ReadOnly || !EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
 			}
 			base.OnValueChanged(e);
+		}
+		/// <summary>
+		/// Mono's picker changes a part of the date (by arrow keys or digits) only once one is chosen,
+		/// which only a click did: entering the editor chooses the first part, as the arrow key Right
+		/// does, so the keys work when it is reached from the keyboard (a click still chooses its own).
+		/// </summary>
+		protected override void OnEnter(EventArgs e) {
+			base.OnEnter(e);
+			if(CustomFormat != " ") base.OnKeyDown(new KeyEventArgs(Keys.Right));
 		}
 		/// <summary>Delete clears the value when null input is allowed.</summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
