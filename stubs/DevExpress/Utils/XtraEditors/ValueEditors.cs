@@ -434,6 +434,7 @@ namespace DevExpress.XtraEditors {
 	public class RadioGroup : Panel, BaseEdit, IEditorSettingsOwner {
 		RepositoryItem properties;
 		int selectedIndex = -1;
+		object pendingValue;
 		bool syncing;
 		public RadioGroup() { BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D; ApplyProperties(); }
 		public virtual string EditorTypeName { get { return "RadioGroup"; } }
@@ -450,7 +451,7 @@ namespace DevExpress.XtraEditors {
 		[Bindable(true)]
 		public object EditValue {
 			get { return selectedIndex >= 0 && selectedIndex < Properties.Items.Count ? Properties.Items[selectedIndex].Value : null; }
-			set { SelectedIndex = Properties.Items.GetItemIndexByValue(value); }
+			set { SelectedIndex = Properties.Items.GetItemIndexByValue(value); pendingValue = selectedIndex < 0 ? value : null; }
 		}
 		[Browsable(false)]
 		public int SelectedIndex {
@@ -492,6 +493,8 @@ namespace DevExpress.XtraEditors {
 				Controls.Add(rb);
 			}
 			if(selectedIndex >= Properties.Items.Count) selectedIndex = -1;
+			// A value set before its item was there (designer code sets EditValue first) is chosen once it is.
+			if(selectedIndex < 0) selectedIndex = Properties.Items.GetItemIndexByValue(pendingValue);
 			EditorHelper.ApplyAppearance(this, PropertiesCore.Appearance);
 			ShowSelection();
 			ResumeLayout(true);
