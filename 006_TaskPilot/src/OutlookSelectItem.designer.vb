@@ -44,7 +44,7 @@ Partial Class OutlookSelectItem
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblTaskSubject.Location = New System.Drawing.Point(25, 4)
         Me.lblTaskSubject.Name = "lblTaskSubject"
-        Me.lblTaskSubject.Size = New System.Drawing.Size(507, 13)
+        Me.lblTaskSubject.Size = New System.Drawing.Size(507, 14)
         Me.lblTaskSubject.TabIndex = 1
         Me.lblTaskSubject.Text = "Task Name"
         '

@@ -102,6 +102,14 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get; private set; }
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public AppearanceObject Appearance { get; private set; }
+		/// <summary>
+		/// The window keeps the client size its designer gave: Mono reckons the frame of a dialog with
+		/// neither caption text nor control box as a bare border, then draws it a caption, which took
+		/// the caption's height from the client area and cut off the buttons at its foot.
+		/// </summary>
+		protected override void CreateHandle() { designedClientSize = ClientSize; base.CreateHandle(); }
+		protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); if(ClientSize != designedClientSize) Size += designedClientSize - ClientSize; }
+		Size designedClientSize;
 	}
 
 	/// <summary>A user control carrying a look-and-feel.</summary>
