@@ -3,6 +3,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 using DevExpress.Utils;
 using DevExpress.XtraEditors.Controls;
@@ -123,6 +124,25 @@ namespace DevExpress.XtraEditors {
 				else { right -= b.Width; b.SetBounds(right, 0, b.Width, h); }
 				b.BringToFront();
 			}
+			MoveTextPast(left);
+		}
+		int textMargin, textMarginSet = -1;
+		/// <summary>
+		/// A text box's text starts after its left buttons. Mono's text box starts it at its document's
+		/// left margin, which nothing public sets (and which a new border style puts back).
+		/// </summary>
+		void MoveTextPast(int left) {
+			const BindingFlags hidden = BindingFlags.Instance | BindingFlags.NonPublic;
+			object document = owner is TextBoxBase ? typeof(TextBoxBase).GetField("document", hidden)?.GetValue(owner) : null;
+			FieldInfo margin = document?.GetType().GetField("left_margin", hidden);
+			if(margin == null) return;
+			int now = (int)margin.GetValue(document);
+			if(now != textMarginSet) textMargin = now;
+			textMarginSet = textMargin + left;
+			if(now == textMarginSet) return;
+			margin.SetValue(document, textMarginSet);
+			typeof(TextBoxBase).GetMethod("CalculateDocument", hidden)?.Invoke(owner, null);
+			owner.Invalidate();
 		}
 	}
 }
