@@ -80,10 +80,18 @@ namespace DevExpress.XtraEditors {
 			base.OnSelectedIndexChanged(e);
 			Properties.RaiseSelectedIndexChanged(e);
 		}
+		/// <summary>
+		/// The chosen item's text, else the value's, whatever the items are. Set, it chooses the item
+		/// of that text, or else becomes the value (a list-only box included).
+		/// </summary>
+		public override string Text {
+			get { return SelectedIndex < 0 && editValue != null ? PropertiesCore.GetDisplayText(editValue) : base.Text; }
+			set { base.Text = value; if(!syncing && SelectedIndex < 0) EditValue = value; }
+		}
 		/// <summary>Text typed into an editable combo box that matches no item becomes the value.</summary>
 		protected override void OnTextChanged(EventArgs e) {
 			if(!syncing && DropDownStyle == ComboBoxStyle.DropDown && SelectedIndex < 0 && Focused) {
-				object old = editValue, v = Text;
+				object old = editValue, v = base.Text;
 				if(!EditorHelper.ChangeValue(PropertiesCore, old, ref v, x => editValue = x)) { ShowValue(old); return; }
 			}
 			base.OnTextChanged(e);
@@ -150,7 +158,7 @@ namespace DevExpress.XtraEditors {
 				if(img != null) e.Graphics.DrawImage(img, x, e.Bounds.Y + (e.Bounds.Height - sz.Height) / 2, sz.Width, sz.Height);
 				if(!sz.IsEmpty) x += sz.Width + 3;
 				TextRenderer.DrawText(e.Graphics, Convert.ToString(Items[e.Index]), e.Font, new Rectangle(x, e.Bounds.Y, e.Bounds.Right - x, e.Bounds.Height), e.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
-			}
+			} else if(e.Index < 0) TextRenderer.DrawText(e.Graphics, Text, e.Font, e.Bounds, e.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
 			e.DrawFocusRectangle();
 			base.OnDrawItem(e);
 		}
@@ -231,7 +239,23 @@ namespace DevExpress.XtraEditors {
 			Format = DateTimePickerFormat.Custom;
 			host = new EditorButtonsHost(this, b => b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown || b.Kind == ButtonPredefines.Down, OnEditorButtonClick) { ReservedWidth = SystemInformation.VerticalScrollBarWidth + 2 };
 			ApplyProperties();
+			FitCalendarFont();
 		}
+		/// <summary>
+		/// Mono's drop-down calendar draws a day only if its line fits the day's cell, which is as
+		/// tall as the font's Height: the calendar takes the largest size, from the editor's down, that fits.
+		/// </summary>
+		void FitCalendarFont() {
+			using(Bitmap b = new Bitmap(1, 1)) using(Graphics g = Graphics.FromImage(b)) using(StringFormat f = new StringFormat(StringFormat.GenericTypographic)) {
+				f.FormatFlags |= StringFormatFlags.MeasureTrailingSpaces | StringFormatFlags.NoWrap;
+				for(float size = Font.SizeInPoints; size > 1; size -= 0.25f) {
+					Font c = new Font(Font.FontFamily, size, Font.Style);
+					if(g.MeasureString("30", c, PointF.Empty, f).Height <= c.Height) { CalendarFont = c; return; }
+					c.Dispose();
+				}
+			}
+		}
+		protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitCalendarFont(); }
 		public virtual string EditorTypeName { get { return "DateEdit"; } }
 		protected RepositoryItem PropertiesCore { get { return properties ?? (properties = EditorSettings.Create(this, EditorTypeName, CreateDefaultProperties)); } }
 		protected virtual RepositoryItem CreateDefaultProperties() { return new RepositoryItemDateEdit(); }
@@ -277,6 +301,7 @@ namespace DevExpress.XtraEditors {
 					CustomFormat = DisplayPattern;
 				} else CustomFormat = " ";
 			} finally { syncing = false; }
+			Invalidate(); // Mono's picker redraws on a new date, not on a new format
 		}
 		protected override void OnValueChanged(EventArgs e) {
 			if(!syncing) {
@@ -284,6 +309,15 @@ namespace DevExpress.XtraEditors {
 				if(PropertiesCore.ReadOnly || !EditorHelper.ChangeValue(PropertiesCore, old, ref v, ShowValue)) { ShowValue(old); return; }
 			}
 			base.OnValueChanged(e);
+		}
+		/// <summary>
+		/// Mono's picker changes a part of the date (by arrow keys or digits) only once one is chosen,
+		/// which only a click did: entering the editor chooses the first part, as the arrow key Right
+		/// does, so the keys work when it is reached from the keyboard (a click still chooses its own).
+		/// </summary>
+		protected override void OnEnter(EventArgs e) {
+			base.OnEnter(e);
+			if(CustomFormat != " ") base.OnKeyDown(new KeyEventArgs(Keys.Right));
 		}
 		/// <summary>Delete clears the value when null input is allowed.</summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
@@ -400,6 +434,7 @@ namespace DevExpress.XtraEditors {
 	public class RadioGroup : Panel, BaseEdit, IEditorSettingsOwner {
 		RepositoryItem properties;
 		int selectedIndex = -1;
+		object pendingValue;
 		bool syncing;
 		public RadioGroup() { BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D; ApplyProperties(); }
 		public virtual string EditorTypeName { get { return "RadioGroup"; } }
@@ -416,7 +451,7 @@ namespace DevExpress.XtraEditors {
 		[Bindable(true)]
 		public object EditValue {
 			get { return selectedIndex >= 0 && selectedIndex < Properties.Items.Count ? Properties.Items[selectedIndex].Value : null; }
-			set { SelectedIndex = Properties.Items.GetItemIndexByValue(value); }
+			set { SelectedIndex = Properties.Items.GetItemIndexByValue(value); pendingValue = selectedIndex < 0 ? value : null; }
 		}
 		[Browsable(false)]
 		public int SelectedIndex {
@@ -458,6 +493,8 @@ namespace DevExpress.XtraEditors {
 				Controls.Add(rb);
 			}
 			if(selectedIndex >= Properties.Items.Count) selectedIndex = -1;
+			// A value set before its item was there (designer code sets EditValue first) is chosen once it is.
+			if(selectedIndex < 0) selectedIndex = Properties.Items.GetItemIndexByValue(pendingValue);
 			EditorHelper.ApplyAppearance(this, PropertiesCore.Appearance);
 			ShowSelection();
 			ResumeLayout(true);
