@@ -305,16 +305,7 @@ Public Class ToolsAndHelpTests
                 Assert.AreEqual(If(full, "Work > Q3", "Q3"), list.treeList1.Nodes(0).GetDisplayText(list.treeListFolder))
             Next
 
-            ' Appearance > Tasks, picked in the navigation bar.
-            frm = New ApplicationOptions
-            frm.Show()
-            For Each group As TreeNode In frm.NavBarControl1.Nodes
-                For Each node As TreeNode In group.Nodes
-                    If CType(node.Tag, DevExpress.XtraNavBar.NavBarItemLink).Item Is frm.navAppearanceTasks Then frm.NavBarControl1.SelectedNode = node
-                Next
-            Next
-            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.NavBarControl1, New Object() {New KeyEventArgs(Keys.Enter)})
-            Assert.IsTrue(frm.cmdApplyStyle.Visible, "the Tasks page is shown")
+            frm = ShowTasksAppearance()
             CollectionAssert.AreEqual(New String() {"Blue", "Default"}, frm.listStyles.Items)
             frm.listStyles.SelectedItem = "Blue"
             Assert.AreEqual(Drawing.Color.AliceBlue, frm.treeListTaskStyles.Appearance.Row.BackColor)
@@ -322,9 +313,9 @@ Public Class ToolsAndHelpTests
             frm.cmdOK.PerformClick()
             frm.Dispose()
             Assert.AreEqual(Drawing.Color.AliceBlue, list.treeList1.Appearance.Row.BackColor, "the task list takes the style")
-            frm = New ApplicationOptions
-            frm.Show()
+            frm = ShowTasksAppearance()
             Assert.AreEqual("Blue", frm.listStyles.SelectedItem)
+            Assert.AreEqual(0, frm.listStyles.TopIndex, "the list shows its styles from the first")
             Assert.AreEqual(Drawing.Color.AliceBlue, frm.treeListTaskStyles.Appearance.Row.BackColor)
             frm.listStyles.SelectedItem = "Default"
             Assert.AreEqual(Drawing.SystemColors.Window, frm.treeListTaskStyles.Appearance.Row.BackColor)
@@ -334,6 +325,22 @@ Public Class ToolsAndHelpTests
             mainWindow.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The options, on Appearance > Tasks picked in the navigation bar.
+    ''' </summary>
+    Private Shared Function ShowTasksAppearance() As ApplicationOptions
+        Dim frm As New ApplicationOptions
+        frm.Show()
+        For Each group As TreeNode In frm.NavBarControl1.Nodes
+            For Each node As TreeNode In group.Nodes
+                If CType(node.Tag, DevExpress.XtraNavBar.NavBarItemLink).Item Is frm.navAppearanceTasks Then frm.NavBarControl1.SelectedNode = node
+            Next
+        Next
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.NavBarControl1, New Object() {New KeyEventArgs(Keys.Enter)})
+        Assert.IsTrue(frm.cmdApplyStyle.Visible, "the Tasks page is shown")
+        Return frm
+    End Function
 
     ''' <summary>
     ''' Job 68: a skin picked in the options reaches the main window, every open form and the

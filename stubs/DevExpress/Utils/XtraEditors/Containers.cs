@@ -139,6 +139,8 @@ namespace DevExpress.XtraEditors {
 		public UserLookAndFeel LookAndFeel { get; private set; }
 		public SortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; Sorted = value != SortOrder.None; } }
 		public new BorderStyles BorderStyle { get { return base.BorderStyle == System.Windows.Forms.BorderStyle.None ? BorderStyles.NoBorder : BorderStyles.Default; } set { base.BorderStyle = value == BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : System.Windows.Forms.BorderStyle.Fixed3D; } }
+		/// <summary>Grown to hold all its items, the list shows them from the first (Mono keeps the scroll of its smaller size).</summary>
+		protected override void OnSizeChanged(EventArgs e) { base.OnSizeChanged(e); if(Items.Count * ItemHeight <= ClientSize.Height) TopIndex = 0; }
 	}
 
 	/// <summary>A checked list box; a click or the space key on an item goes through OnChangeCheck.</summary>
