@@ -1937,44 +1937,37 @@ Partial Public Class TaskTreeList
     End Sub
 
     ''' <summary>
-    ''' The combos' buttons: "clear" empties the value of the selected tasks, "custom" edits the
-    ''' list.
+    ''' The combos' buttons, by their designer tags: "apply" gives the selected tasks the combo's
+    ''' value, "edit" edits the list.
     ''' </summary>
     Private Sub categoryToolbarCombo_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles categoryToolbarCombo.ButtonClick
-        CategoryComboButton(eCategoryType.Category, e)
+        CategoryComboButton(eCategoryType.Category, e, btnCategoryCombo.EditValue)
     End Sub
 
     Private Sub ownerToolbarCombo_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ownerToolbarCombo.ButtonClick
-        CategoryComboButton(eCategoryType.Owner, e)
+        CategoryComboButton(eCategoryType.Owner, e, btnOwnerCombo.EditValue)
     End Sub
 
     Private Sub statusToolbarCombo_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles statusToolbarCombo.ButtonClick
-        CategoryComboButton(eCategoryType.Status, e)
+        CategoryComboButton(eCategoryType.Status, e, btnStatusCombo.EditValue)
     End Sub
 
-    Private Sub CategoryComboButton(ByVal catType As eCategoryType, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs)
+    Private Sub CategoryComboButton(ByVal catType As eCategoryType, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs, ByVal value As Object)
         If e.Button.Tag Is Nothing Then Return
         Select Case CStr(e.Button.Tag)
-            Case "clear"
-                SetCategory(catType, Nothing)
-                LoadToolbarCombos(SelectedTask)
-            Case "custom"
+            Case "apply"
+                ApplyCategoryComboValue(catType, value)
+            Case "edit"
                 EditCategories(catType)
         End Select
     End Sub
 
     Private Sub priorityToolbarCombo_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles priorityToolbarCombo.ButtonClick
-        If e.Button.Tag IsNot Nothing AndAlso CStr(e.Button.Tag) = "clear" Then
-            SetPriority(ePriority.None)
-            LoadToolbarCombos(SelectedTask)
-        End If
+        If e.Button.Tag IsNot Nothing AndAlso CStr(e.Button.Tag) = "apply" Then btnPriorityCombo_EditValueChanged(sender, e)
     End Sub
 
     Private Sub percentToolbarCombo_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles percentToolbarCombo.ButtonClick
-        If e.Button.Tag IsNot Nothing AndAlso CStr(e.Button.Tag) = "clear" Then
-            SetPercent(0)
-            LoadToolbarCombos(SelectedTask)
-        End If
+        If e.Button.Tag IsNot Nothing AndAlso CStr(e.Button.Tag) = "apply" Then btnPercentCombo_EditValueChanged(sender, e)
     End Sub
 
 #End Region

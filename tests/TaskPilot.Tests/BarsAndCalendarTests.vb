@@ -172,7 +172,8 @@ Public Class BarsAndCalendarTests
 
     ''' <summary>
     ''' Job 39: the tool bar's Category combo lists the categories of a database opened after the
-    ''' list was made, and the one picked in it is the focused task's category.
+    ''' list was made, the one picked in it is the focused task's category, and its Apply button
+    ''' gives it to every selected task.
     ''' </summary>
     <Test()> _
     Public Sub Job39_ToolbarComboListsAndAssignsTheCategories()
@@ -183,9 +184,14 @@ Public Class BarsAndCalendarTests
         Global.TaskPilot.DB4.Instance.Save(errands)
         Global.TaskPilot.CategoryManager.Reset()
         StoredTask("Task", Date.Today)
+        StoredTask("Second", Date.Today)
         _List.DatabaseChanged(True)
         _List.LoadFolder(New Global.TaskPilot.SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
-        _List.FocusTask(CType(_List.Tasks(0), Global.TaskPilot.Task))
+        Dim first As Global.TaskPilot.Task = Nothing, second As Global.TaskPilot.Task = Nothing
+        For Each t As Global.TaskPilot.Task In _List.Tasks
+            If t.Name = "Task" Then first = t Else second = t
+        Next
+        _List.FocusTask(first)
         System.Windows.Forms.Application.DoEvents()
 
         ' The combo the tool bar shows for the item.
@@ -198,7 +204,16 @@ Public Class BarsAndCalendarTests
         Assert.AreEqual("-None-, Errands, Custom...", String.Join(", ", CType(texts.ToArray(GetType(String)), String())))
 
         combo.SelectedIndex = texts.IndexOf("Errands")
-        Assert.AreEqual(errands.UID, CType(_List.Tasks(0), Global.TaskPilot.Task).CategoryUID)
+        Assert.AreEqual(errands.UID, first.CategoryUID)
+        Assert.IsNull(second.CategoryUID)
+
+        ' The combo's Apply button gives its value to every selected task.
+        _List.treeList1.Selection.Add(_List.treeList1.FindNodeByKeyID(first.UID))
+        _List.treeList1.Selection.Add(_List.treeList1.FindNodeByKeyID(second.UID))
+        For Each b As System.Windows.Forms.Control In combo.Controls
+            If b.Text = "Apply" Then GetType(System.Windows.Forms.Button).GetMethod("OnClick", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(b, New Object() {EventArgs.Empty})
+        Next
+        Assert.AreEqual(errands.UID, second.CategoryUID, "Apply gives the selected tasks the category")
     End Sub
 
     ''' <summary>
