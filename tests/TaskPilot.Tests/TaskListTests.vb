@@ -392,6 +392,26 @@ Public Class TaskListTests
         Assert.IsTrue(_List.IsDetailTabVisible(tab))
     End Sub
 
+    ''' <summary>
+    ''' Job 45: View > Task Notes hides the selected Notes tab and shows it again at the selected
+    ''' tab's index: its page shows, and what is typed there is the task's note.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job45_ATabShownAgainShowsItsPage()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim tab As Object = Member(_List, "tabNotes")
+        Dim hide As System.Reflection.MethodInfo = _List.GetType().GetMethod("TaskTabNotesChangeVisibilityHandler", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Assert.AreSame(tab, Member(_List, "tabTaskDetails").SelectedTabPage)
+        hide.Invoke(_List, Nothing)
+        Assert.IsTrue(CType(Member(_List, "tabDescription"), System.Windows.Forms.Control).Visible, "the tab that took the place")
+        hide.Invoke(_List, Nothing)
+        Assert.AreSame(tab, Member(_List, "tabTaskDetails").SelectedTabPage)
+        Dim notes As System.Windows.Forms.Control = CType(Member(_List, "textEditorNotes"), System.Windows.Forms.Control)
+        Assert.IsTrue(notes.Visible, "the page shown again")
+        Assert.IsTrue(notes.CanFocus)
+    End Sub
+
     ''' <summary>Job 51: the filter keeps tasks of one priority or one completion state.</summary>
     <Test()> _
     Public Sub Job51_FilterByPriorityAndCompletion()

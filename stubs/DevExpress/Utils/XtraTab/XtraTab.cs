@@ -24,6 +24,15 @@ namespace DevExpress.XtraTab {
 			XtraTabPage p = e.Control as XtraTabPage;
 			if(p != null) p.ShowImage();
 		}
+		/// <summary>
+		/// Mono's TabControl leaves hidden a page that an insert or a removal brings to the selected
+		/// index (and TabPage.Visible does nothing there), so after each change of the pages the
+		/// selected page is shown and the others hidden.
+		/// </summary>
+		protected override void OnLayout(LayoutEventArgs e) {
+			base.OnLayout(e);
+			foreach(TabPage p in TabPages) { Control c = p; if(c.Visible != (p == SelectedTab)) c.Visible = p == SelectedTab; }
+		}
 		protected override void Dispose(bool disposing) { if(disposing && ImageList != null) ImageList.Dispose(); base.Dispose(disposing); }
 	}
 
