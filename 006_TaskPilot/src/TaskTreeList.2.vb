@@ -1444,8 +1444,12 @@ Partial Public Class TaskTreeList
         puGrid.ShowPopup(treeList1.PointToScreen(New Point(e.X, e.Y)))
     End Sub
 
+    ''' <summary>
+    ''' With in-place editing on a double-click edits the cell; off, it opens the Task Editor (the
+    ''' tree stays editable either way, for the check box column).
+    ''' </summary>
     Private Sub treeList1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treeList1.DoubleClick
-        If treeList1.OptionsBehavior.Editable Then Return
+        If _InPlaceEdit Then Return
         Dim hit As TreeListHitInfo = treeList1.CalcHitInfo(treeList1.PointToClient(Control.MousePosition))
         If hit.Node IsNot Nothing AndAlso hit.HitInfoType <> HitInfoType.Button Then EditTask()
     End Sub

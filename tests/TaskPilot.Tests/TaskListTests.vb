@@ -393,6 +393,42 @@ Public Class TaskListTests
     End Sub
 
     ''' <summary>
+    ''' Job 30: with in-place editing off, a double-click on a task opens the Task Editor; with it
+    ''' on, the double-click edits the cell and opens no editor.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job30_DoubleClickOpensTheTaskEditorWhenInPlaceEditingIsOff()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim tree As DevExpress.XtraTreeList.TreeList = _List.treeList1
+        System.Windows.Forms.Cursor.Position = tree.PointToScreen(New System.Drawing.Point(tree.Width \ 2, 28))
+        Assert.AreSame(tree.FocusedNode, tree.CalcHitInfo(tree.PointToClient(System.Windows.Forms.Cursor.Position)).Node)
+        Dim opened As Integer = 0
+        Dim timer As New System.Windows.Forms.Timer
+        timer.Interval = 50
+        AddHandler timer.Tick, Sub()
+                                   For Each f As System.Windows.Forms.Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                                       If TypeOf f Is Global.TaskPilot.TaskEditor AndAlso f.Visible Then
+                                           opened += 1
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Dim doubleClick As System.Reflection.MethodInfo = _List.GetType().GetMethod("treeList1_DoubleClick", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Try
+            _List.InPlaceEditing = False
+            doubleClick.Invoke(_List, New Object() {tree, EventArgs.Empty})
+            Assert.AreEqual(1, opened, "in-place editing off")
+            _List.InPlaceEditing = True
+            doubleClick.Invoke(_List, New Object() {tree, EventArgs.Empty})
+            Assert.AreEqual(1, opened, "in-place editing on")
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 45: View > Task Notes hides the selected Notes tab and shows it again at the selected
     ''' tab's index: its page shows, and what is typed there is the task's note.
     ''' </summary>
