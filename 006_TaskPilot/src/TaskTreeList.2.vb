@@ -39,6 +39,8 @@ Partial Public Class TaskTreeList
 
         ' Tasks are moved under another task by dragging them onto it.
         Me.treeList1.OptionsBehavior.DragNodes = True
+        ' Each task's icon has its place in the Subject cell (treeList1_CustomDrawNodeImages).
+        Me.treeList1.SelectImageList = Me.imgImageList1
 
         ' The detail tabs are shared, so the main window's View menu can show or hide them.
         GlobalVariables.TASK_TAB_Notes = Me.tabNotes
@@ -1037,6 +1039,7 @@ Partial Public Class TaskTreeList
                             t.Italic = False
                             t.BackColorValue = 0
                             t.ForeColorValue = 0
+                            t.CustomImage = Nothing
                         End Sub)
     End Sub
 
@@ -1057,6 +1060,20 @@ Partial Public Class TaskTreeList
 
     Public Sub SetIcon(ByVal image As Image)
         ForEachSelected(Sub(t) t.CustomImage = image)
+    End Sub
+
+    ''' <summary>
+    ''' The task's icon in its Subject cell, as the folder tree draws folder icons: its own image,
+    ''' else the database's default task image, else the program's.
+    ''' </summary>
+    Private Sub treeList1_CustomDrawNodeImages(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CustomDrawNodeImagesEventArgs) Handles treeList1.CustomDrawNodeImages
+        Dim t As Task = GetTask(e.Node)
+        If t Is Nothing Then Return
+        Dim img As Image = t.CustomImage
+        If img Is Nothing AndAlso GlobalVariables.DBSettings IsNot Nothing Then img = GlobalVariables.DBSettings.DefaultTaskImage
+        If img Is Nothing Then img = Images.TaskImage
+        If img IsNot Nothing Then e.Graphics.DrawImage(img, e.SelectImageLocation.X, e.SelectImageLocation.Y, 16, 16)
+        e.Handled = True
     End Sub
 
     ''' <summary>

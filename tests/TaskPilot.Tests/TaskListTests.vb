@@ -393,6 +393,42 @@ Public Class TaskListTests
     End Sub
 
     ''' <summary>
+    ''' Job 38: the icon chosen for a task is drawn in its Subject cell; Clear Formatting goes back
+    ''' to the default icon.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job38_TheTaskIconIsDrawnInTheSubjectCell()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim icon As New System.Drawing.Bitmap(16, 16)
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(icon)
+            g.Clear(System.Drawing.Color.Red)
+        End Using
+        _List.GetType().GetMethod("iconPicker1_ImageSelected", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(_List, New Object() {icon})
+        Dim tree As DevExpress.XtraTreeList.TreeList = _List.treeList1
+        Assert.AreSame(tree.Columns.ColumnByFieldName("Name"), tree.CalcHitInfo(RedPixel(tree)).Column)
+        Focus(t)
+        Click("menuGridClearFormatting")
+        Assert.IsNull(Stored(t).CustomImage)
+        Assert.AreEqual(New System.Drawing.Point(-1, -1), RedPixel(tree))
+    End Sub
+
+    ''' <summary>
+    ''' The first pure red pixel of the control as it paints itself, or (-1, -1).
+    ''' </summary>
+    Private Shared Function RedPixel(ByVal c As System.Windows.Forms.Control) As System.Drawing.Point
+        Using shot As New System.Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(shot, New System.Drawing.Rectangle(0, 0, c.Width, c.Height))
+            For y As Integer = 0 To c.Height - 1
+                For x As Integer = 0 To c.Width - 1
+                    If shot.GetPixel(x, y).ToArgb = System.Drawing.Color.Red.ToArgb Then Return New System.Drawing.Point(x, y)
+                Next
+            Next
+        End Using
+        Return New System.Drawing.Point(-1, -1)
+    End Function
+
+    ''' <summary>
     ''' Job 30: with in-place editing off, a double-click on a task opens the Task Editor; with it
     ''' on, the double-click edits the cell and opens no editor.
     ''' </summary>
