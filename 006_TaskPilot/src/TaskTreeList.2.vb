@@ -37,8 +37,10 @@ Partial Public Class TaskTreeList
         _CurrentWorkWeekStart = _CurrentWeekStart.AddDays(1)
         _CurrentWorkWeekFinish = _CurrentWeekStart.AddDays(5)
 
-        ' Tasks are moved under another task by dragging them onto it.
+        ' Tasks are moved under another task by dragging them onto it with Ctrl held (the list's
+        ' notice says so); a plain drag carries the selected tasks to a folder of the folder tree.
         Me.treeList1.OptionsBehavior.DragNodes = True
+        Me.treeList1.AllowDrop = True
         ' Each task's icon has its place in the Subject cell (treeList1_CustomDrawNodeImages).
         Me.treeList1.SelectImageList = Me.imgImageList1
 
@@ -2105,6 +2107,37 @@ Partial Public Class TaskTreeList
         Dim items As New ArrayList
         items.Add(t)
         AfterMove(items)
+    End Sub
+
+    ''' <summary>
+    ''' Where a drag of the pressed task starts: once the mouse leaves this box.
+    ''' </summary>
+    Private _DragBox As Rectangle
+
+    ''' <summary>
+    ''' A left press on a task may start a drag: with Ctrl held the tree drags the task within the
+    ''' list (treeList1_AfterDragNode); without it treeList1_MouseMove drags the selected tasks.
+    ''' </summary>
+    Private Sub treeList1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeList1.MouseDown
+        dragStartHitInfo = Nothing
+        If e.Button <> MouseButtons.Left Then Return
+        treeList1.OptionsBehavior.DragNodes = (Control.ModifierKeys And Keys.Control) = Keys.Control
+        Dim hit As TreeListHitInfo = treeList1.CalcHitInfo(New Point(e.X, e.Y))
+        If hit.Node Is Nothing OrElse hit.HitInfoType = HitInfoType.Button OrElse hit.HitInfoType = HitInfoType.NodeCheckBox Then Return
+        dragStartHitInfo = hit
+        _DragBox = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
+
+    ''' <summary>
+    ''' The selected tasks are dragged as an ArrayList of Task, which the folder tree takes to move
+    ''' or copy them into a folder.
+    ''' </summary>
+    Private Sub treeList1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeList1.MouseMove
+        If e.Button <> MouseButtons.Left OrElse dragStartHitInfo Is Nothing OrElse treeList1.OptionsBehavior.DragNodes Then Return
+        If _DragBox.Contains(e.X, e.Y) OrElse treeList1.ActiveEditor IsNot Nothing Then Return
+        dragStartHitInfo = Nothing
+        Dim items As ArrayList = SelectedTasks
+        If items.Count > 0 Then treeList1.DoDragDrop(items, DragDropEffects.Move)
     End Sub
 
     Private Sub treeList1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeList1.DragEnter

@@ -365,5 +365,115 @@ Public Class FolderTests
 
 #End Region
 
+#Region " Drag and drop "
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Private Declare Function XFlush Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal screen As Integer, ByVal x As Integer, ByVal y As Integer, ByVal delay As ULong) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal button As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As ULong) As Byte
+    Private Const XK_Control_L As ULong = &HFFE3UL
+
+    ''' <summary>
+    ''' A user's drag with the X display's own mouse (and Ctrl key): pressed at the first point,
+    ''' moved through the others and released at the last. The events come from another thread, as
+    ''' the program runs the drag's loop on this one, which the test keeps turning until the drag
+    ''' is done.
+    ''' </summary>
+    Private Shared Sub DragWithTheMouse(ByVal ctrl As Boolean, ByVal ParamArray points As System.Drawing.Point())
+        Dim mouse As New Threading.Thread(Sub()
+                                              Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+                                              Dim ctrlKey As UInteger = XKeysymToKeycode(display, XK_Control_L)
+                                              If ctrl Then XTestFakeKeyEvent(display, ctrlKey, 1, 0)
+                                              For i As Integer = 0 To points.Length - 1
+                                                  XTestFakeMotionEvent(display, -1, points(i).X, points(i).Y, 0)
+                                                  If i = 0 Then XTestFakeButtonEvent(display, 1, 1, 0)
+                                                  XFlush(display)
+                                                  Threading.Thread.Sleep(300)
+                                              Next
+                                              XTestFakeButtonEvent(display, 1, 0, 0)
+                                              If ctrl Then XTestFakeKeyEvent(display, ctrlKey, 0, 0)
+                                              XFlush(display)
+                                              Threading.Thread.Sleep(300)
+                                              XCloseDisplay(display)
+                                          End Sub)
+        mouse.Start()
+        While mouse.IsAlive
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The middle of a node's row, on the screen.
+    ''' </summary>
+    Private Shared Function ScreenPointOf(ByVal tree As DevExpress.XtraTreeList.TreeList, ByVal node As DevExpress.XtraTreeList.Nodes.TreeListNode) As System.Drawing.Point
+        For y As Integer = 0 To tree.Height - 1
+            If tree.CalcHitInfo(New System.Drawing.Point(60, y)).Node Is node Then Return tree.PointToScreen(New System.Drawing.Point(60, y + 8))
+        Next
+        Throw New AssertionException("the node is not shown")
+    End Function
+
+    ''' <summary>
+    ''' Job 40: the selected tasks dragged from the task list onto a folder of the folder tree, then
+    ''' Move in the menu that comes up: they are stored in that folder. Dragged with Ctrl onto
+    ''' another task in the list, a task becomes its subtask.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job40_SelectedTasksDraggedOntoAFolderMoveThere()
+        Dim home As Global.TaskPilot.Project = NewRootFolder("Home")
+        Dim work As Global.TaskPilot.Project = NewRootFolder("Work")
+        Dim tasks As New ArrayList
+        For Each name As String In New String() {"First", "Second"}
+            Dim t As New Global.TaskPilot.Task
+            t.Name = name
+            t.Created = Date.Now
+            t.FolderUID = home.UID
+            home.Tasks.AddExisting(t)
+            t.Save()
+            tasks.Add(t)
+        Next
+
+        Dim window As New System.Windows.Forms.Form
+        Dim list As New Global.TaskPilot.TaskTreeList
+        Try
+            window.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+            window.Bounds = New System.Drawing.Rectangle(0, 0, 900, 500)
+            list.Dock = System.Windows.Forms.DockStyle.Fill
+            _Tree.Dock = System.Windows.Forms.DockStyle.Left
+            window.Controls.Add(list)
+            window.Controls.Add(_Tree)
+            window.Show()
+            list.LoadFolder(home)
+            list.treeList1.Selection.Add(list.treeList1.Nodes)
+            System.Windows.Forms.Application.DoEvents()
+
+            Dim from As System.Drawing.Point = ScreenPointOf(list.treeList1, list.treeList1.FindNodeByKeyID(CType(tasks(1), Global.TaskPilot.Task).UID))
+            Dim onto As System.Drawing.Point = ScreenPointOf(_Tree.treeList1, _Tree.treeList1.FindNodeByKeyID(work.UID))
+            DragWithTheMouse(False, from, from + New System.Drawing.Size(0, 12), onto + New System.Drawing.Size(4, 0), onto)
+            Click("menuMove")
+
+            list.LoadFolder(work)
+            System.Windows.Forms.Application.DoEvents()
+            from = ScreenPointOf(list.treeList1, list.treeList1.FindNodeByKeyID(CType(tasks(1), Global.TaskPilot.Task).UID))
+            onto = ScreenPointOf(list.treeList1, list.treeList1.FindNodeByKeyID(CType(tasks(0), Global.TaskPilot.Task).UID))
+            DragWithTheMouse(True, from, from + New System.Drawing.Size(0, 12), onto + New System.Drawing.Size(0, 2), onto)
+        Finally
+            window.Controls.Remove(_Tree)
+            window.Dispose()
+        End Try
+
+        StoredFolders()
+        For Each t As Global.TaskPilot.Task In tasks
+            Assert.AreEqual(work.UID, Global.TaskPilot.DB4.Instance.GetTask(t.UID).FolderUID, t.Name)
+        Next
+        Assert.AreEqual(CType(tasks(0), Global.TaskPilot.Task).UID, Global.TaskPilot.DB4.Instance.GetTask(CType(tasks(1), Global.TaskPilot.Task).UID).ParentUID)
+    End Sub
+
+#End Region
+
 
 End Class
