@@ -37,8 +37,12 @@ Partial Public Class TaskTreeList
         _CurrentWorkWeekStart = _CurrentWeekStart.AddDays(1)
         _CurrentWorkWeekFinish = _CurrentWeekStart.AddDays(5)
 
-        ' Tasks are moved under another task by dragging them onto it.
+        ' Tasks are moved under another task by dragging them onto it with Ctrl held (the list's
+        ' notice says so); a plain drag carries the selected tasks to a folder of the folder tree.
         Me.treeList1.OptionsBehavior.DragNodes = True
+        Me.treeList1.AllowDrop = True
+        ' Each task's icon has its place in the Subject cell (treeList1_CustomDrawNodeImages).
+        Me.treeList1.SelectImageList = Me.imgImageList1
 
         ' The detail tabs are shared, so the main window's View menu can show or hide them.
         GlobalVariables.TASK_TAB_Notes = Me.tabNotes
@@ -1046,6 +1050,7 @@ Partial Public Class TaskTreeList
                             t.Italic = False
                             t.BackColorValue = 0
                             t.ForeColorValue = 0
+                            t.CustomImage = Nothing
                         End Sub)
     End Sub
 
@@ -1066,6 +1071,20 @@ Partial Public Class TaskTreeList
 
     Public Sub SetIcon(ByVal image As Image)
         ForEachSelected(Sub(t) t.CustomImage = image)
+    End Sub
+
+    ''' <summary>
+    ''' The task's icon in its Subject cell, as the folder tree draws folder icons: its own image,
+    ''' else the database's default task image, else the program's.
+    ''' </summary>
+    Private Sub treeList1_CustomDrawNodeImages(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CustomDrawNodeImagesEventArgs) Handles treeList1.CustomDrawNodeImages
+        Dim t As Task = GetTask(e.Node)
+        If t Is Nothing Then Return
+        Dim img As Image = t.CustomImage
+        If img Is Nothing AndAlso GlobalVariables.DBSettings IsNot Nothing Then img = GlobalVariables.DBSettings.DefaultTaskImage
+        If img Is Nothing Then img = Images.TaskImage
+        If img IsNot Nothing Then e.Graphics.DrawImage(img, e.SelectImageLocation.X, e.SelectImageLocation.Y, 16, 16)
+        e.Handled = True
     End Sub
 
     ''' <summary>
@@ -1452,8 +1471,12 @@ Partial Public Class TaskTreeList
         puGrid.ShowPopup(treeList1.PointToScreen(New Point(e.X, e.Y)))
     End Sub
 
+    ''' <summary>
+    ''' With in-place editing on a double-click edits the cell; off, it opens the Task Editor (the
+    ''' tree stays editable either way, for the check box column).
+    ''' </summary>
     Private Sub treeList1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treeList1.DoubleClick
-        If treeList1.OptionsBehavior.Editable Then Return
+        If _InPlaceEdit Then Return
         Dim hit As TreeListHitInfo = treeList1.CalcHitInfo(treeList1.PointToClient(Control.MousePosition))
         If hit.Node IsNot Nothing AndAlso hit.HitInfoType <> HitInfoType.Button Then EditTask()
     End Sub
@@ -2085,6 +2108,37 @@ Partial Public Class TaskTreeList
         Dim items As New ArrayList
         items.Add(t)
         AfterMove(items)
+    End Sub
+
+    ''' <summary>
+    ''' Where a drag of the pressed task starts: once the mouse leaves this box.
+    ''' </summary>
+    Private _DragBox As Rectangle
+
+    ''' <summary>
+    ''' A left press on a task may start a drag: with Ctrl held the tree drags the task within the
+    ''' list (treeList1_AfterDragNode); without it treeList1_MouseMove drags the selected tasks.
+    ''' </summary>
+    Private Sub treeList1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeList1.MouseDown
+        dragStartHitInfo = Nothing
+        If e.Button <> MouseButtons.Left Then Return
+        treeList1.OptionsBehavior.DragNodes = (Control.ModifierKeys And Keys.Control) = Keys.Control
+        Dim hit As TreeListHitInfo = treeList1.CalcHitInfo(New Point(e.X, e.Y))
+        If hit.Node Is Nothing OrElse hit.HitInfoType = HitInfoType.Button OrElse hit.HitInfoType = HitInfoType.NodeCheckBox Then Return
+        dragStartHitInfo = hit
+        _DragBox = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
+
+    ''' <summary>
+    ''' The selected tasks are dragged as an ArrayList of Task, which the folder tree takes to move
+    ''' or copy them into a folder.
+    ''' </summary>
+    Private Sub treeList1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeList1.MouseMove
+        If e.Button <> MouseButtons.Left OrElse dragStartHitInfo Is Nothing OrElse treeList1.OptionsBehavior.DragNodes Then Return
+        If _DragBox.Contains(e.X, e.Y) OrElse treeList1.ActiveEditor IsNot Nothing Then Return
+        dragStartHitInfo = Nothing
+        Dim items As ArrayList = SelectedTasks
+        If items.Count > 0 Then treeList1.DoDragDrop(items, DragDropEffects.Move)
     End Sub
 
     Private Sub treeList1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeList1.DragEnter

@@ -392,6 +392,98 @@ Public Class TaskListTests
         Assert.IsTrue(_List.IsDetailTabVisible(tab))
     End Sub
 
+    ''' <summary>
+    ''' Job 38: the icon chosen for a task is drawn in its Subject cell; Clear Formatting goes back
+    ''' to the default icon.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job38_TheTaskIconIsDrawnInTheSubjectCell()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim icon As New System.Drawing.Bitmap(16, 16)
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(icon)
+            g.Clear(System.Drawing.Color.Red)
+        End Using
+        _List.GetType().GetMethod("iconPicker1_ImageSelected", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(_List, New Object() {icon})
+        Dim tree As DevExpress.XtraTreeList.TreeList = _List.treeList1
+        Assert.AreSame(tree.Columns.ColumnByFieldName("Name"), tree.CalcHitInfo(RedPixel(tree)).Column)
+        Focus(t)
+        Click("menuGridClearFormatting")
+        Assert.IsNull(Stored(t).CustomImage)
+        Assert.AreEqual(New System.Drawing.Point(-1, -1), RedPixel(tree))
+    End Sub
+
+    ''' <summary>
+    ''' The first pure red pixel of the control as it paints itself, or (-1, -1).
+    ''' </summary>
+    Private Shared Function RedPixel(ByVal c As System.Windows.Forms.Control) As System.Drawing.Point
+        Using shot As New System.Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(shot, New System.Drawing.Rectangle(0, 0, c.Width, c.Height))
+            For y As Integer = 0 To c.Height - 1
+                For x As Integer = 0 To c.Width - 1
+                    If shot.GetPixel(x, y).ToArgb = System.Drawing.Color.Red.ToArgb Then Return New System.Drawing.Point(x, y)
+                Next
+            Next
+        End Using
+        Return New System.Drawing.Point(-1, -1)
+    End Function
+
+    ''' <summary>
+    ''' Job 30: with in-place editing off, a double-click on a task opens the Task Editor; with it
+    ''' on, the double-click edits the cell and opens no editor.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job30_DoubleClickOpensTheTaskEditorWhenInPlaceEditingIsOff()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim tree As DevExpress.XtraTreeList.TreeList = _List.treeList1
+        System.Windows.Forms.Cursor.Position = tree.PointToScreen(New System.Drawing.Point(tree.Width \ 2, 28))
+        Assert.AreSame(tree.FocusedNode, tree.CalcHitInfo(tree.PointToClient(System.Windows.Forms.Cursor.Position)).Node)
+        Dim opened As Integer = 0
+        Dim timer As New System.Windows.Forms.Timer
+        timer.Interval = 50
+        AddHandler timer.Tick, Sub()
+                                   For Each f As System.Windows.Forms.Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                                       If TypeOf f Is Global.TaskPilot.TaskEditor AndAlso f.Visible Then
+                                           opened += 1
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Dim doubleClick As System.Reflection.MethodInfo = _List.GetType().GetMethod("treeList1_DoubleClick", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Try
+            _List.InPlaceEditing = False
+            doubleClick.Invoke(_List, New Object() {tree, EventArgs.Empty})
+            Assert.AreEqual(1, opened, "in-place editing off")
+            _List.InPlaceEditing = True
+            doubleClick.Invoke(_List, New Object() {tree, EventArgs.Empty})
+            Assert.AreEqual(1, opened, "in-place editing on")
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Job 45: View > Task Notes hides the selected Notes tab and shows it again at the selected
+    ''' tab's index: its page shows, and what is typed there is the task's note.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job45_ATabShownAgainShowsItsPage()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        Dim tab As Object = Member(_List, "tabNotes")
+        Dim hide As System.Reflection.MethodInfo = _List.GetType().GetMethod("TaskTabNotesChangeVisibilityHandler", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Assert.AreSame(tab, Member(_List, "tabTaskDetails").SelectedTabPage)
+        hide.Invoke(_List, Nothing)
+        Assert.IsTrue(CType(Member(_List, "tabDescription"), System.Windows.Forms.Control).Visible, "the tab that took the place")
+        hide.Invoke(_List, Nothing)
+        Assert.AreSame(tab, Member(_List, "tabTaskDetails").SelectedTabPage)
+        Dim notes As System.Windows.Forms.Control = CType(Member(_List, "textEditorNotes"), System.Windows.Forms.Control)
+        Assert.IsTrue(notes.Visible, "the page shown again")
+        Assert.IsTrue(notes.CanFocus)
+    End Sub
+
     ''' <summary>Job 51: the filter keeps tasks of one priority or one completion state.</summary>
     <Test()> _
     Public Sub Job51_FilterByPriorityAndCompletion()
