@@ -226,14 +226,7 @@ Public Class ViewTests
     Public Sub Job52_CalendarShowsTasksFromStartToCompletion()
         Dim today As Date = Date.Today
         _List.LoadFolder(_Folder)
-        ' The list moves into the Tree View tab, beside the Calendar tab, once the window is up.
-        Dim waited As Date = Date.Now
-        Do While Not _List.tabMain.IsHandleCreated AndAlso Date.Now < waited.AddSeconds(10)
-            System.Windows.Forms.Application.DoEvents()
-            System.Threading.Thread.Sleep(20)
-        Loop
-        _List.tabMain.SelectedTabPage = _List.tabCalendar
-        System.Windows.Forms.Application.DoEvents()
+        ShowCalendar()
 
         Dim storage As DevExpress.XtraScheduler.SchedulerStorage = _List.calStorage
         Assert.AreEqual(Names(_List.Tasks), Subjects(storage.Appointments.Items))
