@@ -57,16 +57,6 @@ Public Class BarsAndCalendarTests
     End Sub
 
     ''' <summary>
-    ''' A bar item or control by its field name.
-    ''' </summary>
-    Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(owner, Nothing)
-        Return owner.GetType().GetField(name, flags).GetValue(owner)
-    End Function
-
-    ''' <summary>
     ''' A stored task of the master list with a start date, shown in the list.
     ''' </summary>
     Private Function StoredTask(ByVal name As String, ByVal start As Date) As Global.TaskPilot.Task
@@ -156,16 +146,16 @@ Public Class BarsAndCalendarTests
     ''' </summary>
     <Test()> _
     Public Sub Job23_38_IconPopupsShowTheWholePicker()
-        For Each pair As Object() In New Object()() {New Object() {_Tree, "changeIconMenu", "iconPicker2"}, New Object() {_List, "menuChangeIcon", "iconPicker1"}}
-            Dim item As DevExpress.XtraBars.BarButtonItem = CType(Member(pair(0), CStr(pair(1))), DevExpress.XtraBars.BarButtonItem)
-            Dim picker As System.Windows.Forms.Control = CType(Member(pair(0), CStr(pair(2))), System.Windows.Forms.Control)
+        For Each pair As Object() In New Object()() {New Object() {_Tree.changeIconMenu, _Tree.iconPicker2, "changeIconMenu"}, New Object() {_List.menuChangeIcon, _List.iconPicker1, "menuChangeIcon"}}
+            Dim item As DevExpress.XtraBars.BarButtonItem = CType(pair(0), DevExpress.XtraBars.BarButtonItem)
+            Dim picker As System.Windows.Forms.Control = CType(pair(1), System.Windows.Forms.Control)
             ' What a click on the menu entry does.
             item.DropDownControl.ShowPopup(item.Manager, _Window.PointToScreen(New System.Drawing.Point(250, 50)))
             System.Windows.Forms.Application.DoEvents()
             Dim popup As System.Windows.Forms.Form = picker.FindForm()
-            Assert.AreNotSame(_Window, popup, CStr(pair(1)) & " opens a popup of its own")
+            Assert.AreNotSame(_Window, popup, CStr(pair(2)) & " opens a popup of its own")
             Dim shown As System.Drawing.Rectangle = popup.RectangleToClient(picker.RectangleToScreen(picker.ClientRectangle))
-            Assert.IsTrue(popup.ClientRectangle.Contains(shown), CStr(pair(1)) & ": the picker " & shown.ToString() & " lies within the popup " & popup.ClientRectangle.ToString())
+            Assert.IsTrue(popup.ClientRectangle.Contains(shown), CStr(pair(2)) & ": the picker " & shown.ToString() & " lies within the popup " & popup.ClientRectangle.ToString())
             item.DropDownControl.HidePopup()
         Next
     End Sub
