@@ -947,11 +947,12 @@ Partial Public Class TaskEditor
 
     ''' <summary>
     ''' The task keeps notes and description both as RTF (for the editors) and as plain text
-    ''' (for previews, search and reports); a RichTextBox converts between them.
+    ''' (for previews, search and reports); the editors' text control reads the RTF as they show
+    ''' it, a RichTextBox writes it.
     ''' </summary>
     Friend Shared Function RtfToText(ByVal rtf As String) As String
         If rtf Is Nothing OrElse rtf.Length = 0 Then Return rtf
-        Using box As New RichTextBox
+        Using box As New TXTextControl.TextControl
             Try
                 box.Rtf = rtf
             Catch ex As ArgumentException

@@ -1,6 +1,7 @@
 // Stand-in for TXTextControl: the text control ChangeHistory loads its version history into,
 // built on RichTextBox.
 using System.IO;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 
 namespace TXTextControl
@@ -18,6 +19,16 @@ namespace TXTextControl
         public void Load(Stream stream, StreamType streamType, LoadSettings settings)
         {
             LoadFile(stream, RichTextBoxStreamType.RichText);
+        }
+
+        /// <summary>
+        /// The document as RTF. Mono's RichTextBox reads the closing \par of the RTF it writes as one
+        /// more paragraph, so each load and save would add a line feed: that \par is dropped on loading.
+        /// </summary>
+        public new string Rtf
+        {
+            get { return base.Rtf; }
+            set { base.Rtf = Regex.Replace(value, @"\\par\s*}\s*$", "}"); }
         }
     }
 }

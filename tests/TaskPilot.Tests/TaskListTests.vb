@@ -393,6 +393,24 @@ Public Class TaskListTests
     End Sub
 
     ''' <summary>
+    ''' Job 45: a note typed at its end in the Notes tab three times, each edit saved by going to
+    ''' another task, keeps its text with no line feed added.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job45_ANoteEditedThreeTimesGetsNoTrailingLineFeed()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Dim other As Global.TaskPilot.Task = AddTask("Other")
+        Dim box As System.Windows.Forms.RichTextBox = Member(Member(_List, "textEditorNotes"), "textControl1")
+        For Each typed As String In New String() {"Call", " the", " shop"}
+            Focus(t)
+            box.SelectionStart = box.TextLength
+            box.SelectedText = typed
+            Focus(other)
+        Next
+        Assert.AreEqual("Call the shop", Stored(t).Notes)
+    End Sub
+
+    ''' <summary>
     ''' Job 38: the icon chosen for a task is drawn in its Subject cell; Clear Formatting goes back
     ''' to the default icon.
     ''' </summary>
