@@ -224,6 +224,35 @@ Public Class SearchCategoryTests
     End Sub
 
     ''' <summary>
+    ''' Job 54: a Category condition starts with an empty value box, and OK asks for a value; the
+    ''' search made once a category is picked lists that category's tasks.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job54_CategoryConditionWantsACategory()
+        Dim shown As String = Nothing
+        Using answers As New DialogAnswers
+            answers.Add(Of SearchDialog)(Sub(d)
+                                             d.txtName.Text = "Home jobs"
+                                             Dim row As SearchItem = CType(d.pnlContainer.Controls(0), SearchItem)
+                                             row.cboField.SelectedIndex = row.cboField.Properties.Items.IndexOf("Category")
+                                             shown = row.cboCategory.Text
+                                             d.cmdOK.PerformClick()
+                                         End Sub)
+            answers.AddOK()
+            answers.Add(Of SearchDialog)(Sub(d)
+                                             Dim row As SearchItem = CType(d.pnlContainer.Controls(0), SearchItem)
+                                             row.cboCategory.SelectedIndex = row.cboCategory.FindStringExact("Home")
+                                             d.cmdOK.PerformClick()
+                                         End Sub)
+            SearchManager.Instance.Search()
+            Assert.AreEqual(0, answers.Errors.Count, "answering the dialog failed")
+            Assert.AreEqual("", shown)
+            Assert.AreEqual(0, answers.Pending, "OK asked for no value")
+        End Using
+        Assert.AreEqual("File taxes, Write report", Names(DB4.Instance.GetAllSearchTasks(CType(DB4.Instance.GetSearchFolders()(0), SearchFolder))))
+    End Sub
+
+    ''' <summary>
     ''' Job 55: in the category list a new item is added with Enter, one is renamed, one deleted
     ''' and one moved up in the user's order; OK stores all of it, clears the deleted category from
     ''' its task in the file, and tells the lists (CategoriesUpdated).

@@ -68,6 +68,11 @@ namespace DevExpress.XtraEditors {
 				if(index < 0 && DropDownStyle == ComboBoxStyle.DropDown) Text = value == null ? "" : PropertiesCore.GetDisplayText(value);
 			} finally { syncing = false; }
 		}
+		/// <summary>-1 leaves the box with no value and no text, also when its value is none of the items.</summary>
+		public override int SelectedIndex {
+			get { return base.SelectedIndex; }
+			set { if(value < 0 && base.SelectedIndex < 0 && !syncing) EditValue = null; else base.SelectedIndex = value; }
+		}
 		bool rebuilding;
 		protected override void OnSelectedIndexChanged(EventArgs e) {
 			if(rebuilding) return;
