@@ -509,6 +509,42 @@ Public Class TaskListTests
         Assert.IsFalse(manager.FilterIsApplied)
     End Sub
 
+    ''' <summary>
+    ''' Job 51: on a narrow list the Filter box sits in the tool bar's overflow; once its drop-down
+    ''' has been opened and closed there, Escape closes the overflow as it does otherwise.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job51_TheOverflowClosesAfterTheFilterDropDown()
+        Click("btnShowFilter")
+        Dim host As System.Windows.Forms.ToolStripControlHost = Nothing
+        Dim controls As New Queue(Of System.Windows.Forms.Control)
+        controls.Enqueue(_List)
+        Do While controls.Count > 0
+            Dim c As System.Windows.Forms.Control = controls.Dequeue()
+            For Each child As System.Windows.Forms.Control In c.Controls
+                controls.Enqueue(child)
+            Next
+            If TypeOf c Is System.Windows.Forms.ToolStrip Then
+                For Each i As System.Windows.Forms.ToolStripItem In CType(c, System.Windows.Forms.ToolStrip).Items
+                    If TypeOf i Is System.Windows.Forms.ToolStripControlHost AndAlso TypeOf CType(i, System.Windows.Forms.ToolStripControlHost).Control Is DevExpress.XtraEditors.PopupContainerEdit Then host = CType(i, System.Windows.Forms.ToolStripControlHost)
+                Next
+            End If
+        Loop
+        Dim overflow As System.Windows.Forms.ToolStripDropDown = host.Owner.OverflowButton.DropDown
+        host.Owner.OverflowButton.ShowDropDown()
+        System.Windows.Forms.Application.DoEvents()
+        Assert.AreSame(overflow, host.Control.Parent, "the Filter box is not in the overflow")
+
+        Dim edit As DevExpress.XtraEditors.PopupContainerEdit = CType(host.Control, DevExpress.XtraEditors.PopupContainerEdit)
+        edit.ShowPopup()
+        System.Windows.Forms.Application.DoEvents()
+        DialogAnswers.Press(CType(Member(_List, "cmdCancelFilter"), System.Windows.Forms.Control))
+        System.Windows.Forms.Application.DoEvents()
+        Dim escape As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(edit.Handle, &H100, New IntPtr(System.Windows.Forms.Keys.Escape), IntPtr.Zero)
+        edit.PreProcessMessage(escape)
+        Assert.IsFalse(overflow.Visible, "the overflow stays open")
+    End Sub
+
     ''' <summary>Job 53: hide, rename and sort columns; the layout is kept in the database.</summary>
     <Test()> _
     Public Sub Job53_ColumnsKeepTheirLayout()

@@ -3,6 +3,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 using DevExpress.LookAndFeel;
 using DevExpress.Utils;
@@ -187,9 +188,21 @@ namespace DevExpress.XtraEditors {
 				object value = GetPopupValue();
 				if(closeMode != PopupCloseMode.Cancel && !Equals(value, EditValue)) EditValue = value;
 				d.Dispose();
+				ToolStripDropDown outer = Parent as ToolStripDropDown;
+				if(outer != null && outer.Visible) outer.BeginInvoke((MethodInvoker)delegate { GiveKeyboardBack(outer); });
 			};
 			content.Visible = true;
 			dropDown.Show(this, new Point(0, Height));
+		}
+		/// <summary>
+		/// An editor in a drop-down (a tool bar's overflow) gives the keyboard back to it once its own
+		/// popup has closed and let go of it, so that the drop-down closes on a click outside or Escape
+		/// again. Mono's tool strips take the keyboard only as they open; nothing public gives it back.
+		/// </summary>
+		static void GiveKeyboardBack(ToolStripDropDown outer) {
+			const BindingFlags hidden = BindingFlags.Static | BindingFlags.NonPublic;
+			if(!outer.Visible || typeof(Application).GetProperty("KeyboardCapture", hidden)?.GetValue(null, null) != null) return;
+			typeof(ToolStripManager).GetMethod("SetActiveToolStrip", hidden)?.Invoke(null, new object[] { outer, false });
 		}
 		void OnDropDownClosing(object sender, ToolStripDropDownClosingEventArgs e) {
 			if(e.CloseReason != ToolStripDropDownCloseReason.CloseCalled) closeMode = e.CloseReason == ToolStripDropDownCloseReason.Keyboard ? PopupCloseMode.Cancel : PopupCloseMode.Normal;
