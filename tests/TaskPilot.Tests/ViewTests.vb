@@ -204,6 +204,14 @@ Public Class ViewTests
         Assert.AreNotEqual(DevExpress.XtraBars.Docking.DockVisibility.Visible, _List.dockDateRange.Visibility)
     End Sub
 
+    ''' <summary>Job 49: the Date Range navigator draws its days in the list's font; only days with tasks are bold.</summary>
+    <Test()> _
+    Public Sub Job49_OnlyTheDaysWithTasksAreBold()
+        _List.ShowDateRange(True)
+        _List.cboDateType.SelectedIndex = 0
+        Assert.IsFalse(_List.dateNavigator1.Font.Bold, "every day of the navigator is bold")
+    End Sub
+
     ''' <summary>
     ''' Job 50: the system folders of an owner and of a status list that owner's or status's
     ''' tasks, whatever their folder; a priority folder lists the tasks of that priority.

@@ -72,6 +72,7 @@ namespace DevExpress.XtraBars.Docking {
 	[ToolboxItem(false)]
 	public class DockPanel : Panel {
 		const int CaptionHeight = 20, Edge = 4;
+		static readonly Font CaptionFont = new Font("Tahoma", 8.25f, FontStyle.Bold);
 		DockingStyle dock = DockingStyle.Float;
 		DockVisibility visibility;
 		DockManager manager;
@@ -81,7 +82,6 @@ namespace DevExpress.XtraBars.Docking {
 
 		public DockPanel() {
 			SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer | ControlStyles.AllPaintingInWmPaint, true);
-			Font = new Font("Tahoma", 8.25f, FontStyle.Bold);
 		}
 		public DockManager Manager { get { return manager ?? (Parent is DockPanel ? ((DockPanel)Parent).Manager : null); } internal set { manager = value; } }
 		public Guid ID { get; set; }
@@ -152,7 +152,7 @@ namespace DevExpress.XtraBars.Docking {
 			if(HasPanels) return;
 			Rectangle cap = new Rectangle(base.Dock == DockStyle.Right ? Edge : 0, 0, Width - EdgeWidth, CaptionHeight);
 			e.Graphics.FillRectangle(SystemBrushes.ActiveCaption, cap);
-			TextRenderer.DrawText(e.Graphics, Text, Font, new Rectangle(cap.X + 4, 0, cap.Width - 8 - CaptionHeight, CaptionHeight), SystemColors.ActiveCaptionText, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
+			TextRenderer.DrawText(e.Graphics, Text, CaptionFont, new Rectangle(cap.X + 4, 0, cap.Width - 8 - CaptionHeight, CaptionHeight), SystemColors.ActiveCaptionText, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
 			if(ShowClose) {
 				Rectangle b = CloseBounds;
 				using(Pen pen = new Pen(SystemColors.ActiveCaptionText, 2)) { e.Graphics.DrawLine(pen, b.Left + 3, b.Top + 3, b.Right - 3, b.Bottom - 3); e.Graphics.DrawLine(pen, b.Right - 3, b.Top + 3, b.Left + 3, b.Bottom - 3); }
