@@ -1487,7 +1487,8 @@ Partial Public Class ProjectTree
     ''' <summary>
     ''' An opened database shows its folders (the workspace's collection, so that folders added
     ''' and removed here are those of the workspace) in the sort order stored with it; a closed
-    ''' one leaves the tree empty. Binding focuses the first folder, which shows it.
+    ''' one leaves the tree empty. Binding focuses the first folder, which shows it; with no folder
+    ''' the work area is emptied.
     ''' </summary>
     Private Sub DatabaseChangedHandler(ByVal databaseName As String, ByVal isOpen As Boolean)
         treeList1.PostEditor()
@@ -1508,6 +1509,7 @@ Partial Public Class ProjectTree
             RestoreExpandedState()
             If treeList1.FocusedNode Is Nothing AndAlso treeList1.Nodes.Count > 0 Then treeList1.FocusedNode = treeList1.Nodes.FirstNode
         End If
+        If treeList1.FocusedNode Is Nothing Then ProjectManager.Instance.ProjectChangedHandler(Nothing)
 
         SetButtons()
         treeList1.Invalidate()

@@ -720,6 +720,22 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' Jobs 1 and 2: a database without folders, opened while another one's tasks are listed,
+    ''' lists none of them.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job02_ADatabaseWithoutFoldersListsNoTaskOfTheLastOne()
+        Dim empty As String = _Data.PathOf("Empty.tpt")
+        DB4.Instance.OpenNew(empty)
+        DB4.Instance.Close()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        Dim list As TaskTreeList = _Window.WorkArea1.taskTreeList1
+        Assert.AreEqual(1, list.Tasks.Count)
+        _Window.OpenDatabase(empty)
+        Assert.IsTrue(list.Tasks Is Nothing OrElse list.Tasks.Count = 0)
+    End Sub
+
+    ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
     ''' put back by the next window (RestoreLayout).
     ''' </summary>
