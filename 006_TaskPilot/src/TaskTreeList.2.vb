@@ -2908,7 +2908,14 @@ Partial Public Class TaskTreeList
     ''' </summary>
     Private Sub LoadCalendar()
         If _DisableCalView Then Return
-        calStorage.Appointments.DataSource = _Datasource
+        Dim unplaced As New ArrayList
+        Dim placed As New ArrayList
+        If _Datasource IsNot Nothing Then
+            For Each t As Task In _Datasource
+                If t.StartDate = Date.MinValue Then unplaced.Add(t) Else placed.Add(t)
+            Next
+        End If
+        calStorage.Appointments.DataSource = placed
         ' The tasks are read again, as their dates may have changed since the calendar was shown.
         calStorage.RefreshData()
         ' The first time it is shown, the calendar opens on today rather than on the day its
@@ -2920,12 +2927,6 @@ Partial Public Class TaskTreeList
             groupControl1.Controls.Add(lstUnspecifiedTasks)
         End If
         _CalendarCounter += 1
-        Dim unplaced As New ArrayList
-        If _Datasource IsNot Nothing Then
-            For Each t As Task In _Datasource
-                If t.StartDate = Date.MinValue Then unplaced.Add(t)
-            Next
-        End If
         lstUnspecifiedTasks.DataSource = unplaced
         SetCalendarView()
     End Sub

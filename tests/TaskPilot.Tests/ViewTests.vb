@@ -219,8 +219,8 @@ Public Class ViewTests
     End Sub
 
     ''' <summary>
-    ''' Job 52: the Calendar tab shows the listed tasks as appointments from their start date to
-    ''' their completion (an open task on its start day), in the view chosen in its combo.
+    ''' Job 52: the Calendar tab shows the listed tasks that have a start date as appointments from
+    ''' it to their completion (an open task on its start day), in the view chosen in its combo.
     ''' </summary>
     <Test()> _
     Public Sub Job52_CalendarShowsTasksFromStartToCompletion()
@@ -229,7 +229,7 @@ Public Class ViewTests
         ShowCalendar()
 
         Dim storage As DevExpress.XtraScheduler.SchedulerStorage = _List.calStorage
-        Assert.AreEqual(Names(_List.Tasks), Subjects(storage.Appointments.Items))
+        Assert.AreEqual("Done late, Due in 3 days", Subjects(storage.Appointments.Items))
         Assert.AreEqual("Due in 3 days", Subjects(storage.GetAppointments(today, today.AddDays(1))))
         Assert.AreEqual("Done late", Subjects(storage.GetAppointments(today.AddDays(-3), today.AddDays(-2))))
         Assert.AreEqual("", Subjects(storage.GetAppointments(today.AddDays(4), today.AddDays(60))))
@@ -239,9 +239,10 @@ Public Class ViewTests
         _List.cboCalViewType.SelectedIndex = 0
         Assert.AreEqual(DevExpress.XtraScheduler.SchedulerViewType.Day, _List.cal.ActiveViewType)
 
-        ' A folder chosen while the calendar is shown replaces its appointments.
+        ' A folder chosen while the calendar is shown replaces its appointments (the Master List's
+        ' tasks have no start date).
         _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
-        Assert.AreEqual("Done on time, Loose, Loose due soon", Subjects(storage.Appointments.Items))
+        Assert.AreEqual("", Subjects(storage.Appointments.Items))
     End Sub
 
     ''' <summary>
@@ -275,6 +276,18 @@ Public Class ViewTests
         ShowCalendar()
         Assert.AreEqual("Due in 20 days, Due in 40 days, Due today", Unspecified())
         Assert.AreEqual("Overdue", Subjects(_List.calStorage.GetAppointments(Date.Today.AddDays(9), Date.Today.AddDays(10))))
+    End Sub
+
+    ''' <summary>
+    ''' Job 52: a completed task with no start date is listed under Unspecified Tasks and drawn on
+    ''' no day.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job52_CalendarDrawsNoTaskItListsAsUnspecified()
+        _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
+        ShowCalendar()
+        Assert.AreEqual("Done on time, Loose, Loose due soon", Unspecified())
+        Assert.AreEqual("", Subjects(_List.calStorage.GetAppointments(Date.Today.AddDays(-7), Date.Today.AddDays(7))))
     End Sub
 
     ''' <summary>
