@@ -394,8 +394,8 @@ Partial Public Class TaskTreeList
     Public Sub DatabaseChanged(ByVal isOpen As Boolean)
         SaveDetails()
         _DatabaseOpen = isOpen
-        _Task = Nothing
         If Not isOpen Then
+            _Task = Nothing
             _CurrentFolder = Nothing
             BindTasks(Nothing)
         End If

@@ -736,6 +736,18 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' Job 45: the notes typed for the task shown when a database opens are kept.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job45_TheFirstNoteTypedAfterOpeningIsKept()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        Dim list As TaskTreeList = _Window.WorkArea1.taskTreeList1
+        list.textEditorNotes.textControl1.Text = "Typed"
+        list.SaveDetails()
+        Assert.AreEqual("Typed", list.SelectedTask.Notes)
+    End Sub
+
+    ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
     ''' put back by the next window (RestoreLayout).
     ''' </summary>
