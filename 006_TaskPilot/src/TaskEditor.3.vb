@@ -565,6 +565,7 @@ Partial Public Class TaskEditor
         _DueDate = value
         If value = Date.MinValue Then
             popupContainerEditDueDate.EditValue = String.Empty
+            dueDateNavigator.DateTime = Date.Today
         Else
             popupContainerEditDueDate.EditValue = value.ToString(DUE_DATE_FORMAT)
             dueDateNavigator.DateTime = value

@@ -116,6 +116,71 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
+    ''' Jobs 28 and 44: the Task Editor's calendars open on the task's dates. The due date's shows
+    ''' its month with the day marked, and a day clicked there is what OK stores; the reminder's
+    ''' shows the reminder's month; with no due date, the due date's shows this month.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job28_Job44_CalendarsOpenOnTheTasksDates()
+        Dim t As New Task
+        t.Name = "Renew the passport"
+        t.DueDate = New Date(2027, 1, 1)
+        t.Reminder = New Date(2027, 3, 5, 9, 0, 0)
+        Dim editor As New TaskEditor
+        editor.LoadTask(t)
+        Shown(editor).popupContainerEditDueDate.ShowPopup()
+        DatabaseFixture.Pump(200)
+        Assert.IsTrue(ShowsMonthOf(editor.dueDateNavigator, t.DueDate), "the calendar does not show January 2027")
+        CollectionAssert.AreEqual(New Date() {t.DueDate}, editor.dueDateNavigator.Selection)
+        FolderTests.PickDay(editor.dueDateNavigator, New Date(2027, 1, 20))
+        DialogAnswers.Press(editor.cmdOKDueDate)
+        Assert.AreEqual(New Date(2027, 1, 20), editor.DueDate)
+        editor.popupReminder.ShowPopup()
+        DatabaseFixture.Pump(200)
+        Assert.IsTrue(ShowsMonthOf(editor.reminderNavigator, t.Reminder), "the calendar does not show March 2027")
+
+        Dim undated As New TaskEditor
+        undated.LoadTask(New Task)
+        Shown(undated).popupContainerEditDueDate.ShowPopup()
+        DatabaseFixture.Pump(200)
+        Assert.IsTrue(ShowsMonthOf(undated.dueDateNavigator, Date.Today), "the calendar does not show this month")
+    End Sub
+
+    ''' <summary>Whether a calendar shows the whole month of the day.</summary>
+    Private Shared Function ShowsMonthOf(ByVal calendar As DevExpress.XtraEditors.Controls.DateControl, ByVal day As Date) As Boolean
+        Dim first As New Date(day.Year, day.Month, 1)
+        Return calendar.StartDate <= first AndAlso calendar.EndDate >= first.AddMonths(1).AddDays(-1)
+    End Function
+
+    ''' <summary>
+    ''' Jobs 28 and 10: a spin box shows its number beside its arrows, and the arrows change it: the
+    ''' Task Editor's % Completed for a task at 40 %, and Backup/Restore's Max. backups.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job28_Job10_SpinBoxesShowTheirNumberBesideTheirArrows()
+        Dim t As New Task
+        t.Name = "Renew the passport"
+        t.Percent = 40
+        Dim editor As New TaskEditor
+        editor.LoadTask(t)
+        For Each spin As DevExpress.XtraEditors.SpinEdit In New DevExpress.XtraEditors.SpinEdit() {Shown(editor).spinPercent, Shown(New BackupRestore).numBackups}
+            Dim box As TextBoxBase = Nothing, arrows As Control = Nothing
+            For Each c As Control In spin.Controls
+                If TypeOf c Is TextBoxBase Then box = CType(c, TextBoxBase) Else If Not TypeOf c Is Button Then arrows = c
+            Next
+            Dim number As Point = box.Location + CType(box.GetPositionFromCharIndex(0), Size) + New Size(2, 2)
+            Assert.AreSame(box, spin.GetChildAtPoint(number), "a button covers the number " & box.Text)
+            Dim up As New MouseEventArgs(MouseButtons.Left, 1, arrows.Width \ 2, 2, 0)
+            Assert.AreSame(arrows, spin.GetChildAtPoint(arrows.Location + New Size(up.X, up.Y)), "a button covers the arrows")
+            Dim before As Decimal = spin.Value
+            Raise(arrows, "OnMouseDown", up)
+            Raise(arrows, "OnMouseUp", up)
+            Assert.AreEqual(before + spin.Properties.Increment, spin.Value)
+        Next
+        Assert.AreEqual(45D, editor.spinPercent.Value)
+    End Sub
+
+    ''' <summary>
     ''' Job 7: an icon picked in File > Properties closes the popup from inside the picker's mouse-up.
     ''' The closed drop-down must give up the keyboard: Mono hands every click to the tool strip that
     ''' holds it, so a closed (and disposed) one took the next click and ended the program.

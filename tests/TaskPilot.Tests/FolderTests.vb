@@ -441,7 +441,7 @@ Public Class FolderTests
     ''' <summary>
     ''' A click on the navigator's cell of the day.
     ''' </summary>
-    Private Shared Sub PickDay(ByVal navigator As DevExpress.XtraScheduler.DateNavigator, ByVal day As Date)
+    Friend Shared Sub PickDay(ByVal navigator As DevExpress.XtraScheduler.DateNavigator, ByVal day As Date)
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim cellAt As MethodInfo = GetType(DevExpress.XtraEditors.Controls.DateControl).GetMethod("CellAt", flags)
         For y As Integer = 0 To navigator.Height - 1 Step 3

@@ -256,14 +256,15 @@ namespace DevExpress.XtraEditors.Controls {
 		public DateTime StartDate { get { return calendars.Count == 0 ? fStartDate : ((DateEditInfoArgs)calendars[0]).FirstVisibleDate; } }
 		[Browsable(false)]
 		public DateTime EndDate { get { return calendars.Count == 0 ? fStartDate.AddMonths(1).AddDays(-1) : ((DateEditInfoArgs)calendars[calendars.Count - 1]).LastVisibleDate; } }
-		/// <summary>The edit date; setting it shows its month when RecalcStartDate allows.</summary>
+		/// <summary>The edit date; setting it makes it the selected day (unless it already is) and shows its month.</summary>
 		public DateTime DateTime {
 			get { return editDate; }
 			set {
-				if(editDate == value) return;
+				if(editDate == value && IsDateSelected(value)) return;
 				editDate = value;
+				if(!IsDateSelected(value)) { SelectionStart = SelectionEnd = value; Selection.Clear(); Selection.Add(value); }
 				bool moved = false;
-				if(RecalcStartDate && (value.Date < StartDate || value.Date > EndDate)) { fStartDate = GetFirstDayOfMonth(value); moved = true; }
+				if(value.Date < StartDate || value.Date > EndDate) { fStartDate = GetFirstDayOfMonth(value); moved = true; }
 				OnEditDateChanged();
 				if(moved) RaiseEditDateModified(true); else Invalidate();
 			}

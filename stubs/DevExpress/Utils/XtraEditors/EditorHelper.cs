@@ -88,7 +88,8 @@ namespace DevExpress.XtraEditors {
 		readonly List<Button> shown = new List<Button>();
 		public EditorButtonsHost(Control owner, Func<EditorButton, bool> drawnByControl, Action<EditorButton> click) {
 			this.owner = owner; this.drawnByControl = drawnByControl; this.click = click;
-			owner.Resize += delegate { Layout(); };
+			// Layout, not Resize: a form's scaling moves and widens the buttons after the owner's Resize.
+			owner.Layout += delegate { Layout(); };
 		}
 		/// <summary>Width kept free at the right for the control's own arrow or spin buttons.</summary>
 		public int ReservedWidth { get; set; }
@@ -128,12 +129,13 @@ namespace DevExpress.XtraEditors {
 		}
 		int textMargin, textMarginSet = -1;
 		/// <summary>
-		/// A text box's text starts after its left buttons. Mono's text box starts it at its document's
-		/// left margin, which nothing public sets (and which a new border style puts back).
+		/// A text box's text (a spin box's too) starts after its left buttons. Mono's text box starts it
+		/// at its document's left margin, which nothing public sets (and which a new border style puts back).
 		/// </summary>
 		void MoveTextPast(int left) {
 			const BindingFlags hidden = BindingFlags.Instance | BindingFlags.NonPublic;
-			object document = owner is TextBoxBase ? typeof(TextBoxBase).GetField("document", hidden)?.GetValue(owner) : null;
+			Control box = owner is UpDownBase ? (Control)typeof(UpDownBase).GetField("txtView", hidden)?.GetValue(owner) : owner;
+			object document = box is TextBoxBase ? typeof(TextBoxBase).GetField("document", hidden)?.GetValue(box) : null;
 			FieldInfo margin = document?.GetType().GetField("left_margin", hidden);
 			if(margin == null) return;
 			int now = (int)margin.GetValue(document);
@@ -141,8 +143,8 @@ namespace DevExpress.XtraEditors {
 			textMarginSet = textMargin + left;
 			if(now == textMarginSet) return;
 			margin.SetValue(document, textMarginSet);
-			typeof(TextBoxBase).GetMethod("CalculateDocument", hidden)?.Invoke(owner, null);
-			owner.Invalidate();
+			typeof(TextBoxBase).GetMethod("CalculateDocument", hidden)?.Invoke(box, null);
+			box.Invalidate();
 		}
 	}
 }

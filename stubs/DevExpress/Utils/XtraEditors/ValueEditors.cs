@@ -171,7 +171,7 @@ namespace DevExpress.XtraEditors {
 		decimal lastValue;
 		EditorButtonsHost host;
 		public SpinEdit() {
-			host = new EditorButtonsHost(this, b => b.Kind == ButtonPredefines.SpinUp || b.Kind == ButtonPredefines.SpinDown || b.Kind == ButtonPredefines.Combo, OnEditorButtonClick) { ReservedWidth = 18 };
+			host = new EditorButtonsHost(this, b => b == Properties.Buttons[0] || b.Kind == ButtonPredefines.SpinUp || b.Kind == ButtonPredefines.SpinDown || b.Kind == ButtonPredefines.Combo, OnEditorButtonClick) { ReservedWidth = 18 };
 			ApplyProperties();
 		}
 		public virtual string EditorTypeName { get { return "SpinEdit"; } }
