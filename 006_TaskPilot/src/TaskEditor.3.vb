@@ -948,8 +948,7 @@ Partial Public Class TaskEditor
 
     ''' <summary>
     ''' The task keeps notes and description both as RTF (for the editors) and as plain text
-    ''' (for previews, search and reports); the editors' text control reads the RTF as they show
-    ''' it, a RichTextBox writes it.
+    ''' (for previews, search and reports); the editors' text control converts between them.
     ''' </summary>
     Friend Shared Function RtfToText(ByVal rtf As String) As String
         If rtf Is Nothing OrElse rtf.Length = 0 Then Return rtf

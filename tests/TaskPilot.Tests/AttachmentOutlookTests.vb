@@ -33,7 +33,7 @@ Public Class AttachmentOutlookTests
         _Project.Name = "Garden"
         _DatabasePath = IO.Path.Combine(_Folder, "attachments.tpt")
         Global.TaskPilot.DB4.Instance.OpenNew(_DatabasePath)
-        GetType(Global.TaskPilot.Task).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New Global.TaskPilot.DatabaseSettings)
+        Global.TaskPilot.GlobalVariables.DBSettings = New Global.TaskPilot.DatabaseSettings
         Global.TaskPilot.DB4.Instance.Save(_Project)
     End Sub
 
@@ -143,12 +143,7 @@ Public Class AttachmentOutlookTests
         IO.File.WriteAllText(file, "cut back by a third")
         Dim doc As Global.TaskPilot.Document = Global.TaskPilot.DocumentManager.Instance.SaveDocument(file, t, Nothing, Nothing, Nothing, True)
 
-        Dim compost As New Global.TaskPilot.Category
-        compost.CatType = Global.TaskPilot.eCategoryType.Category
-        compost.UID = Guid.NewGuid().ToString()
-        compost.Title = "Compost"
-        Global.TaskPilot.DB4.Instance.Save(compost)
-        Global.TaskPilot.CategoryManager.Reset()
+        Dim compost As Global.TaskPilot.Category = DatabaseFixture.StoredCategory("Compost")
 
         Dim frm As New Global.TaskPilot.DocumentEditorForm(doc)
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public

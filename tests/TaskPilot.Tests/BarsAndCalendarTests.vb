@@ -26,16 +26,13 @@ Public Class BarsAndCalendarTests
     Public Sub MakeDatabaseAndWindow()
         _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "BarsAndCalendarTests-" & Guid.NewGuid().ToString("N") & ".tpt")
         Global.TaskPilot.DB4.Instance.OpenNew(_DatabasePath)
-        GetType(Global.TaskPilot.TaskTreeList).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New Global.TaskPilot.DatabaseSettings)
+        Global.TaskPilot.GlobalVariables.DBSettings = New Global.TaskPilot.DatabaseSettings
         Global.TaskPilot.FilterManager.Instance.Clear()
         Global.TaskPilot.CategoryManager.Reset()
 
         _Window = New System.Windows.Forms.Form
         _Window.Size = New System.Drawing.Size(1000, 700)
-        _List = New Global.TaskPilot.TaskTreeList
-        _List.Dock = System.Windows.Forms.DockStyle.Fill
-        _Window.Controls.Add(_List)
-        _Window.Show()
+        _List = DatabaseFixture.ShowList(_Window)
         ' The folder tree stays off the window: its Load wants the main form.
         _Tree = New Global.TaskPilot.ProjectTree
         System.Windows.Forms.Application.DoEvents()
@@ -43,17 +40,9 @@ Public Class BarsAndCalendarTests
 
     <TearDown()> _
     Public Sub RemoveDatabase()
-        If _Window IsNot Nothing Then
-            _Window.Close()
-            _Window.Dispose()
-        End If
         If _Tree IsNot Nothing Then _Tree.Dispose()
-        Global.TaskPilot.DB4.Instance.Close()
+        DatabaseFixture.RemoveWindowAndDatabase(_Window, _DatabasePath)
         Global.TaskPilot.CategoryManager.Reset()
-        Try
-            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
-        Catch ex As IO.IOException
-        End Try
     End Sub
 
     ''' <summary>
@@ -75,14 +64,7 @@ Public Class BarsAndCalendarTests
     ''' </summary>
     Private Sub ShowCalendar()
         _List.LoadFolder(New Global.TaskPilot.SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
-        Dim waited As Date = Date.Now
-        Do While _List.tabMain.Parent Is Nothing OrElse Not _List.tabMain.Visible
-            If Date.Now > waited.AddSeconds(10) Then Exit Do
-            System.Windows.Forms.Application.DoEvents()
-            System.Threading.Thread.Sleep(20)
-        Loop
-        _List.tabMain.SelectedTabPage = _List.tabCalendar
-        System.Windows.Forms.Application.DoEvents()
+        DatabaseFixture.ShowCalendar(_List)
     End Sub
 
     ''' <summary>
@@ -167,12 +149,7 @@ Public Class BarsAndCalendarTests
     ''' </summary>
     <Test()> _
     Public Sub Job39_ToolbarComboListsAndAssignsTheCategories()
-        Dim errands As New Global.TaskPilot.Category
-        errands.UID = Guid.NewGuid().ToString()
-        errands.Title = "Errands"
-        errands.CatType = Global.TaskPilot.eCategoryType.Category
-        Global.TaskPilot.DB4.Instance.Save(errands)
-        Global.TaskPilot.CategoryManager.Reset()
+        Dim errands As Global.TaskPilot.Category = DatabaseFixture.StoredCategory("Errands")
         StoredTask("Task", Date.Today)
         StoredTask("Second", Date.Today)
         _List.DatabaseChanged(True)

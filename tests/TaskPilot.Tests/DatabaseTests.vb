@@ -163,6 +163,18 @@ Friend Class DatabaseFixture
         Return t
     End Function
 
+    ''' <summary>A category (owner, status) stored in the open database, which the lists read anew.</summary>
+    Public Shared Function StoredCategory(ByVal title As String, Optional ByVal catType As eCategoryType = eCategoryType.Category, Optional ByVal position As Integer = 0) As Category
+        Dim c As New Category
+        c.UID = Guid.NewGuid().ToString()
+        c.Title = title
+        c.CatType = catType
+        c.Position = position
+        DB4.Instance.Save(c)
+        CategoryManager.Reset()
+        Return c
+    End Function
+
     ''' <summary>The names of the tasks stored in the file, read by opening it on its own.</summary>
     Public Shared Function TaskNames(ByVal file As String) As ArrayList
         Dim names As New ArrayList
@@ -202,6 +214,39 @@ Friend Class DatabaseFixture
         Options.DATABASE_SHRINK_ON_CLOSE = False
         Try
             Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>The task list filling the window, which is shown.</summary>
+    Public Shared Function ShowList(ByVal window As Form) As TaskTreeList
+        Dim list As New TaskTreeList
+        list.Dock = DockStyle.Fill
+        window.Controls.Add(list)
+        window.Show()
+        Return list
+    End Function
+
+    ''' <summary>The list's Calendar tab, once the list has moved into the Tree View tab beside it.</summary>
+    Public Shared Sub ShowCalendar(ByVal list As TaskTreeList)
+        Dim waited As Date = Date.Now
+        Do While (list.tabMain.Parent Is Nothing OrElse Not list.tabMain.Visible) AndAlso Date.Now < waited.AddSeconds(10)
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(20)
+        Loop
+        list.tabMain.SelectedTabPage = list.tabCalendar
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Closes the list's window and the database a test made, and removes its file.</summary>
+    Public Shared Sub RemoveWindowAndDatabase(ByVal window As Form, ByVal databasePath As String)
+        If window IsNot Nothing Then
+            window.Close()
+            window.Dispose()
+        End If
+        DB4.Instance.Close()
+        Try
+            If File.Exists(databasePath) Then File.Delete(databasePath)
         Catch ex As IOException
         End Try
     End Sub
@@ -886,17 +931,25 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
-    ''' Backups on, as File > Backup/Restore's OK leaves them: in the settings, which every form
-    ''' reads into the options as it is made.
+    ''' The database of that name opened in the window with backups on, as File > Backup/Restore's
+    ''' OK leaves them (in the settings, which every form reads into the options as it is made), and
+    ''' one backup made (File > Backup/Restore's or the start's), which starts the count. Returns
+    ''' the folder of the database's backups.
     ''' </summary>
-    Private Shared Sub TurnBackupsOn(ByVal folder As String, ByVal interval As Integer, ByVal count As Integer)
-        Directory.CreateDirectory(folder)
-        [Global].applicationSettings("DB_BACKUP_FOLDER_PATH") = folder
+    Private Function OpenWithBackups(ByVal name As String, ByVal interval As Integer, ByVal count As Integer) As String
+        Dim file As String = _Data.PathOf(name & ".tpt")
+        _Data.MakeDatabase(file, name, "Folder", "Task")
+        Dim backups As String = _Data.PathOf("Backups")
+        Directory.CreateDirectory(backups)
+        [Global].applicationSettings("DB_BACKUP_FOLDER_PATH") = backups
         [Global].applicationSettings("DB_BACKUP_ENABLED") = True
         [Global].applicationSettings("DB_BACKUP_INTERVAL") = interval
         [Global].applicationSettings("DB_BACKUP_COUNT") = count
         Options.Load()
-    End Sub
+        _Window.OpenDatabase(file)
+        Assert.IsNotNull(DataManager.Instance.Backup())
+        Return Path.Combine(backups, name)
+    End Function
 
     ''' <summary>
     ''' The backup timer (tmrDBBackup) backs a change up only once the interval has passed since the
@@ -904,14 +957,7 @@ Public Class DatabaseMainWindowTests
     ''' </summary>
     <Test()> _
     Public Sub Job10_TheTimerBacksAChangeUpWhenTheIntervalHasPassed()
-        Dim file As String = _Data.PathOf("Timed.tpt")
-        _Data.MakeDatabase(file, "Timed", "Folder", "Task")
-        Dim backups As String = _Data.PathOf("Backups")
-        TurnBackupsOn(backups, 2, 5)
-        _Window.OpenDatabase(file)
-        ' A backup made now (File > Backup/Restore's or the start's) starts the count.
-        Assert.IsNotNull(DataManager.Instance.Backup())
-        Dim setFolder As String = Path.Combine(backups, "Timed")
+        Dim setFolder As String = OpenWithBackups("Timed", 2, 5)
 
         Dim tick As Reflection.MethodInfo = GetType(MainForm).GetMethod("tmrDBBackup_Elapsed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         DB4.Instance.Save(DatabaseFixture.NewTask("Changed", Nothing))
@@ -931,13 +977,7 @@ Public Class DatabaseMainWindowTests
     ''' </summary>
     <Test()> _
     Public Sub Job12_RestoreOfTheOnlyBackupWorksAndAFailureReopens()
-        Dim file As String = _Data.PathOf("Only.tpt")
-        _Data.MakeDatabase(file, "Only", "Folder", "Task")
-        Dim backups As String = _Data.PathOf("Backups")
-        TurnBackupsOn(backups, 30, 1)
-        _Window.OpenDatabase(file)
-        Assert.IsNotNull(DataManager.Instance.Backup())
-        Dim setFolder As String = Path.Combine(backups, "Only")
+        Dim setFolder As String = OpenWithBackups("Only", 30, 1)
         DB4.Instance.Save(DatabaseFixture.NewTask("After the backup", Nothing))
         Dim handler As Reflection.MethodInfo = GetType(MainForm).GetMethod("RestoreDatabaseHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
@@ -959,7 +999,7 @@ Public Class DatabaseMainWindowTests
             Assert.AreEqual(0, answers.Pending, "no failure message")
         End Using
         Assert.IsTrue(DataManager.Instance.Opened, "the database was not opened again")
-        Assert.AreEqual(file, DB4.Instance.FileName)
+        Assert.AreEqual(_Data.PathOf("Only.tpt"), DB4.Instance.FileName)
         CollectionAssert.AreEqual(New String() {"Kept", "Task"}, DatabaseJobTests.NamesInOpenDatabase())
     End Sub
 

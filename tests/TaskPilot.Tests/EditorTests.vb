@@ -74,16 +74,6 @@ Public Class EditorTests
         Return ink
     End Function
 
-    Private Function StoredCategory(ByVal title As String) As Category
-        Dim c As New Category
-        c.UID = Guid.NewGuid().ToString()
-        c.Title = title
-        c.CatType = eCategoryType.Category
-        DB4.Instance.Save(c)
-        CategoryManager.Reset()
-        Return c
-    End Function
-
 #End Region
 
     ''' <summary>
@@ -258,9 +248,7 @@ Public Class EditorTests
     Private Function ListOnWindow() As TaskTreeList
         Dim window As Form = Shown(New Form)
         window.Size = New Size(900, 600)
-        Dim list As New TaskTreeList
-        list.Dock = DockStyle.Fill
-        window.Controls.Add(list)
+        Dim list As TaskTreeList = DatabaseFixture.ShowList(window)
         list.BindTasks(New TaskCollection)
         DatabaseFixture.Pump(300)
         Return list
@@ -272,8 +260,8 @@ Public Class EditorTests
     ''' </summary>
     <Test()> _
     Public Sub Job57_EditedAttachmentKeepsItsCategory()
-        StoredCategory("Errands")
-        StoredCategory("Paperwork")
+        DatabaseFixture.StoredCategory("Errands")
+        DatabaseFixture.StoredCategory("Paperwork")
         Dim t As Task = DatabaseFixture.NewTask("Call the dentist", Nothing)
         DB4.Instance.Save(t)
         Dim file As String = _Data.PathOf("note.txt")

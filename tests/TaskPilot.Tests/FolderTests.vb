@@ -318,12 +318,7 @@ Public Class FolderTests
     ''' </summary>
     <Test()> _
     Public Sub ACategoryFolderListsTheTasksOfTheCategory()
-        Dim cat As New Global.TaskPilot.Category
-        cat.UID = Guid.NewGuid().ToString()
-        cat.Title = "Home"
-        cat.CatType = Global.TaskPilot.eCategoryType.Category
-        Global.TaskPilot.DB4.Instance.Save(cat)
-        Global.TaskPilot.CategoryManager.Reset()
+        Dim cat As Global.TaskPilot.Category = DatabaseFixture.StoredCategory("Home")
 
         Dim folder As Global.TaskPilot.Project = NewRootFolder("A folder")
         Dim inCategory As New Global.TaskPilot.Task
@@ -418,12 +413,9 @@ Public Class FolderTests
         Next
 
         Dim window As New System.Windows.Forms.Form
-        Dim list As New Global.TaskPilot.TaskTreeList
         window.Size = New System.Drawing.Size(900, 600)
-        list.Dock = System.Windows.Forms.DockStyle.Fill
-        window.Controls.Add(list)
+        Dim list As Global.TaskPilot.TaskTreeList = DatabaseFixture.ShowList(window)
         Try
-            window.Show()
             list.ShowDateRange(True)
             System.Windows.Forms.Application.DoEvents()
             For Each day As Date In New Date() {Date.Today.AddDays(1), Date.Today}

@@ -50,17 +50,18 @@ Public Class PluginJobTests
         appSettings("SHOW_RENAME_FOLDER_MESSAGE") = False
 
         ' The window loads every plug-in of the program's folder; those it added are this test's.
-        Dim before As Integer = Plugins().Count
+        Dim before As Integer = Global.TaskPilot.GlobalVariables.Plugins.Count
         _Window = New Global.TaskPilot.MainForm
-        GlobalField("MainUI").SetValue(Nothing, _Window)
+        Global.TaskPilot.GlobalVariables.MainUI = _Window
         ' The tabs are laid out as on screen, so switching them is heard and the timeline has room.
         _Window.WorkArea1.Size = New System.Drawing.Size(1000, 600)
         Dim created As IntPtr = _Window.WorkArea1.tabWorkArea.Handle
-        For i As Integer = before To Plugins().Count - 1
-            _Added.Add(Plugins()(i))
-            If TypeOf Plugins()(i) Is TPJournal.TPJournalList Then _Journal = CType(Plugins()(i), TPJournal.TPJournalList)
-            If TypeOf Plugins()(i) Is TPLinks.TPLinksGrid Then _Links = CType(Plugins()(i), TPLinks.TPLinksGrid)
-            If TypeOf Plugins()(i) Is RecorderPlugin Then _Recorder = CType(Plugins()(i), RecorderPlugin)
+        For i As Integer = before To Global.TaskPilot.GlobalVariables.Plugins.Count - 1
+            Dim plugin As Object = Global.TaskPilot.GlobalVariables.Plugins(i)
+            _Added.Add(plugin)
+            If TypeOf plugin Is TPJournal.TPJournalList Then _Journal = CType(plugin, TPJournal.TPJournalList)
+            If TypeOf plugin Is TPLinks.TPLinksGrid Then _Links = CType(plugin, TPLinks.TPLinksGrid)
+            If TypeOf plugin Is RecorderPlugin Then _Recorder = CType(plugin, RecorderPlugin)
         Next
         OpenLast()
     End Sub
@@ -75,7 +76,7 @@ Public Class PluginJobTests
         _Window.Dispose()
         ' The disposed window's plug-ins hear no more of later databases.
         For Each plugin As Object In _Added
-            Plugins().Remove(plugin)
+            Global.TaskPilot.GlobalVariables.Plugins.Remove(plugin)
         Next
         Global.TaskPilot.Options.DB_BACKUP_ENABLED = _BackupEnabled
         Global.TaskPilot.ProjectManager.Instance.ConfirmDelete = _ConfirmDelete
@@ -85,14 +86,6 @@ Public Class PluginJobTests
         Catch ex As IO.IOException
         End Try
     End Sub
-
-    Private Shared Function GlobalField(ByVal name As String) As FieldInfo
-        Return GetType(Global.TaskPilot.MainForm).Assembly.GetType("TaskPilot.GlobalVariables").GetField(name)
-    End Function
-
-    Private Shared Function Plugins() As ArrayList
-        Return CType(GlobalField("Plugins").GetValue(Nothing), ArrayList)
-    End Function
 
     ''' <summary>
     ''' A control, bar item or field of a plug-in or form, by its field name.

@@ -167,10 +167,7 @@ Public Class RecurReminderAnalyzerTests
     Private Function ShowList(ByVal tasks As TaskCollection) As TaskTreeList
         _Window = New System.Windows.Forms.Form
         _Window.Size = New System.Drawing.Size(900, 600)
-        Dim list As New TaskTreeList
-        list.Dock = System.Windows.Forms.DockStyle.Fill
-        _Window.Controls.Add(list)
-        _Window.Show()
+        Dim list As TaskTreeList = DatabaseFixture.ShowList(_Window)
         list.BindTasks(tasks)
         System.Windows.Forms.Application.DoEvents()
         Return list

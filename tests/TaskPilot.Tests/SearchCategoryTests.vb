@@ -33,9 +33,9 @@ Public Class SearchCategoryTests
         dbSettings.Save()
         DB4.Instance.Save(folder)
 
-        _Home = StoredCategory("Home", 1)
-        _Work = StoredCategory("Work", 2)
-        _Garden = StoredCategory("Garden", 3)
+        _Home = DatabaseFixture.StoredCategory("Home", position:=1)
+        _Work = DatabaseFixture.StoredCategory("Work", position:=2)
+        _Garden = DatabaseFixture.StoredCategory("Garden", position:=3)
 
         _Report = StoredTask("Write report", folder.UID, 3, Date.MinValue, today.AddDays(-20), _Home)
         _Plumber = StoredTask("Call plumber", Nothing, 3, today, today.AddDays(-1), Nothing)
@@ -63,16 +63,6 @@ Public Class SearchCategoryTests
         Catch ex As IO.IOException
         End Try
     End Sub
-
-    Private Function StoredCategory(ByVal title As String, ByVal position As Integer) As Category
-        Dim c As New Category
-        c.UID = Guid.NewGuid().ToString()
-        c.Title = title
-        c.CatType = eCategoryType.Category
-        c.Position = position
-        DB4.Instance.Save(c)
-        Return c
-    End Function
 
     ''' <summary>
     ''' A stored task, filled as a loaded one; a completion date makes it checked.

@@ -19,19 +19,15 @@ Public Class TaskListTests
     Public Sub MakeDatabaseAndList()
         _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "TaskListTests-" & Guid.NewGuid().ToString("N") & ".tpt")
         Global.TaskPilot.DB4.Instance.OpenNew(_DatabasePath)
-        ' GlobalVariables is the program's Friend module; its settings field is set as the
-        ' database opening sets it.
-        GetType(Global.TaskPilot.TaskTreeList).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New Global.TaskPilot.DatabaseSettings)
+        ' The settings are set as the database opening sets them.
+        Global.TaskPilot.GlobalVariables.DBSettings = New Global.TaskPilot.DatabaseSettings
         Global.TaskPilot.Options.CHECK_ALL_CHILD_TASKS_WHEN_PARENT_TASK_CHECKED = False
         Global.TaskPilot.Options.CHECK_PARENT_TASK_WHEN_ALL_CHILDREN_TASKS_ARE_COMPLETED = False
         Global.TaskPilot.FilterManager.Instance.Clear()
 
         _Window = New System.Windows.Forms.Form
         _Window.Size = New System.Drawing.Size(900, 600)
-        _List = New Global.TaskPilot.TaskTreeList
-        _List.Dock = System.Windows.Forms.DockStyle.Fill
-        _Window.Controls.Add(_List)
-        _Window.Show()
+        _List = DatabaseFixture.ShowList(_Window)
         _Tasks = New Global.TaskPilot.TaskCollection
         _List.BindTasks(_Tasks)
         System.Windows.Forms.Application.DoEvents()
@@ -39,15 +35,7 @@ Public Class TaskListTests
 
     <TearDown()> _
     Public Sub RemoveDatabase()
-        If _Window IsNot Nothing Then
-            _Window.Close()
-            _Window.Dispose()
-        End If
-        Global.TaskPilot.DB4.Instance.Close()
-        Try
-            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
-        Catch ex As IO.IOException
-        End Try
+        DatabaseFixture.RemoveWindowAndDatabase(_Window, _DatabasePath)
     End Sub
 
     ''' <summary>

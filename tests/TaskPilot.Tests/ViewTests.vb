@@ -32,14 +32,13 @@ Public Class ViewTests
 
         _DatabasePath = IO.Path.Combine(IO.Path.GetTempPath(), "ViewTests-" & Guid.NewGuid().ToString("N") & ".tpt")
         DB4.Instance.OpenNew(_DatabasePath)
-        GetType(TaskTreeList).Assembly.GetType("TaskPilot.GlobalVariables").GetField("DBSettings").SetValue(Nothing, New DatabaseSettings)
+        GlobalVariables.DBSettings = New DatabaseSettings
         FilterManager.Instance.Clear()
         DB4.Instance.Save(_Folder)
 
-        _Ann = StoredCategory("Ann", eCategoryType.Owner)
-        _Bob = StoredCategory("Bob", eCategoryType.Owner)
-        _Waiting = StoredCategory("Waiting", eCategoryType.Status)
-        CategoryManager.Reset()
+        _Ann = DatabaseFixture.StoredCategory("Ann", eCategoryType.Owner)
+        _Bob = DatabaseFixture.StoredCategory("Bob", eCategoryType.Owner)
+        _Waiting = DatabaseFixture.StoredCategory("Waiting", eCategoryType.Status)
 
         StoredTask("Due today", _Folder.UID, today.AddDays(1).AddSeconds(-1), Date.MinValue, today.AddDays(-10), 3, owner:=_Ann)
         StoredTask("Due in 3 days", _Folder.UID, today.AddDays(3).AddHours(12), Date.MinValue, today.AddDays(-3), 2, status:=_Waiting, start:=today)
@@ -53,35 +52,15 @@ Public Class ViewTests
 
         _Window = New System.Windows.Forms.Form
         _Window.Size = New System.Drawing.Size(900, 600)
-        _List = New TaskTreeList
-        _List.Dock = System.Windows.Forms.DockStyle.Fill
-        _Window.Controls.Add(_List)
-        _Window.Show()
+        _List = DatabaseFixture.ShowList(_Window)
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
     <TearDown()> _
     Public Sub RemoveDatabase()
-        If _Window IsNot Nothing Then
-            _Window.Close()
-            _Window.Dispose()
-        End If
-        DB4.Instance.Close()
+        DatabaseFixture.RemoveWindowAndDatabase(_Window, _DatabasePath)
         CategoryManager.Reset()
-        Try
-            If IO.File.Exists(_DatabasePath) Then IO.File.Delete(_DatabasePath)
-        Catch ex As IO.IOException
-        End Try
     End Sub
-
-    Private Function StoredCategory(ByVal title As String, ByVal catType As eCategoryType) As Category
-        Dim c As New Category
-        c.UID = Guid.NewGuid().ToString()
-        c.Title = title
-        c.CatType = catType
-        DB4.Instance.Save(c)
-        Return c
-    End Function
 
     ''' <summary>
     ''' A stored task, filled as a loaded one so that no completion rule or list event runs;
@@ -234,7 +213,7 @@ Public Class ViewTests
     Public Sub Job52_CalendarShowsTasksFromStartToCompletion()
         Dim today As Date = Date.Today
         _List.LoadFolder(_Folder)
-        ShowCalendar()
+        DatabaseFixture.ShowCalendar(_List)
 
         Dim storage As DevExpress.XtraScheduler.SchedulerStorage = _List.calStorage
         Assert.AreEqual("Done late, Due in 3 days", Subjects(storage.Appointments.Items))
@@ -247,23 +226,10 @@ Public Class ViewTests
         _List.cboCalViewType.SelectedIndex = 0
         Assert.AreEqual(DevExpress.XtraScheduler.SchedulerViewType.Day, _List.cal.ActiveViewType)
 
-        ' A folder chosen while the calendar is shown replaces its appointments (the Master List's
-        ' tasks have no start date).
+        ' A folder chosen while the calendar is shown replaces its appointments. The Master List's
+        ' tasks have no start date, so none is drawn, not even the completed one.
         _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
         Assert.AreEqual("", Subjects(storage.Appointments.Items))
-    End Sub
-
-    ''' <summary>
-    ''' The Calendar tab, once the list has moved into the Tree View tab beside it.
-    ''' </summary>
-    Private Sub ShowCalendar()
-        Dim waited As Date = Date.Now
-        Do While Not _List.tabMain.IsHandleCreated AndAlso Date.Now < waited.AddSeconds(10)
-            System.Windows.Forms.Application.DoEvents()
-            System.Threading.Thread.Sleep(20)
-        Loop
-        _List.tabMain.SelectedTabPage = _List.tabCalendar
-        System.Windows.Forms.Application.DoEvents()
     End Sub
 
     ''' <summary>
@@ -273,7 +239,7 @@ Public Class ViewTests
     <Test()> _
     Public Sub Job52_CalendarListsTheTasksItCannotPlace()
         _List.LoadFolder(_Folder)
-        ShowCalendar()
+        DatabaseFixture.ShowCalendar(_List)
         Assert.AreEqual("Due in 20 days, Due in 40 days, Due today, Overdue", Unspecified())
 
         ' Given a start date, a task leaves the list for its day when the calendar is shown again.
@@ -281,21 +247,9 @@ Public Class ViewTests
             If t.Name = "Overdue" Then t.StartDate = Date.Today.AddDays(9)
         Next
         _List.tabMain.SelectedTabPage = _List.tabTreeView
-        ShowCalendar()
+        DatabaseFixture.ShowCalendar(_List)
         Assert.AreEqual("Due in 20 days, Due in 40 days, Due today", Unspecified())
         Assert.AreEqual("Overdue", Subjects(_List.calStorage.GetAppointments(Date.Today.AddDays(9), Date.Today.AddDays(10))))
-    End Sub
-
-    ''' <summary>
-    ''' Job 52: a completed task with no start date is listed under Unspecified Tasks and drawn on
-    ''' no day.
-    ''' </summary>
-    <Test()> _
-    Public Sub Job52_CalendarDrawsNoTaskItListsAsUnspecified()
-        _List.LoadFolder(New SpecialProject(Nothing, "Master List", QUAVELOR.TaskPilotPlugin.eSpecialFolderType.Unassigned))
-        ShowCalendar()
-        Assert.AreEqual("Done on time, Loose, Loose due soon", Unspecified())
-        Assert.AreEqual("", Subjects(_List.calStorage.GetAppointments(Date.Today.AddDays(-7), Date.Today.AddDays(7))))
     End Sub
 
     ''' <summary>
@@ -320,7 +274,7 @@ Public Class ViewTests
     ''' </summary>
     <Test()> _
     Public Sub Job52_WeekendBoxesAgreeWithTheMonthView()
-        ShowCalendar()
+        DatabaseFixture.ShowCalendar(_List)
         _List.cboCalViewType.SelectedIndex = 2
         Assert.AreEqual(_List.cal.Views.MonthView.ShowWeekend, _List.chkShowWeekend.Checked, "Show Weekend")
         Assert.AreEqual(_List.cal.Views.MonthView.CompressWeekend, _List.chkCompressWeekEnd.Checked, "Compress Weekend")
