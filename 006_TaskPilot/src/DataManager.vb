@@ -116,6 +116,8 @@ Public Class DataManager
 
     Public Sub SaveAll()
         If DB4.Instance.Closed Then Return ' belt and suspenders
+        ' Notes and description typed in the list go into the database they were typed for.
+        If GlobalVariables.MainUI IsNot Nothing Then GlobalVariables.MainUI.WorkArea1.taskTreeList1.SaveDetails()
 
         If Not (GlobalVariables.DBSettings Is Nothing) Then
             Try
@@ -603,6 +605,7 @@ Public Class DataManager
             Return Nothing
         End If
 
+        SaveAll()
         If DB4.Instance.Open(fileName) Is Nothing = False Then
             If Options.DB_BACKUP_ENABLED Then
                 Backup()

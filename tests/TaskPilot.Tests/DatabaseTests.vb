@@ -793,6 +793,46 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' Jobs 1 and 2: a note typed just before File > Open goes into the database it was typed for,
+    ''' and not into the one opened.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job02_ANoteTypedBeforeOpenStaysInItsDatabase()
+        Dim other As String = _Data.PathOf("Other.tpt")
+        _Data.MakeDatabase(other, "Other", "Folder", "Other task")
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        _Window.WorkArea1.taskTreeList1.textEditorNotes.textControl1.Text = "Typed"
+        Using answers As New DialogAnswers
+            answers.AddFile(other)
+            Click(_Window.openFile)
+        End Using
+        CollectionAssert.AreEqual(New String() {"Other task"}, DatabaseJobTests.NamesInOpenDatabase())
+        Assert.AreEqual("Typed", NotesIn(_Data.PathOf("Last.tpt")))
+    End Sub
+
+    ''' <summary>
+    ''' Job 6: File > Close Database with a note just typed keeps the note and closes: no name in
+    ''' the title, the tool bar disabled, nothing to reopen at the next start.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job06_CloseDatabaseKeepsTheNoteJustTypedAndCloses()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        _Window.WorkArea1.taskTreeList1.textEditorNotes.textControl1.Text = "Typed"
+        Click(_Window.menuCloseDatabase)
+        StringAssert.DoesNotContain("[", _Window.Text)
+        Assert.IsTrue(DB4.Instance.Closed)
+        Assert.IsFalse(_Window.btnProperties.Enabled)
+        Assert.AreEqual(String.Empty, [Global].applicationSettings("LAST_USED_DATABASE_PATH"))
+        Assert.AreEqual("Typed", NotesIn(_Data.PathOf("Last.tpt")))
+    End Sub
+
+    ''' <summary>The notes of the one task stored in the file.</summary>
+    Private Shared Function NotesIn(ByVal file As String) As String
+        DB4.Instance.Open(file)
+        Return CType(DB4.Instance.GetItems(GetType(Task))(0), Task).Notes
+    End Function
+
+    ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
     ''' put back by the next window (RestoreLayout).
     ''' </summary>
