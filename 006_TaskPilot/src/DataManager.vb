@@ -302,6 +302,8 @@ Public Class DataManager
                     If GlobalVariables.DBSettings Is Nothing Then GlobalVariables.DBSettings = New DatabaseSettings
 
                     If Not IsValidPassword() Then
+                        GlobalVariables.DBPath = Nothing
+                        GlobalVariables.DBName = Nothing
                         DB4.Instance.Close()
                         GlobalVariables.DBSettings = Nothing
                         _Opened = False

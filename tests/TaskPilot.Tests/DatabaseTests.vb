@@ -359,6 +359,31 @@ Public Class DatabaseJobTests
         Assert.IsFalse(DB4.Instance.OpenTest(foreign))
     End Sub
 
+    ''' <summary>
+    ''' Job 3: after a wrong password at the start, the recent-list entry (DataManager.OpenDatabase)
+    ''' asks again, and the right one opens the database.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job03_TheRecentEntryAsksAgainAfterAWrongPasswordAtTheStart()
+        Dim file As String = _Data.PathOf("CopyA.tpt")
+        _Data.MakeDatabase(file, "CopyA", "Folder", "Task", "secret")
+        [Global].applicationSettings("LAST_USED_DATABASE_PATH") = file
+        [Global].applicationSettings("LAST_USED_DATABASE_NAME") = "CopyA"
+
+        Using answers As New DialogAnswers
+            For Each typed As String In New String() {"guess", "secret"}
+                Dim password As String = typed
+                answers.Add(Of DatabasePassword)(Sub(d)
+                                                     d.txtPassword.Text = password
+                                                     DialogAnswers.Press(d.cmdOK)
+                                                 End Sub)
+            Next
+            DataManager.Instance.OpenLastDatabase(Nothing)
+            Assert.IsFalse(DataManager.Instance.Opened)
+            OpenThroughDataManager(file)
+        End Using
+    End Sub
+
     <Test()> _
     Public Sub Job02_OpeningACurrentFileKeepsWhatSyncDoesNotCarry()
         ' A file of the program's own version is not rebuilt on open: objects that replication does
