@@ -1344,12 +1344,13 @@ Partial Public Class TaskTreeList
     End Sub
 
     ''' <summary>
-    ''' Shows the focused task's folder in the folder tree.
+    ''' Shows the focused task's folder in the folder tree, with the task focused in it.
     ''' </summary>
     Public Sub GoToFolder()
         Dim t As Task = SelectedTask
         If t Is Nothing OrElse t.FolderUID Is Nothing Then Return
         ProjectManager.FindProject(t.FolderUID)
+        FocusTask(t)
     End Sub
 
     ''' <summary>

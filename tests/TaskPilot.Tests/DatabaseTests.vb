@@ -818,6 +818,26 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' Job 41: Go to on a task of All Tasks shows its folder with that task focused, not the one
+    ''' focused there last.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job41_GoToFromAllTasksFocusesTheTaskInItsFolder()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        Dim list As TaskTreeList = _Window.WorkArea1.taskTreeList1
+        Dim folder As IFolder = list.CurrentFolder
+        Dim target As Task = list.SelectedTask
+        list.QuickAdd("Another task", Nothing, False)
+        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In _Window.systemTree1.treeList1.Nodes
+            If CStr(n.GetValue(0)) = "All Tasks" Then _Window.systemTree1.treeList1.FocusedNode = n
+        Next
+        list.FocusTask(target)
+        list.popupGoTo.PerformClick()
+        Assert.AreSame(folder, list.CurrentFolder)
+        Assert.AreEqual(target.UID, list.SelectedTask.UID)
+    End Sub
+
+    ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
     ''' put back by the next window (RestoreLayout).
     ''' </summary>
