@@ -359,6 +359,31 @@ Public Class DatabaseJobTests
         Assert.IsFalse(DB4.Instance.OpenTest(foreign))
     End Sub
 
+    ''' <summary>
+    ''' Job 3: after a wrong password at the start, the recent-list entry (DataManager.OpenDatabase)
+    ''' asks again, and the right one opens the database.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job03_TheRecentEntryAsksAgainAfterAWrongPasswordAtTheStart()
+        Dim file As String = _Data.PathOf("CopyA.tpt")
+        _Data.MakeDatabase(file, "CopyA", "Folder", "Task", "secret")
+        [Global].applicationSettings("LAST_USED_DATABASE_PATH") = file
+        [Global].applicationSettings("LAST_USED_DATABASE_NAME") = "CopyA"
+
+        Using answers As New DialogAnswers
+            For Each typed As String In New String() {"guess", "secret"}
+                Dim password As String = typed
+                answers.Add(Of DatabasePassword)(Sub(d)
+                                                     d.txtPassword.Text = password
+                                                     DialogAnswers.Press(d.cmdOK)
+                                                 End Sub)
+            Next
+            DataManager.Instance.OpenLastDatabase(Nothing)
+            Assert.IsFalse(DataManager.Instance.Opened)
+            OpenThroughDataManager(file)
+        End Using
+    End Sub
+
     <Test()> _
     Public Sub Job02_OpeningACurrentFileKeepsWhatSyncDoesNotCarry()
         ' A file of the program's own version is not rebuilt on open: objects that replication does
@@ -831,6 +856,26 @@ Public Class DatabaseMainWindowTests
         DB4.Instance.Open(file)
         Return CType(DB4.Instance.GetItems(GetType(Task))(0), Task).Notes
     End Function
+
+    ''' <summary>
+    ''' Job 41: Go to on a task of All Tasks shows its folder with that task focused, not the one
+    ''' focused there last.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job41_GoToFromAllTasksFocusesTheTaskInItsFolder()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        Dim list As TaskTreeList = _Window.WorkArea1.taskTreeList1
+        Dim folder As IFolder = list.CurrentFolder
+        Dim target As Task = list.SelectedTask
+        list.QuickAdd("Another task", Nothing, False)
+        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In _Window.systemTree1.treeList1.Nodes
+            If CStr(n.GetValue(0)) = "All Tasks" Then _Window.systemTree1.treeList1.FocusedNode = n
+        Next
+        list.FocusTask(target)
+        list.popupGoTo.PerformClick()
+        Assert.AreSame(folder, list.CurrentFolder)
+        Assert.AreEqual(target.UID, list.SelectedTask.UID)
+    End Sub
 
     ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
