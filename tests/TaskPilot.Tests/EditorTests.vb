@@ -108,7 +108,8 @@ Public Class EditorTests
     ''' <summary>
     ''' Jobs 28 and 44: the Task Editor's calendars open on the task's dates. The due date's shows
     ''' its month with the day marked, and a day clicked there is what OK stores; the reminder's
-    ''' shows the reminder's month; with no due date, the due date's shows this month.
+    ''' shows the reminder's month; with no due date, the due date's shows this month, and the
+    ''' month of a quick pick's day when it reopens.
     ''' </summary>
     <Test()> _
     Public Sub Job28_Job44_CalendarsOpenOnTheTasksDates()
@@ -134,6 +135,12 @@ Public Class EditorTests
         Shown(undated).popupContainerEditDueDate.ShowPopup()
         DatabaseFixture.Pump(200)
         Assert.IsTrue(ShowsMonthOf(undated.dueDateNavigator, Date.Today), "the calendar does not show this month")
+        For Each pick As Control In New Control() {undated.cmdDue_FirstDayOfNextMonth, undated.cmdDue_LastDayOfMonth}
+            DialogAnswers.Press(pick)
+            undated.popupContainerEditDueDate.ShowPopup()
+            DatabaseFixture.Pump(200)
+            Assert.IsTrue(ShowsMonthOf(undated.dueDateNavigator, undated.DueDate), "the calendar does not show the month of " & undated.DueDate.ToShortDateString)
+        Next
     End Sub
 
     ''' <summary>Whether a calendar shows the whole month of the day.</summary>

@@ -264,7 +264,7 @@ namespace DevExpress.XtraEditors.Controls {
 				editDate = value;
 				if(!IsDateSelected(value)) { SelectionStart = SelectionEnd = value; Selection.Clear(); Selection.Add(value); }
 				bool moved = false;
-				if(value.Date < StartDate || value.Date > EndDate) { fStartDate = GetFirstDayOfMonth(value); moved = true; }
+				if(GetFirstDayOfMonth(value) < fStartDate || GetFirstDayOfMonth(value) >= fStartDate.AddMonths(Math.Max(1, calendars.Count))) { fStartDate = GetFirstDayOfMonth(value); moved = true; }
 				OnEditDateChanged();
 				if(moved) RaiseEditDateModified(true); else Invalidate();
 			}
