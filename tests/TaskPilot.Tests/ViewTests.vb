@@ -183,12 +183,32 @@ Public Class ViewTests
         Assert.AreNotEqual(DevExpress.XtraBars.Docking.DockVisibility.Visible, _List.dockDateRange.Visibility)
     End Sub
 
-    ''' <summary>Job 49: the Date Range navigator draws its days in the list's font; only days with tasks are bold.</summary>
+    ''' <summary>
+    ''' Job 49: the Date Range navigator draws its days in the list's font; only days with tasks are
+    ''' bold, and after paging its arrows past the months shown and back every day with a task is.
+    ''' </summary>
     <Test()> _
     Public Sub Job49_OnlyTheDaysWithTasksAreBold()
         _List.ShowDateRange(True)
         _List.cboDateType.SelectedIndex = 0
         Assert.IsFalse(_List.dateNavigator1.Font.Bold, "every day of the navigator is bold")
+
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim months As DevExpress.XtraEditors.Calendar.CalendarCollection = CType(_List.dateNavigator1.GetType().GetProperty("Calendars", flags).GetValue(_List.dateNavigator1, Nothing), DevExpress.XtraEditors.Calendar.CalendarCollection)
+        For i As Integer = 1 To 2 * months.Count
+            Dim arrow As System.Drawing.Rectangle = If(i <= months.Count, months(0).RightArrow, months(0).LeftArrow)
+            Dim click As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, arrow.X + 2, arrow.Y + 2, 0)
+            GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(_List.dateNavigator1, New Object() {click})
+        Next
+        Dim due As New List(Of Date)
+        For Each a As DevExpress.XtraScheduler.Appointment In _List._ReminderStorage.Appointments.Items
+            due.Add(a.Start.Date)
+        Next
+        For Each month As DevExpress.XtraEditors.Calendar.CalendarObjectInfoArgs In months
+            For Each cell As DevExpress.XtraScheduler.Drawing.DateNavigatorDayNumberCellInfo In month.DayCells
+                Assert.IsTrue(cell.Bold OrElse Not due.Contains(cell.Date), "a day with a task is not bold: " & cell.Date.ToShortDateString)
+            Next
+        Next
     End Sub
 
     ''' <summary>

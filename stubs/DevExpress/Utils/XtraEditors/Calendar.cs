@@ -251,11 +251,11 @@ namespace DevExpress.XtraEditors.Controls {
 		public DateTime SelectionStart { get; set; }
 		[Browsable(false)]
 		public DateTime SelectionEnd { get; set; }
-		/// <summary>The first and last days shown.</summary>
+		/// <summary>The first and last days shown from the start month on, also before a new start month is laid out.</summary>
 		[Browsable(false)]
-		public DateTime StartDate { get { return calendars.Count == 0 ? fStartDate : ((DateEditInfoArgs)calendars[0]).FirstVisibleDate; } }
+		public DateTime StartDate { get { return calendars.Count == 0 ? fStartDate : ((DateEditInfoArgs)calendars[0]).GetFirstVisibleDate(fStartDate); } }
 		[Browsable(false)]
-		public DateTime EndDate { get { return calendars.Count == 0 ? fStartDate.AddMonths(1).AddDays(-1) : ((DateEditInfoArgs)calendars[calendars.Count - 1]).LastVisibleDate; } }
+		public DateTime EndDate { get { return calendars.Count == 0 ? fStartDate.AddMonths(1).AddDays(-1) : ((DateEditInfoArgs)calendars[calendars.Count - 1]).GetFirstVisibleDate(fStartDate.AddMonths(calendars.Count - 1)).AddDays(41); } }
 		/// <summary>The edit date; setting it makes it the selected day (unless it already is) and shows its month.</summary>
 		public DateTime DateTime {
 			get { return editDate; }
