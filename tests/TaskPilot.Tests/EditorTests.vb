@@ -171,6 +171,36 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
+    ''' Job 30: the Task Editor's Start and Completed Date of a task show their whole date and
+    ''' time beside their left button, from its first digit to its last.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job30_DateBoxesShowTheirWholeDateAndTime()
+        Dim t As New Task
+        t.Name = "Renew the passport"
+        t.StartDate = New Date(2026, 12, 15, 17, 0, 0)
+        t.Completed = New Date(2026, 12, 16, 9, 30, 0)
+        Dim editor As New TaskEditor
+        editor.LoadTask(t)
+        For Each box As DevExpress.XtraEditors.DateEdit In New DevExpress.XtraEditors.DateEdit() {Shown(editor).dtStart, editor.dtCompleted}
+            ' The columns of ink between the left button and the first button after the text.
+            Dim first As Integer = -1, last As Integer
+            For x As Integer = 3 To box.ClientSize.Width - 1
+                If box.GetChildAtPoint(New Point(x, box.Height \ 2)) IsNot Nothing Then
+                    If first >= 0 Then Exit For
+                ElseIf InkOnScreen(box, New Rectangle(x, 3, 1, box.ClientSize.Height - 6)) > 0 Then
+                    If first < 0 Then first = x
+                    last = x
+                End If
+            Next
+            Using g As Graphics = box.CreateGraphics()
+                Dim whole As Single = g.MeasureString(box.Text.Trim(), box.Font, 500, StringFormat.GenericTypographic).Width
+                Assert.GreaterOrEqual(last - first + 1, whole - 2, "a button covers some of " & box.Text.Trim())
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Job 7: an icon picked in File > Properties closes the popup from inside the picker's mouse-up.
     ''' The closed drop-down must give up the keyboard: Mono hands every click to the tool strip that
     ''' holds it, so a closed (and disposed) one took the next click and ended the program.

@@ -129,10 +129,12 @@ namespace DevExpress.XtraEditors {
 		}
 		int textMargin, textMarginSet = -1;
 		/// <summary>
-		/// A text box's text (a spin box's too) starts after its left buttons. Mono's text box starts it
-		/// at its document's left margin, which nothing public sets (and which a new border style puts back).
+		/// A text box's text (a spin box's and a date box's too) starts after its left buttons. Mono's
+		/// text box starts it at its document's left margin, which nothing public sets (and which a
+		/// new border style puts back).
 		/// </summary>
 		void MoveTextPast(int left) {
+			if(owner is DateEdit) { ((DateEdit)owner).MoveTextPast(left); return; }
 			const BindingFlags hidden = BindingFlags.Instance | BindingFlags.NonPublic;
 			Control box = owner is UpDownBase ? (Control)typeof(UpDownBase).GetField("txtView", hidden)?.GetValue(owner) : owner;
 			object document = box is TextBoxBase ? typeof(TextBoxBase).GetField("document", hidden)?.GetValue(box) : null;

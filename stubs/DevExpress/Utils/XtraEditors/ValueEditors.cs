@@ -261,6 +261,18 @@ namespace DevExpress.XtraEditors {
 			}
 		}
 		protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitCalendarFont(); }
+		string indent = "";
+		/// <summary>
+		/// Mono's picker draws its text from its left edge: the pattern shown starts with spaces (one
+		/// quoted part) as wide as the left buttons.
+		/// </summary>
+		internal void MoveTextPast(int left) {
+			string spaces = "";
+			using(Bitmap b = new Bitmap(1, 1)) using(Graphics g = Graphics.FromImage(b)) using(StringFormat f = new StringFormat(StringFormat.GenericTypographic) { FormatFlags = StringFormatFlags.MeasureTrailingSpaces })
+				while(spaces.Length < left && g.MeasureString(spaces, Font, PointF.Empty, f).Width < left) spaces += " ";
+			if(spaces.Length > 0) spaces = "'" + spaces + "'";
+			if(spaces != indent) { indent = spaces; ShowValue(editValue); }
+		}
 		public virtual string EditorTypeName { get { return "DateEdit"; } }
 		protected RepositoryItem PropertiesCore { get { return properties ?? (properties = EditorSettings.Create(this, EditorTypeName, CreateDefaultProperties)); } }
 		protected virtual RepositoryItem CreateDefaultProperties() { return new RepositoryItemDateEdit(); }
@@ -303,7 +315,7 @@ namespace DevExpress.XtraEditors {
 					DateTime d = (DateTime)value;
 					if(d < MinDate) d = MinDate; if(d > MaxDate) d = MaxDate;
 					Value = d;
-					CustomFormat = DisplayPattern;
+					CustomFormat = indent + DisplayPattern;
 				} else CustomFormat = " ";
 			} finally { syncing = false; }
 			Invalidate(); // Mono's picker redraws on a new date, not on a new format
