@@ -972,6 +972,21 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' A number typed into File > Backup/Restore's Max. backups after another typed one is the one
+    ''' OK keeps: keys as a user types them (5, Tab, back, all chosen, 4).
+    ''' </summary>
+    <Test()> _
+    Public Sub Job10_MaxBackupsKeepsTheLastNumberTyped()
+        OpenWithBackups("Typed", 30, 1)
+        Using answers As New DialogAnswers
+            answers.Add(Of BackupRestore)(Sub(d) FolderTests.TypeOnTheKeyboard(d.numBackups, Sub() DialogAnswers.Press(d.cmdOK), "Control_L+a", "5", "Tab", "Shift_L+Tab", "Control_L+a", "4"))
+            Click(_Window.menuBackupRestore)
+            CollectionAssert.IsEmpty(answers.Errors)
+        End Using
+        Assert.AreEqual(4, Options.DB_BACKUP_COUNT)
+    End Sub
+
+    ''' <summary>
     ''' Restore to Current of the only backup (one kept, the default) brings its tasks back; a
     ''' backup that fails to open leaves the database as it was, open again.
     ''' </summary>

@@ -461,6 +461,7 @@ Public Class FolderTests
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal button As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
     Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
     Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As ULong) As Byte
+    Private Declare Function XStringToKeysym Lib "libX11.so.6" (ByVal name As String) As ULong
     Private Const XK_Control_L As ULong = &HFFE3UL
 
     ''' <summary>
@@ -492,6 +493,37 @@ Public Class FolderTests
             Threading.Thread.Sleep(10)
         End While
         System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' A user's keys on the X display's own keyboard, typed into the control once clicked with
+    ''' the mouse: each key as X names it, those joined by "+" held together ("Control_L+a"). They
+    ''' come from another thread while the caller goes back to the window's loop, which takes them
+    ''' as a user's (Tab moves on there, not in DoEvents); then the control runs the last step.
+    ''' </summary>
+    Friend Shared Sub TypeOnTheKeyboard(ByVal target As System.Windows.Forms.Control, ByVal thenDo As Action, ByVal ParamArray keys As String())
+        Dim over As System.Drawing.Point = target.PointToScreen(New System.Drawing.Point(target.Width \ 2, target.Height \ 2))
+        Dim keyboard As New Threading.Thread(Sub()
+                                                 Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+                                                 XTestFakeMotionEvent(display, -1, over.X, over.Y, 0)
+                                                 XTestFakeButtonEvent(display, 1, 1, 0)
+                                                 XTestFakeButtonEvent(display, 1, 0, 0)
+                                                 For Each key As String In keys
+                                                     Dim names As String() = key.Split("+"c)
+                                                     For Each name As String In names
+                                                         XTestFakeKeyEvent(display, XKeysymToKeycode(display, XStringToKeysym(name)), 1, 0)
+                                                     Next
+                                                     Array.Reverse(names)
+                                                     For Each name As String In names
+                                                         XTestFakeKeyEvent(display, XKeysymToKeycode(display, XStringToKeysym(name)), 0, 0)
+                                                     Next
+                                                     XFlush(display)
+                                                     Threading.Thread.Sleep(200)
+                                                 Next
+                                                 XCloseDisplay(display)
+                                                 target.BeginInvoke(thenDo)
+                                             End Sub)
+        keyboard.Start()
     End Sub
 
     ''' <summary>

@@ -206,6 +206,11 @@ namespace DevExpress.XtraEditors {
 			if(!syncing) { Commit(); }
 			base.OnValueChanged(e);
 		}
+		/// <summary>
+		/// Mono's box waits for the text it writes to come back as a change; the same text does not,
+		/// and the next typed one would then only end the wait and be lost.
+		/// </summary>
+		protected override void UpdateEditText() { string shown = Text; base.UpdateEditText(); if(Text == shown) ChangingText = false; }
 		public override void UpButton() { if(!PropertiesCore.ReadOnly) base.UpButton(); }
 		public override void DownButton() { if(!PropertiesCore.ReadOnly) base.DownButton(); }
 		void OnEditorButtonClick(EditorButton button) {
