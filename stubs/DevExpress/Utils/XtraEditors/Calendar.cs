@@ -93,8 +93,6 @@ namespace DevExpress.XtraEditors.ViewInfo {
 			int offset = ((int)first.DayOfWeek - (int)FirstDayOfWeek + 7) % 7;
 			return first.Ticks >= TimeSpan.FromDays(offset).Ticks ? first.AddDays(-offset) : first;
 		}
-		public DateTime FirstVisibleDate { get; private set; }
-		public DateTime LastVisibleDate { get; private set; }
 		/// <summary>Lays out the header, the week day row and six weeks of day cells inside Bounds.</summary>
 		public virtual void CalcViewInfo(Graphics g) {
 			DevExpress.XtraEditors.Controls.DateControl c = Calendar;
@@ -107,10 +105,8 @@ namespace DevExpress.XtraEditors.ViewInfo {
 			WeekDaysBounds = new Rectangle(x0, Header.Bottom, 7 * cell.Width, cell.Height);
 			WeekNumbersBounds = c.ShowWeekNumbers ? new Rectangle(r.X, WeekDaysBounds.Bottom, cell.Width, 6 * cell.Height) : Rectangle.Empty;
 			DayCells.Clear();
-			FirstVisibleDate = GetFirstVisibleDate(CurrentMonth);
-			DateTime date = FirstVisibleDate;
+			DateTime date = GetFirstVisibleDate(CurrentMonth);
 			for(int i = 0; i < 42; i++, date = date.AddDays(1)) {
-				LastVisibleDate = date;
 				if(!CanAddDate(date)) { if(date >= MaxValue.Date) break; continue; }
 				DayNumberCellInfo cellInfo = CreateDayCell(date);
 				cellInfo.Bounds = new Rectangle(x0 + (i % 7) * cell.Width, WeekDaysBounds.Bottom + (i / 7) * cell.Height, cell.Width, cell.Height);
