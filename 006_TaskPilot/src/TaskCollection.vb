@@ -115,7 +115,10 @@ Public Class TaskCollection
            ' The children > 0 check leaves a parent with no remaining subtasks at its last value
            ' and avoids dividing by zero.
            If Not par Is Nothing AndAlso children > 0 Then
+               Dim before As Integer = par.Percent
                par.Percent = percentsum / children
+               ' A parent that the roll-up changed is stored, as the edited task is.
+               If par.Percent <> before Then par.Save()
 
                RaiseEvent PercentChanged(par)
 

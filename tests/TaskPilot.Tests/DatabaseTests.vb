@@ -878,6 +878,24 @@ Public Class DatabaseMainWindowTests
     End Sub
 
     ''' <summary>
+    ''' Job 36: the percent set on a subtask rolls up to its parent and grandparent, which keep it
+    ''' in the file.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job36_TheParentsKeepTheRolledUpPercent()
+        _Window.OpenDatabase(_Data.PathOf("Last.tpt"))
+        Dim list As TaskTreeList = _Window.WorkArea1.taskTreeList1
+        Dim top As Task = list.SelectedTask
+        Dim parent As Task = list.QuickAdd("Parent", Nothing, True)
+        list.QuickAdd("Child", Nothing, True)
+        Click(list.menuPercent50)
+        DataManager.Instance.CloseDatabase()
+        DB4.Instance.Open(_Data.PathOf("Last.tpt"))
+        Assert.AreEqual(50, DB4.Instance.GetTask(parent.UID).Percent)
+        Assert.AreEqual(50, DB4.Instance.GetTask(top.UID).Percent)
+    End Sub
+
+    ''' <summary>
     ''' The folder panels come back at the width they were left at: kept on close (SaveLayout),
     ''' put back by the next window (RestoreLayout).
     ''' </summary>
