@@ -108,8 +108,8 @@ Public Class EditorTests
     ''' <summary>
     ''' Jobs 28 and 44: the Task Editor's calendars open on the task's dates. The due date's shows
     ''' its month with the day marked, and a day clicked there is what OK stores; the reminder's
-    ''' shows the reminder's month; with no due date, the due date's shows this month, and the
-    ''' month of a quick pick's day when it reopens.
+    ''' shows the reminder's month, and after its ► the next month with the day moved; with no due
+    ''' date, the due date's shows this month, and the month of a quick pick's day when it reopens.
     ''' </summary>
     <Test()> _
     Public Sub Job28_Job44_CalendarsOpenOnTheTasksDates()
@@ -129,6 +129,10 @@ Public Class EditorTests
         editor.popupReminder.ShowPopup()
         DatabaseFixture.Pump(200)
         Assert.IsTrue(ShowsMonthOf(editor.reminderNavigator, t.Reminder), "the calendar does not show March 2027")
+        Dim months As DevExpress.XtraEditors.Calendar.CalendarCollection = CType(GetType(DevExpress.XtraEditors.Controls.DateControl).GetProperty("Calendars", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(editor.reminderNavigator, Nothing), DevExpress.XtraEditors.Calendar.CalendarCollection)
+        Raise(editor.reminderNavigator, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, months(0).RightArrow.X + 2, months(0).RightArrow.Y + 2, 0))
+        Assert.AreEqual(New Date(2027, 4, 1), months(0).CurrentMonth, "the arrow does not show April 2027")
+        CollectionAssert.AreEqual(New Date() {New Date(2027, 4, 5)}, editor.reminderNavigator.Selection)
 
         Dim undated As New TaskEditor
         undated.LoadTask(New Task)

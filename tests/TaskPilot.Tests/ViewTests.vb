@@ -185,7 +185,8 @@ Public Class ViewTests
 
     ''' <summary>
     ''' Job 49: the Date Range navigator draws its days in the list's font; only days with tasks are
-    ''' bold, and after paging its arrows past the months shown and back every day with a task is.
+    ''' bold, and after paging its arrows past the months shown and back every day with a task in
+    ''' them is (the neighbouring months' grey days are not counted in).
     ''' </summary>
     <Test()> _
     Public Sub Job49_OnlyTheDaysWithTasksAreBold()
@@ -206,7 +207,7 @@ Public Class ViewTests
         Next
         For Each month As DevExpress.XtraEditors.Calendar.CalendarObjectInfoArgs In months
             For Each cell As DevExpress.XtraScheduler.Drawing.DateNavigatorDayNumberCellInfo In month.DayCells
-                Assert.IsTrue(cell.Bold OrElse Not due.Contains(cell.Date), "a day with a task is not bold: " & cell.Date.ToShortDateString)
+                Assert.IsTrue(cell.Bold OrElse Not cell.IsActive OrElse Not due.Contains(cell.Date), "a day with a task is not bold: " & cell.Date.ToShortDateString)
             Next
         Next
     End Sub

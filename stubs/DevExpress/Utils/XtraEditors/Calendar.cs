@@ -247,11 +247,11 @@ namespace DevExpress.XtraEditors.Controls {
 		public DateTime SelectionStart { get; set; }
 		[Browsable(false)]
 		public DateTime SelectionEnd { get; set; }
-		/// <summary>The first and last days shown from the start month on, also before a new start month is laid out.</summary>
+		/// <summary>The first and last days of the months shown from the start month on (not the neighbouring months' grey days), also before a new start month is laid out.</summary>
 		[Browsable(false)]
-		public DateTime StartDate { get { return calendars.Count == 0 ? fStartDate : ((DateEditInfoArgs)calendars[0]).GetFirstVisibleDate(fStartDate); } }
+		public DateTime StartDate { get { return fStartDate; } }
 		[Browsable(false)]
-		public DateTime EndDate { get { return calendars.Count == 0 ? fStartDate.AddMonths(1).AddDays(-1) : ((DateEditInfoArgs)calendars[calendars.Count - 1]).GetFirstVisibleDate(fStartDate.AddMonths(calendars.Count - 1)).AddDays(41); } }
+		public DateTime EndDate { get { return fStartDate.AddMonths(Math.Max(1, calendars.Count)).AddDays(-1); } }
 		/// <summary>The edit date; setting it makes it the selected day (unless it already is) and shows its month.</summary>
 		public DateTime DateTime {
 			get { return editDate; }
