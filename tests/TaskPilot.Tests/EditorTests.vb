@@ -208,6 +208,75 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
+    ''' Jobs 28 and 30: the Task Editor's Start and Completed Date drop-downs of a task with neither
+    ''' date open on today.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job30_EmptyDateBoxesOpenOnToday()
+        Dim editor As New TaskEditor
+        editor.LoadTask(New Task)
+        For Each box As DevExpress.XtraEditors.DateEdit In New DevExpress.XtraEditors.DateEdit() {Shown(editor).dtStart, editor.dtCompleted}
+            Assert.AreEqual(Date.Today, DroppedCalendar(box).SelectionStart.Date, box.Name)
+            Raise(box, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Jobs 30 and 31: the day marked in an empty date box's drop-down, clicked, is taken: the Task
+    ''' Editor's Start Date after Now and then ×, saved; a task's empty due-date cell edited in the
+    ''' list, posted with Enter.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job30_Job31_EmptyDateBoxesTakeTheMarkedDay()
+        Dim t As New Task
+        Dim editor As New TaskEditor
+        editor.LoadTask(t)
+        Dim box As DevExpress.XtraEditors.DateEdit = Shown(editor).dtStart
+        For Each button As String In New String() {"Now", "×"}
+            DialogAnswers.Press(box.Controls.Cast(Of Control).First(Function(c) c.Text = button))
+        Next
+        ClickTheMarkedDay(box)
+        editor.Save()
+        Assert.AreEqual(Date.Today, t.StartDate.Date, "the Task Editor")
+
+        Dim list As TaskTreeList = ListOnWindow(), tasks As New TaskCollection
+        tasks.AddExisting(New Task)
+        list.BindTasks(tasks)
+        list.InPlaceEditing = True
+        list.FocusTask(tasks(0))
+        list.treeList1.FocusedColumn = list.treeList1.Columns.ColumnByFieldName("DueDate")
+        list.treeList1.ShowEditor()
+        box = CType(list.treeList1.ActiveEditor, DevExpress.XtraEditors.DateEdit)
+        ClickTheMarkedDay(box)
+        Raise(box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.AreEqual(Date.Today, tasks(0).DueDate.Date, "the list")
+    End Sub
+
+    ''' <summary>A date box's calendar, dropped down.</summary>
+    Private Shared Function DroppedCalendar(ByVal box As DevExpress.XtraEditors.DateEdit) As MonthCalendar
+        Raise(box, "OnKeyDown", New KeyEventArgs(Keys.F4))
+        DatabaseFixture.Pump(200)
+        Return CType(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), MonthCalendar)
+    End Function
+
+    ''' <summary>A click on the day marked in a date box's calendar, dropped down.</summary>
+    Private Shared Sub ClickTheMarkedDay(ByVal box As DevExpress.XtraEditors.DateEdit)
+        Dim calendar As MonthCalendar = DroppedCalendar(box)
+        For y As Integer = 0 To calendar.Height - 1 Step 3
+            For x As Integer = 0 To calendar.Width - 1 Step 3
+                Dim hit As MonthCalendar.HitTestInfo = calendar.HitTest(x, y)
+                If hit.HitArea = MonthCalendar.HitArea.Date AndAlso hit.Time.Date = calendar.SelectionStart.Date Then
+                    Raise(calendar, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                    Raise(calendar, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                    DatabaseFixture.Pump(200)
+                    Return
+                End If
+            Next
+        Next
+        Assert.Fail("the calendar shows no marked day")
+    End Sub
+
+    ''' <summary>
     ''' Job 7: an icon picked in File > Properties closes the popup from inside the picker's mouse-up.
     ''' The closed drop-down must give up the keyboard: Mono hands every click to the tool strip that
     ''' holds it, so a closed (and disposed) one took the next click and ended the program.

@@ -3,6 +3,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 using DevExpress.LookAndFeel;
 using DevExpress.Utils;
@@ -250,6 +251,8 @@ namespace DevExpress.XtraEditors {
 			host = new EditorButtonsHost(this, b => b.Kind == ButtonPredefines.Combo || b.Kind == ButtonPredefines.DropDown || b.Kind == ButtonPredefines.Down, OnEditorButtonClick) { ReservedWidth = SystemInformation.VerticalScrollBarWidth + 2 };
 			ApplyProperties();
 			FitCalendarFont();
+			MonthCalendar calendar = typeof(DateTimePicker).GetField("month_calendar", BindingFlags.Instance | BindingFlags.NonPublic)?.GetValue(this) as MonthCalendar;
+			if(calendar != null) calendar.DateSelected += delegate { OnCloseUp(EventArgs.Empty); };
 		}
 		/// <summary>
 		/// Mono's drop-down calendar draws a day only if its line fits the day's cell, which is as
@@ -321,7 +324,7 @@ namespace DevExpress.XtraEditors {
 					if(d < MinDate) d = MinDate; if(d > MaxDate) d = MaxDate;
 					Value = d;
 					CustomFormat = indent + DisplayPattern;
-				} else CustomFormat = " ";
+				} else { Value = DateTime.Today; CustomFormat = " "; } // an empty editor's drop-down opens on today
 			} finally { syncing = false; }
 			Invalidate(); // Mono's picker redraws on a new date, not on a new format
 		}
@@ -346,7 +349,10 @@ namespace DevExpress.XtraEditors {
 			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && ((RepositoryItemTextEdit)PropertiesCore).AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
 			base.OnKeyDown(e);
 		}
-		/// <summary>An empty editor takes the day picked even when it equals the hidden value.</summary>
+		/// <summary>
+		/// An empty editor takes the day picked even when it equals the hidden value. Mono's picker
+		/// raises no CloseUp: its calendar's DateSelected (a day clicked) does here.
+		/// </summary>
 		protected override void OnCloseUp(EventArgs e) {
 			base.OnCloseUp(e);
 			if((editValue == null || Equals(editValue, DateTime.MinValue)) && !PropertiesCore.ReadOnly) { object v = Value; EditorHelper.ChangeValue(PropertiesCore, editValue, ref v, ShowValue); }
