@@ -108,7 +108,8 @@ Public Class EditorTests
     ''' <summary>
     ''' Jobs 28 and 44: the Task Editor's calendars open on the task's dates. The due date's shows
     ''' its month with the day marked, and a day clicked there is what OK stores; the reminder's
-    ''' shows the reminder's month, and after its ► the next month with the day moved; with no due
+    ''' shows the reminder's month, and after its ► the next month with the day moved, which OK
+    ''' stores at the time beside it; with no due
     ''' date, the due date's shows this month, and the month of a quick pick's day when it reopens.
     ''' </summary>
     <Test()> _
@@ -130,9 +131,11 @@ Public Class EditorTests
         DatabaseFixture.Pump(200)
         Assert.IsTrue(ShowsMonthOf(editor.reminderNavigator, t.Reminder), "the calendar does not show March 2027")
         Dim months As DevExpress.XtraEditors.Calendar.CalendarCollection = CType(GetType(DevExpress.XtraEditors.Controls.DateControl).GetProperty("Calendars", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(editor.reminderNavigator, Nothing), DevExpress.XtraEditors.Calendar.CalendarCollection)
-        Raise(editor.reminderNavigator, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, months(0).RightArrow.X + 2, months(0).RightArrow.Y + 2, 0))
+        FolderTests.ClickArrow(editor.reminderNavigator, True)
         Assert.AreEqual(New Date(2027, 4, 1), months(0).CurrentMonth, "the arrow does not show April 2027")
         CollectionAssert.AreEqual(New Date() {New Date(2027, 4, 5)}, editor.reminderNavigator.Selection)
+        DialogAnswers.Press(editor.cmdOKReminder)
+        Assert.AreEqual(New Date(2027, 4, 5, 9, 0, 0), editor.Reminder, "OK does not store the day the arrow selected")
 
         Dim undated As New TaskEditor
         undated.LoadTask(New Task)
@@ -145,6 +148,29 @@ Public Class EditorTests
             DatabaseFixture.Pump(200)
             Assert.IsTrue(ShowsMonthOf(undated.dueDateNavigator, undated.DueDate), "the calendar does not show the month of " & undated.DueDate.ToShortDateString)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Job 28: after the due-date calendar's arrows, OK stores the day they selected: a day
+    ''' clicked and ► ► give the same day two months on, and on reopening ◄ gives it a month back.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job28_DueDateOKTakesTheDayTheArrowsSelect()
+        Dim editor As New TaskEditor
+        editor.LoadTask(New Task)
+        Shown(editor).popupContainerEditDueDate.ShowPopup()
+        DatabaseFixture.Pump(200)
+        Dim day As New Date(Date.Today.Year, Date.Today.Month, 5)
+        FolderTests.PickDay(editor.dueDateNavigator, day)
+        FolderTests.ClickArrow(editor.dueDateNavigator, True)
+        FolderTests.ClickArrow(editor.dueDateNavigator, True)
+        DialogAnswers.Press(editor.cmdOKDueDate)
+        Assert.AreEqual(day.AddMonths(2), editor.DueDate)
+        editor.popupContainerEditDueDate.ShowPopup()
+        DatabaseFixture.Pump(200)
+        FolderTests.ClickArrow(editor.dueDateNavigator, False)
+        DialogAnswers.Press(editor.cmdOKDueDate)
+        Assert.AreEqual(day.AddMonths(1), editor.DueDate)
     End Sub
 
     ''' <summary>Whether a calendar shows the whole month of the day.</summary>

@@ -431,23 +431,42 @@ Public Class FolderTests
     End Sub
 
     ''' <summary>
-    ''' A click on the navigator's cell of the day.
+    ''' A click on the navigator's cell of the day, or with a last day a drag from it to that day's.
     ''' </summary>
-    Friend Shared Sub PickDay(ByVal navigator As DevExpress.XtraScheduler.DateNavigator, ByVal day As Date)
+    Friend Shared Sub PickDay(ByVal navigator As DevExpress.XtraScheduler.DateNavigator, ByVal day As Date, Optional ByVal lastDay As Date = Nothing)
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim cellAt As MethodInfo = GetType(DevExpress.XtraEditors.Controls.DateControl).GetMethod("CellAt", flags)
-        For y As Integer = 0 To navigator.Height - 1 Step 3
-            For x As Integer = 0 To navigator.Width - 1 Step 3
-                Dim cell As Object = cellAt.Invoke(navigator, New Object() {New System.Drawing.Point(x, y)})
-                If cell IsNot Nothing AndAlso CDate(cell.GetType().GetProperty("Date").GetValue(cell, Nothing)) = day Then
-                    Dim click As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, x, y, 0)
-                    GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(navigator, New Object() {click})
-                    GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", flags).Invoke(navigator, New Object() {click})
-                    Return
-                End If
-            Next
+        Dim mouseOn As Func(Of Date, System.Windows.Forms.MouseEventArgs) = _
+            Function(d As Date)
+                For y As Integer = 0 To navigator.Height - 1 Step 3
+                    For x As Integer = 0 To navigator.Width - 1 Step 3
+                        Dim cell As Object = cellAt.Invoke(navigator, New Object() {New System.Drawing.Point(x, y)})
+                        If cell IsNot Nothing AndAlso CDate(cell.GetType().GetProperty("Date").GetValue(cell, Nothing)) = d Then Return New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, x, y, 0)
+                    Next
+                Next
+                Assert.Fail("the navigator shows no cell for " & d.ToShortDateString)
+                Return Nothing
+            End Function
+        Dim click As System.Windows.Forms.MouseEventArgs = mouseOn(day)
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(navigator, New Object() {click})
+        If lastDay <> Nothing Then
+            click = mouseOn(lastDay)
+            GetType(System.Windows.Forms.Control).GetMethod("OnMouseMove", flags).Invoke(navigator, New Object() {click})
+        End If
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", flags).Invoke(navigator, New Object() {click})
+    End Sub
+
+    ''' <summary>A click on the calendar's ► (right) or ◄ (left).</summary>
+    Friend Shared Sub ClickArrow(ByVal calendar As DevExpress.XtraEditors.Controls.DateControl, ByVal right As Boolean)
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim months As DevExpress.XtraEditors.Calendar.CalendarCollection = CType(GetType(DevExpress.XtraEditors.Controls.DateControl).GetProperty("Calendars", flags).GetValue(calendar, Nothing), DevExpress.XtraEditors.Calendar.CalendarCollection)
+        For Each month As DevExpress.XtraEditors.Calendar.CalendarObjectInfoArgs In months
+            If If(right, month.ShowRightArrow, month.ShowLeftArrow) Then
+                Dim arrow As System.Drawing.Rectangle = If(right, month.RightArrow, month.LeftArrow)
+                GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(calendar, New Object() {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, arrow.X + 2, arrow.Y + 2, 0)})
+                Return
+            End If
         Next
-        Assert.Fail("the navigator shows no cell for " & day.ToShortDateString)
     End Sub
 
 #End Region

@@ -197,9 +197,7 @@ Public Class ViewTests
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim months As DevExpress.XtraEditors.Calendar.CalendarCollection = CType(_List.dateNavigator1.GetType().GetProperty("Calendars", flags).GetValue(_List.dateNavigator1, Nothing), DevExpress.XtraEditors.Calendar.CalendarCollection)
         For i As Integer = 1 To 2 * months.Count
-            Dim arrow As System.Drawing.Rectangle = If(i <= months.Count, months(0).RightArrow, months(0).LeftArrow)
-            Dim click As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, arrow.X + 2, arrow.Y + 2, 0)
-            GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(_List.dateNavigator1, New Object() {click})
+            FolderTests.ClickArrow(_List.dateNavigator1, i <= months.Count)
         Next
         Dim due As New List(Of Date)
         For Each a As DevExpress.XtraScheduler.Appointment In _List._ReminderStorage.Appointments.Items
@@ -209,6 +207,26 @@ Public Class ViewTests
             For Each cell As DevExpress.XtraScheduler.Drawing.DateNavigatorDayNumberCellInfo In month.DayCells
                 Assert.IsTrue(cell.Bold OrElse Not cell.IsActive OrElse Not due.Contains(cell.Date), "a day with a task is not bold: " & cell.Date.ToShortDateString)
             Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Job 49: after the navigator's arrows, View lists the days they selected: a day picked and
+    ''' then ►, and a week dragged and then ◄.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job49_ViewListsTheDaysTheArrowsSelect()
+        _List.ShowDateRange(True)
+        Dim navigator As DevExpress.XtraScheduler.DateNavigator = _List.dateNavigator1
+        Dim day As Date = Date.Today
+        Dim first As Date = day.AddDays(-((7 + day.DayOfWeek - navigator.FirstDayOfWeek) Mod 7))
+        For Each pick As Date() In New Date()() {New Date() {day, day}, New Date() {first, first.AddDays(6)}}
+            FolderTests.PickDay(navigator, pick(0), pick(1))
+            FolderTests.ClickArrow(navigator, pick(0) = day)
+            DialogAnswers.Press(_List.cmdViewTasksByDateRange)
+            Dim shown As Date() = New Date() {navigator.Selection(0), navigator.Selection(navigator.Selection.Count - 1)}
+            Assert.AreEqual(If(pick(0) = day, day.AddMonths(1), first.AddMonths(-1)), shown(0))
+            CollectionAssert.AreEqual(shown, New Date() {_List.CurrentFolder.StartDate, _List.CurrentFolder.EndDate.Date})
         Next
     End Sub
 

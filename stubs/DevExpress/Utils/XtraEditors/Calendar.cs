@@ -203,7 +203,7 @@ namespace DevExpress.XtraEditors.Controls {
 		DateTime editDate;
 		DateEditPainter painter;
 		readonly CalendarCollection calendars = new CalendarCollection();
-		bool showWeekNumbers, showTodayButton = true, multiselect, dragging;
+		bool showWeekNumbers, showTodayButton = true, multiselect, dragging, selecting;
 		DateTime dragStart;
 		Rectangle todayButton;
 		public DateControl() {
@@ -213,7 +213,7 @@ namespace DevExpress.XtraEditors.Controls {
 			AppearanceHeader = new AppearanceObject();
 			LookAndFeel = new UserLookAndFeel(this);
 			Selection = new DateTimeCollection();
-			Selection.Changed += delegate { Invalidate(); };
+			Selection.Changed += delegate { FollowSelection(); Invalidate(); };
 			MinValue = DateTime.MinValue; MaxValue = DateTime.MaxValue;
 			fStartDate = GetFirstDayOfMonth(DateTime.Today);
 			Init();
@@ -363,9 +363,22 @@ namespace DevExpress.XtraEditors.Controls {
 			DateTime s = AdjustSelectionStart(start, end), en = AdjustSelectionEnd(start, end);
 			SelectionStart = s; SelectionEnd = en;
 			DateTime from = s < en ? s : en, to = s < en ? en : s;
+			selecting = true;
 			Selection.Clear();
 			for(DateTime d = from.Date; d <= to.Date; d = d.AddDays(1)) Selection.Add(d);
+			selecting = false;
 			Invalidate();
+		}
+		/// <summary>
+		/// Days put in Selection from outside (a navigator following its scheduler's days) become the
+		/// selected range, and the first of them the edit date unless it is among them.
+		/// </summary>
+		void FollowSelection() {
+			if(selecting || Selection.Count == 0) return;
+			DateTime first = DateTime.MaxValue, last = DateTime.MinValue;
+			foreach(DateTime d in Selection) { if(d < first) first = d; if(d > last) last = d; }
+			SelectionStart = first; SelectionEnd = last;
+			if(!Selection.Contains(editDate)) editDate = first;
 		}
 		void CommitSelection() {
 			DateTime value = SelectionEnd;
