@@ -253,6 +253,26 @@ Public Class TaskListTests
         Assert.IsTrue(s.Checked)
     End Sub
 
+    ''' <summary>
+    ''' Jobs 36 and 31: a % typed in the list's cell keeps to 0-100: 150 completes the task as 100
+    ''' does, and -5 gives 0.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job36_Job31_ATypedPercentKeepsTo0To100()
+        Dim t As Global.TaskPilot.Task = AddTask("Task")
+        Focus(t)
+        _List.InPlaceEditing = True
+        Dim tree As Object = _List.treeList1
+        tree.FocusedColumn = tree.Columns.ColumnByFieldName("Percent")
+        For Each typed As String In New String() {"150", "-5"}
+            tree.ShowEditor()
+            tree.ActiveEditor.EditValue = typed
+            tree.CloseEditor()
+            If typed = "150" Then Assert.IsTrue(t.Checked, "150 does not complete the task")
+            Assert.AreEqual(If(typed = "150", 100, 0), t.Percent)
+        Next
+    End Sub
+
     ''' <summary>Job 37: the due date quick picks and None.</summary>
     <Test()> _
     Public Sub Job37_DueDateQuickPicks()
