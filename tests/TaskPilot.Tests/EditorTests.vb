@@ -154,6 +154,33 @@ Public Class EditorTests
     End Function
 
     ''' <summary>
+    ''' Job 44: a time typed in the Task Editor's reminder drop-down, into its time box clicked and
+    ''' all chosen (Ctrl+A, 19:05, Tab), is the reminder that OK and Save store for the next start.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job44_TheReminderTakesATypedTime()
+        Dim t As Task = DatabaseFixture.NewTask("Renew the passport", Nothing)
+        t.Reminder = New Date(2027, 3, 5, 8, 30, 0)
+        DB4.Instance.Save(t)
+        ' Shown as TaskManager.Edit shows it, without the views that earlier tests left listening there.
+        Using answers As New DialogAnswers, editor As New TaskEditor
+            answers.Add(Of TaskEditor)(Sub(shown)
+                                           editor.popupReminder.ShowPopup()
+                                           FolderTests.TypeOnTheKeyboard(editor.timeEdit1, Sub()
+                                                                                                 DialogAnswers.Press(editor.cmdOKReminder)
+                                                                                                 DialogAnswers.Press(editor.cmdSaveClose)
+                                                                                             End Sub, "Control_L+a", "1", "9", "Shift_L+colon", "0", "5", "Tab")
+                                       End Sub)
+            editor.LoadTask(t)
+            editor.ShowDialog()
+            CollectionAssert.IsEmpty(answers.Errors)
+        End Using
+        DB4.Instance.Close()
+        DB4.Instance.Open(_Data.PathOf("Editors.tpt"))
+        Assert.AreEqual(New Date(2027, 3, 5, 19, 5, 0), DB4.Instance.GetTask(t.UID).Reminder)
+    End Sub
+
+    ''' <summary>
     ''' Jobs 28 and 10: a spin box shows its number beside its arrows, and the arrows change it: the
     ''' Task Editor's % Completed for a task at 40 %, and Backup/Restore's Max. backups.
     ''' </summary>

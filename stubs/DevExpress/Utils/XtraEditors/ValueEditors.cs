@@ -344,10 +344,23 @@ namespace DevExpress.XtraEditors {
 			base.OnEnter(e);
 			if(CustomFormat != " ") base.OnKeyDown(new KeyEventArgs(Keys.Right));
 		}
-		/// <summary>Delete clears the value when null input is allowed.</summary>
+		/// <summary>
+		/// A click focuses the editor: Mono leaves that to a container, which a drop-down's content
+		/// (the Task Editor's reminder time) lacks, so its keys went elsewhere.
+		/// </summary>
+		protected override void OnMouseDown(MouseEventArgs e) { Focus(); base.OnMouseDown(e); }
+		/// <summary>
+		/// Delete clears the value when null input is allowed. Ctrl+A chooses the first part, so a
+		/// whole date or time typed then fills it from the start; a separator typed goes on to the next.
+		/// </summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
 			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && ((RepositoryItemTextEdit)PropertiesCore).AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
+			if(e.KeyData == (Keys.Control | Keys.A)) { typeof(DateTimePicker).GetMethod("SelectPart", BindingFlags.Instance | BindingFlags.NonPublic)?.Invoke(this, new object[] { -1 }); base.OnKeyDown(new KeyEventArgs(Keys.Right)); e.Handled = true; return; }
 			base.OnKeyDown(e);
+		}
+		protected override void OnKeyPress(KeyPressEventArgs e) {
+			if(char.IsPunctuation(e.KeyChar) || e.KeyChar == ' ') base.OnKeyDown(new KeyEventArgs(Keys.Right));
+			base.OnKeyPress(e);
 		}
 		/// <summary>
 		/// An empty editor takes the day picked even when it equals the hidden value. Mono's picker
