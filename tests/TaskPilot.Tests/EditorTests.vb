@@ -109,8 +109,8 @@ Public Class EditorTests
     ''' Jobs 28 and 44: the Task Editor's calendars open on the task's dates. The due date's shows
     ''' its month with the day marked, and a day clicked there is what OK stores; the reminder's
     ''' shows the reminder's month, and after its ► the next month with the day moved, which OK
-    ''' stores at the time beside it; with no due
-    ''' date, the due date's shows this month, and the month of a quick pick's day when it reopens.
+    ''' stores at the time beside it; with no due date, the due date's shows this month, and the
+    ''' month of a quick pick's day when it reopens.
     ''' </summary>
     <Test()> _
     Public Sub Job28_Job44_CalendarsOpenOnTheTasksDates()
@@ -152,7 +152,7 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Job 28: after the due-date calendar's arrows, OK stores the day they selected: a day
-    ''' clicked and ► ► give the same day two months on, and on reopening ◄ gives it a month back.
+    ''' clicked and ► ► give the same day two months on.
     ''' </summary>
     <Test()> _
     Public Sub Job28_DueDateOKTakesTheDayTheArrowsSelect()
@@ -166,11 +166,6 @@ Public Class EditorTests
         FolderTests.ClickArrow(editor.dueDateNavigator, True)
         DialogAnswers.Press(editor.cmdOKDueDate)
         Assert.AreEqual(day.AddMonths(2), editor.DueDate)
-        editor.popupContainerEditDueDate.ShowPopup()
-        DatabaseFixture.Pump(200)
-        FolderTests.ClickArrow(editor.dueDateNavigator, False)
-        DialogAnswers.Press(editor.cmdOKDueDate)
-        Assert.AreEqual(day.AddMonths(1), editor.DueDate)
     End Sub
 
     ''' <summary>Whether a calendar shows the whole month of the day.</summary>

@@ -351,13 +351,14 @@ namespace DevExpress.XtraEditors {
 		protected override void OnMouseDown(MouseEventArgs e) { Focus(); base.OnMouseDown(e); }
 		/// <summary>
 		/// Delete clears the value when null input is allowed. Ctrl+A chooses the first part, so a
-		/// whole date or time typed then fills it from the start; a separator typed goes on to the next.
+		/// whole date or time typed then fills it from the start.
 		/// </summary>
 		protected override void OnKeyDown(KeyEventArgs e) {
 			if((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && ((RepositoryItemTextEdit)PropertiesCore).AllowNullInput && !PropertiesCore.ReadOnly) { EditValue = null; e.Handled = true; return; }
 			if(e.KeyData == (Keys.Control | Keys.A)) { typeof(DateTimePicker).GetMethod("SelectPart", BindingFlags.Instance | BindingFlags.NonPublic)?.Invoke(this, new object[] { -1 }); base.OnKeyDown(new KeyEventArgs(Keys.Right)); e.Handled = true; return; }
 			base.OnKeyDown(e);
 		}
+		/// <summary>A separator typed (19:05) goes on to the next part, as Right does.</summary>
 		protected override void OnKeyPress(KeyPressEventArgs e) {
 			if(char.IsPunctuation(e.KeyChar) || e.KeyChar == ' ') base.OnKeyDown(new KeyEventArgs(Keys.Right));
 			base.OnKeyPress(e);
