@@ -65,17 +65,13 @@ namespace DevExpress.XtraScheduler {
 				return apt;
 		}
 		int GetNextValidIndex(AppointmentBaseCollection selected, AppointmentBaseCollection apts) {
-			// With more than one selected, this returns 1 as an index into the visible list.
+			// With more than one selected, this steps from the last selected appointment.
 			int selectedIndex = selected.Count - 1;
-			if (selectedIndex > 0)
-				return Math.Min(1, selectedIndex);
-			else {
-				int aptIndex = apts.IndexOf(selected[0]);
-				// Selection already on the last visible appointment: -1 tells the caller to jump.
-				if (aptIndex == apts.Count - 1)
-					return -1;
-				return SchedulerUtils.GetValidIndex(apts, ++aptIndex);
-			}
+			int aptIndex = apts.IndexOf(selected[selectedIndex]);
+			// Selection already on the last visible appointment: -1 tells the caller to jump.
+			if (aptIndex == apts.Count - 1)
+				return -1;
+			return SchedulerUtils.GetValidIndex(apts, ++aptIndex);
 		}
 		int GetPrevValidIndex(AppointmentBaseCollection selected, AppointmentBaseCollection apts) {
 			int aptIndex = apts.IndexOf(selected[0]);
