@@ -50,7 +50,7 @@ namespace DevExpress.XtraScheduler {
 				// replaced.
 				UnsubscribeEvents();
 				this.schedulerControl = value;
-				this.storage = schedulerControl.Storage;
+				this.storage = schedulerControl == null ? null : schedulerControl.Storage;
 				SubscribeEvents();
 				UpdateAppointmentDatesMap();
 			}
@@ -126,6 +126,7 @@ namespace DevExpress.XtraScheduler {
 		}
 		public void EndInit() {
 			isLoading = false;
+			UpdateAppointmentDatesMap();
 		}
 		#endregion
 		protected override void Init() {
@@ -281,6 +282,10 @@ namespace DevExpress.XtraScheduler {
 			LayoutChanged();
 		}
 		#endregion
+		protected override void Dispose(bool disposing) {
+			SystemEvents.TimeChanged -= new EventHandler(OnTimeChanged);
+			base.Dispose(disposing);
+		}
 		protected override DateEditPainter CreatePainter() {
 			if (BoldAppointmentDates)
 				return new DateNavigatorPainter(this);
