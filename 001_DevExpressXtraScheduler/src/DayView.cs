@@ -53,6 +53,8 @@ namespace DevExpress.XtraScheduler {
 			timeRulers.CollectionChanged += OnTimeRulerCollectionChanged;
 			this.visibleTime = TimeOfDayInterval.Day;
 			this.workTime = WorkTimeInterval.WorkTime;
+			SubscribeTimeOfDayIntervalEvents(visibleTime);
+			SubscribeTimeOfDayIntervalEvents(workTime);
 			TimeParametersChanged();
 			UpdateLayout();
 		}
@@ -299,8 +301,12 @@ namespace DevExpress.XtraScheduler {
 			// Both the assigned and the snapped scale go back to the default, so the getter has
 			// nothing older to snap to.
 			this.assignedTimeScale = timeScale = defaultTimeScale;
+			UnsubscribeTimeOfDayIntervalEvents(visibleTime);
+			UnsubscribeTimeOfDayIntervalEvents(workTime);
 			this.visibleTime = TimeOfDayInterval.Day;
 			this.workTime = WorkTimeInterval.WorkTime;
+			SubscribeTimeOfDayIntervalEvents(visibleTime);
+			SubscribeTimeOfDayIntervalEvents(workTime);
 			this.appointmentShadows = true;
 			this.showAllDayArea = true;
 		}
