@@ -213,8 +213,8 @@ namespace DevExpress.XtraScheduler.Drawing {
 				result.CalcTimeShowing(viewInfo);
 				result.InitializeImages(viewInfo.View.GetAppointmentImages());
 			} finally {
-				// Resume only refreshes the display text. Rectangles are computed on the next
-				// bounds change after this call.
+				// Resume refreshes the display text and, once layout is no longer suspended,
+				// computes the rectangles for the current bounds.
 				result.Resume();
 			}
 			return result;
@@ -229,6 +229,8 @@ namespace DevExpress.XtraScheduler.Drawing {
 			if(suspendCount > 0)
 				suspendCount--;
 			UpdateDisplayText();
+			if(!Suspended)
+				OnBoundsChanged();
 		}
 		#endregion
 		protected virtual void UpdateDisplayText() {
