@@ -26,7 +26,13 @@ namespace DevExpress.XtraScheduler.Localization {
 			string resourceName = "SchedulerStringId." + id.ToString();
 			// Looks up the string for the current UI culture, falling back through parent cultures
 			// to neutral resources, and returns null when no entry exists.
-			string str = Manager.GetString(resourceName);
+			string str;
+			try {
+				str = Manager.GetString(resourceName);
+			}
+			catch (System.Resources.MissingManifestResourceException) {
+				str = null;
+			}
 			// A missing key falls back to the default wording from the base localizer.
 			if (str == null) {
 				str = base.GetLocalizedString(id);
