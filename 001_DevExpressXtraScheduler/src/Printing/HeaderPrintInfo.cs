@@ -158,6 +158,7 @@ namespace DevExpress.XtraScheduler.Printing {
 			dateNavigator.SchedulerControl = control;
 			dateNavigator.ClientSize = Bounds.Size;
 			dateNavigator.PrintNavigator = true;
+			dateNavigatorFont = dateNavigator.Font;
 
 			dateNavigator.ShowWeekNumbers = false; 
             dateNavigator.ShowTodayButton = false;
@@ -195,6 +196,7 @@ namespace DevExpress.XtraScheduler.Printing {
 			
 			if(calendarMinSize.Width * 2 > maxWidth) { 
 				dateNavigator.Size = calendarMinSize;
+				dateNavigator.DateTime = startDate;
 				return;
 			}
 
