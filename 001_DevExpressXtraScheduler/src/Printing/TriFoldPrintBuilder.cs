@@ -68,8 +68,8 @@ namespace DevExpress.XtraScheduler.Printing {
 			printStyleBuilder = CreatePrintBuilder(style.MiddleSection);
 			collection.Add(printStyleBuilder.CreateElementInfo(columnBounds, interval));
 			// The right column is aligned to the right edge, which absorbs the integer-division
-			// remainder; this uses Width alone, so it ignores elementBounds.X.
-			columnBounds.X = elementBounds.Width - columnBounds.Width;
+			// remainder; this uses Right, so it respects elementBounds.X.
+			columnBounds.X = elementBounds.Right - columnBounds.Width;
 			printStyleBuilder = CreatePrintBuilder(style.RightSection);
 			collection.Add(printStyleBuilder.CreateElementInfo(columnBounds, interval));
 			return collection;
