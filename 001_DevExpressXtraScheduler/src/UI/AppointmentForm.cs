@@ -890,6 +890,14 @@ namespace DevExpress.XtraScheduler.UI {
 						apt = apt.RecurrencePattern;
 						apt.SetType(AppointmentType.Normal);
 						apt.BeginUpdate();
+						apt.Start = editedAppointment.Start;
+						apt.Duration = editedAppointment.Duration;
+						apt.AllDay = editedAppointment.AllDay;
+						apt.Subject = this.tbSubject.Text;
+						apt.Location = this.tbLocation.Text;
+						apt.StatusId = storage.Appointments.Statuses.IndexOf(this.edtShowTimeAs.Status);
+						apt.LabelId = storage.Appointments.Labels.IndexOf(edtLabel.Label);
+						apt.Description = this.tbDescription.Text;
 					}
 				if (apt.IsBase) 
 					apt.ResourceId = this.edtResources.ResourceId;
@@ -936,7 +944,7 @@ namespace DevExpress.XtraScheduler.UI {
 		}
 		/// <summary>
 		/// Edits a copy of the pattern; Abort from the recurrence form removes recurrence and any
-		/// other result applies the copy, including Cancel.
+		/// other result except Cancel applies the copy.
 		/// </summary>
 		void ShowRecurrenceForm() {
 			if (!control.SupportsRecurrence)
@@ -950,7 +958,7 @@ namespace DevExpress.XtraScheduler.UI {
 			frm.Dispose();
 			if (result == DialogResult.Abort) 
 				controller.RemoveRecurrence();
-			else
+			else if (result != DialogResult.Cancel)
 				controller.ApplyRecurrence(patternCopy);
 			UpdateIntervalControls();
 		}
