@@ -35,7 +35,7 @@ namespace DevExpress.XtraScheduler.UI {
 			if (this.sourceApt.RecurrenceInfo != null && this.editedPattern != null) {
 				if (!this.control.IsConflictResolved(this.editedPattern, this.sourceApt.RecurrencePattern, false))
 					return false;
-				if (AppointmentCollection.AreIntersecting(this.editedPattern, this.editedAptCopy))
+				if (this.editedPattern != this.editedAptCopy && AppointmentCollection.AreIntersecting(this.editedPattern, this.editedAptCopy))
 					return false;
 				return true;
 			}
