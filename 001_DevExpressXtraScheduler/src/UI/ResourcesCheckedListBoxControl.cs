@@ -34,6 +34,7 @@ namespace DevExpress.XtraScheduler.UI {
 				this.control = value;
 				AssignStorage();
 				SubscribeEvents();
+				RefreshData();
 			}
 		}
 		#endregion
@@ -118,6 +119,7 @@ namespace DevExpress.XtraScheduler.UI {
 			UnsubscribeStorageEvents();
 			AssignStorage();
 			SubscribeStorageEvents();
+			RefreshData();
 		}
 		#endregion
 		void AssignStorage() {
