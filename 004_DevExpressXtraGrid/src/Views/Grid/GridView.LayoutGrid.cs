@@ -256,14 +256,13 @@ namespace DevExpress.XtraGrid.Views.Grid {
 						return;
 					} else {
 						if(state == RowVisibleState.Partially) {
-							// Each pass moves the top row down by one. If the top index actually
-							// changed, one step is taken and the method returns; the loop repeats
-							// only while the index stays put, and the trailing return ends it once
-							// the row is fully visible.
+							// Each pass moves the top row down by one. The loop repeats while the
+							// row is partially visible and stops once the top index can no longer
+							// advance; the trailing return then ends the method.
 							while(IsRowVisible(rowHandle) == RowVisibleState.Partially) {
 								int prevTopRowIndex = this.TopRowIndex;
 								InternalSetTopRowIndex(this.TopRowIndex + 1);
-								if(TopRowIndex != prevTopRowIndex) return;
+								if(TopRowIndex == prevTopRowIndex) break;
 							}
 							return;
 						}
