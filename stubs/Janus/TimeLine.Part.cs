@@ -1,6 +1,7 @@
 // Stand-in for the Janus TimeLine library: the part of the partial class TimeLine that the fragment
-// (src/TimeLine.2.cs) lacks. It binds the records, lays them out as items on a time scale, grouped,
-// scrolls, paints through the fragment's drawing methods, and reports the item under the mouse.
+// (src/TimeLine.PropertiesAndDrawing.cs) lacks. It binds the records, lays them out as items on a
+// time scale, grouped, scrolls, paints through the fragment's drawing methods, and reports the item
+// under the mouse.
 // Written from the calls of the fragment and of the journal plug-in.
 using System;
 using System.Collections;
