@@ -16,7 +16,7 @@ namespace TPHelper
             {
                 // Exact, case-sensitive match; pass the letter as the drive reports it, e.g. "E"
                 // without a colon.
-                if (drive.DriveLetter.ToString() == driveLetter && drive.DriveType .ToString() == "Removable")
+                if (drive.DriveLetter == driveLetter && drive.DriveType == DriveTypeConst.Removable)
                     return true;
             }
             return false;
