@@ -242,7 +242,7 @@ namespace com.db4o
             if (e != null)
             {
                 var et = Resolve(e.Type);
-                return et != null && et.IsEnum ? Enum.ToObject(et, e.Value) : (object)e.Value;
+                return et != null && et.IsEnum ? Enum.ToObject(et, e.Value) : e.Value;
             }
             var s = stored as StructValue;
             if (s != null)

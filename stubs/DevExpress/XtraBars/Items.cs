@@ -196,7 +196,7 @@ namespace DevExpress.XtraBars {
 		bool IsDropDown { get { return buttonStyle == BarButtonStyle.DropDown || buttonStyle == BarButtonStyle.CheckDropDown; } }
 
 		protected override ToolStripItem CreateItem(ToolStrip owner, LinkPersistInfo info) {
-			ToolStripItem t = IsMenu(owner) ? (ToolStripItem)new ToolStripMenuItem() : IsDropDown ? (ToolStripItem)new ToolStripDropDownButton() : new ToolStripButton();
+			ToolStripItem t = IsMenu(owner) ? new ToolStripMenuItem() : IsDropDown ? (ToolStripItem)new ToolStripDropDownButton() : new ToolStripButton();
 			t.Click += delegate { OnLinkClick(t); };
 			return t;
 		}

@@ -47,7 +47,7 @@ namespace DevExpress.Utils {
 			sf.Alignment = h == HorzAlignment.Center ? StringAlignment.Center : h == HorzAlignment.Far ? StringAlignment.Far : StringAlignment.Near;
 			sf.LineAlignment = v == VertAlignment.Center ? StringAlignment.Center : v == VertAlignment.Bottom ? StringAlignment.Far : StringAlignment.Near;
 			if(w == WordWrap.NoWrap) sf.FormatFlags |= StringFormatFlags.NoWrap;
-			if(t != Trimming.Default) sf.Trimming = (StringTrimming)(int)(t - 1);
+			if(t != Trimming.Default) sf.Trimming = (StringTrimming)(t - 1);
 			return sf;
 		}
 	}

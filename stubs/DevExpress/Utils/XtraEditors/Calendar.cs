@@ -149,10 +149,9 @@ namespace DevExpress.XtraEditors.Drawing {
 			}
 		}
 		protected virtual void DrawHeader(CalendarObjectInfoArgs info) {
-			DateEditInfoArgs dInfo = (DateEditInfoArgs)info;
 			info.Cache.FillRectangle(SystemColors.Control, info.Header);
 			StringFormat sf = new StringFormat { Alignment = StringAlignment.Center, LineAlignment = StringAlignment.Center };
-			Font f = dInfo.HeaderAppearance.Options.UseFont ? dInfo.HeaderAppearance.Font : Calendar.Font;
+			Font f = info.HeaderAppearance.Options.UseFont ? info.HeaderAppearance.Font : Calendar.Font;
 			info.Cache.DrawString(info.CurrentMonth.ToString("MMMM yyyy", info.DateFormat), f, info.Cache.GetSolidBrush(SystemColors.ControlText), info.Header, sf);
 			if(info.ShowLeftArrow) info.Cache.DrawString("\u25C4", f, info.Cache.GetSolidBrush(SystemColors.ControlText), info.LeftArrow, sf);
 			if(info.ShowRightArrow) info.Cache.DrawString("\u25BA", f, info.Cache.GetSolidBrush(SystemColors.ControlText), info.RightArrow, sf);
