@@ -380,8 +380,7 @@ namespace DevExpress.XtraEditors.Controls {
 			if(!Selection.Contains(editDate)) editDate = first;
 		}
 		void CommitSelection() {
-			DateTime value = SelectionEnd;
-			OnDateTimeCommit(value, false);
+			OnDateTimeCommit(SelectionEnd, false);
 		}
 		protected virtual DateTime AdjustSelectionStart(DateTime start, DateTime end) { return start; }
 		protected virtual DateTime AdjustSelectionEnd(DateTime start, DateTime end) { return end; }

@@ -134,11 +134,8 @@ namespace DevExpress.XtraGrid.Views.Base {
 					foreach(GridColumn c in filtered) { object v = GetListValue(i, c.FieldName); if(!c.FilterInfo.Fits(v, view.GetDisplayText(c, v))) { fits = false; break; } }
 					if(fits) rows.Add(i);
 				}
-				if(view.SortInfo.Count > 0) {
-					List<int> order = new List<int>(rows);
-					order.Sort((a, b) => { int r = CompareRows(a, b); return r != 0 ? r : a.CompareTo(b); });
-					rows = order;
-				}
+				if(view.SortInfo.Count > 0)
+					rows.Sort((a, b) => { int r = CompareRows(a, b); return r != 0 ? r : a.CompareTo(b); });
 			}
 			BuildGroups();
 			BuildVisible();
