@@ -13,7 +13,7 @@ using DevExpress.XtraGrid.Views.Base;
 namespace DevExpress.XtraGrid {
 	[ToolboxItem(true)]
 	public class GridControl : Control, ISupportInitialize {
-		public const int InvalidRowHandle = -2147483648;
+		public const int InvalidRowHandle = int.MinValue;
 		BaseView mainView;
 		object dataSource;
 		public GridControl() {
