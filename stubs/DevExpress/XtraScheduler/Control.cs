@@ -364,37 +364,37 @@ namespace DevExpress.XtraScheduler {
 		#endregion
 		#region menu handlers
 		Appointment SelectedAppointment { get { return SelectedAppointments.Count == 1 ? SelectedAppointments[0] : null; } }
-		static void Check(object sender, bool enabled) { DevExpress.Utils.Menu.DXMenuItem item = sender as DevExpress.Utils.Menu.DXMenuItem; if (item != null) item.Enabled = enabled; }
-		static void CheckTag(object sender, bool check) { DevExpress.Utils.Menu.DXMenuCheckItem item = sender as DevExpress.Utils.Menu.DXMenuCheckItem; if (item != null) item.Checked = check; }
+		static void SetEnabled(object sender, bool enabled) { DevExpress.Utils.Menu.DXMenuItem item = sender as DevExpress.Utils.Menu.DXMenuItem; if (item != null) item.Enabled = enabled; }
+		static void SetChecked(object sender, bool check) { DevExpress.Utils.Menu.DXMenuCheckItem item = sender as DevExpress.Utils.Menu.DXMenuCheckItem; if (item != null) item.Checked = check; }
 		internal void OnSwitchToView(object sender, EventArgs e) { ActiveViewType = ((SchedulerViewBase)((DevExpress.Utils.Menu.DXMenuItem)sender).Tag).Type; }
-		internal void OnUpdateSwitchToView(object sender, EventArgs e) { CheckTag(sender, ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag == ActiveView); }
+		internal void OnUpdateSwitchToView(object sender, EventArgs e) { SetChecked(sender, ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag == ActiveView); }
 		internal void OnNewAppointment(object sender, EventArgs e) { CreateNewAppointment(); }
-		internal void OnUpdateNewAppointment(object sender, EventArgs e) { Check(sender, OptionsCustomization.AllowAppointmentCreate != UsedAppointmentType.None); }
+		internal void OnUpdateNewAppointment(object sender, EventArgs e) { SetEnabled(sender, OptionsCustomization.AllowAppointmentCreate != UsedAppointmentType.None); }
 		internal void OnNewAllDayEvent(object sender, EventArgs e) { Appointment a = CreateAppointmentForSelection(); a.AllDay = true; ShowEditAppointmentForm(a); }
 		internal void OnUpdateNewAllDayEvent(object sender, EventArgs e) { OnUpdateNewAppointment(sender, e); }
 		internal void OnNewRecurringAppointment(object sender, EventArgs e) { Appointment a = CreateAppointmentForSelection(); a.SetTypeCore(AppointmentType.Pattern); ShowEditAppointmentForm(a, true); }
-		internal void OnUpdateNewRecurringAppointment(object sender, EventArgs e) { Check(sender, SupportsRecurrence); }
+		internal void OnUpdateNewRecurringAppointment(object sender, EventArgs e) { SetEnabled(sender, SupportsRecurrence); }
 		internal void OnNewRecurringEvent(object sender, EventArgs e) { Appointment a = CreateAppointmentForSelection(); a.AllDay = true; a.SetTypeCore(AppointmentType.Pattern); ShowEditAppointmentForm(a, true); }
-		internal void OnUpdateNewRecurringEvent(object sender, EventArgs e) { Check(sender, SupportsRecurrence); }
+		internal void OnUpdateNewRecurringEvent(object sender, EventArgs e) { SetEnabled(sender, SupportsRecurrence); }
 		internal void OnGotoThisDay(object sender, EventArgs e) { ActiveViewType = SchedulerViewType.Day; Start = SelectedInterval.Start; }
-		internal void OnUpdateGotoThisDay(object sender, EventArgs e) { Check(sender, activeViewType != SchedulerViewType.Day); }
+		internal void OnUpdateGotoThisDay(object sender, EventArgs e) { SetEnabled(sender, activeViewType != SchedulerViewType.Day); }
 		internal void OnGotoToday(object sender, EventArgs e) { GoToToday(); }
 		internal void OnGotoDate(object sender, EventArgs e) { GoToToday(); }
 		internal void OnCustomizeTimeRuler(object sender, EventArgs e) { }
 		internal void OnChangeTimeScale(object sender, EventArgs e) { DayView.TimeScale = (TimeSpan)((DevExpress.Utils.Menu.DXMenuItem)sender).Tag; }
-		internal void OnUpdateChangeTimeScale(object sender, EventArgs e) { CheckTag(sender, object.Equals(((DevExpress.Utils.Menu.DXMenuItem)sender).Tag, DayView.TimeScale)); }
+		internal void OnUpdateChangeTimeScale(object sender, EventArgs e) { SetChecked(sender, object.Equals(((DevExpress.Utils.Menu.DXMenuItem)sender).Tag, DayView.TimeScale)); }
 		internal void OnAppointmentEdit(object sender, EventArgs e) { if (SelectedAppointment != null) ShowEditAppointmentForm(SelectedAppointment); }
-		internal void OnUpdateAppointmentEdit(object sender, EventArgs e) { Check(sender, SelectedAppointment != null && CanEditAppointment(SelectedAppointment)); }
+		internal void OnUpdateAppointmentEdit(object sender, EventArgs e) { SetEnabled(sender, SelectedAppointment != null && CanEditAppointment(SelectedAppointment)); }
 		internal void OnEditSeries(object sender, EventArgs e) { if (SelectedAppointment != null && SelectedAppointment.RecurrencePattern != null) ShowEditAppointmentForm(SelectedAppointment.RecurrencePattern); }
-		internal void OnUpdateEditSeries(object sender, EventArgs e) { Check(sender, SelectedAppointment != null && SelectedAppointment.IsOccurrence); }
+		internal void OnUpdateEditSeries(object sender, EventArgs e) { SetEnabled(sender, SelectedAppointment != null && SelectedAppointment.IsOccurrence); }
 		internal void OnRestoreOccurrence(object sender, EventArgs e) { if (SelectedAppointment != null) storage.Appointments.RestoreOccurrence(SelectedAppointment); }
-		internal void OnUpdateRestoreOccurrence(object sender, EventArgs e) { Check(sender, SelectedAppointment != null && SelectedAppointment.Type == AppointmentType.ChangedOccurrence); }
+		internal void OnUpdateRestoreOccurrence(object sender, EventArgs e) { SetEnabled(sender, SelectedAppointment != null && SelectedAppointment.Type == AppointmentType.ChangedOccurrence); }
 		internal void OnChangeStatus(object sender, EventArgs e) { int id = storage.Appointments.Statuses.IndexOf((AppointmentStatus)((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); foreach (Appointment a in SelectedAppointments) a.StatusId = id; }
-		internal void OnUpdateChangeStatus(object sender, EventArgs e) { CheckTag(sender, SelectedAppointment != null && storage.Appointments.Statuses[SelectedAppointment.StatusId] == ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); }
+		internal void OnUpdateChangeStatus(object sender, EventArgs e) { SetChecked(sender, SelectedAppointment != null && storage.Appointments.Statuses[SelectedAppointment.StatusId] == ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); }
 		internal void OnChangeAppointmentLabel(object sender, EventArgs e) { int id = storage.Appointments.Labels.IndexOf((AppointmentLabel)((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); foreach (Appointment a in SelectedAppointments) a.LabelId = id; }
-		internal void OnUpdateChangeAppointmentLabel(object sender, EventArgs e) { CheckTag(sender, SelectedAppointment != null && storage.Appointments.Labels[SelectedAppointment.LabelId] == ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); }
+		internal void OnUpdateChangeAppointmentLabel(object sender, EventArgs e) { SetChecked(sender, SelectedAppointment != null && storage.Appointments.Labels[SelectedAppointment.LabelId] == ((DevExpress.Utils.Menu.DXMenuItem)sender).Tag); }
 		internal void OnAppointmentDelete(object sender, EventArgs e) { DeleteSelectedAppointments(); }
-		internal void OnUpdateAppointmentDelete(object sender, EventArgs e) { Check(sender, CanDeleteAppointments()); }
+		internal void OnUpdateAppointmentDelete(object sender, EventArgs e) { SetEnabled(sender, CanDeleteAppointments()); }
 		internal void OnAppointmentMove(object sender, EventArgs e) { }
 		internal void OnAppointmentCopy(object sender, EventArgs e) { }
 		internal void OnUpdateAppointmentCopy(object sender, EventArgs e) { }

@@ -48,12 +48,12 @@ namespace DevExpress.XtraEditors {
 				case ExceptionMode.Ignore: e.Cancel = false; if(revert != null) revert(); break;
 			}
 		}
-		static readonly System.Runtime.CompilerServices.ConditionalWeakTable<Control, object> tips = new System.Runtime.CompilerServices.ConditionalWeakTable<Control, object>();
+		static readonly System.Runtime.CompilerServices.ConditionalWeakTable<Control, object> toolTipIcons = new System.Runtime.CompilerServices.ConditionalWeakTable<Control, object>();
 		/// <summary>Shows the text as the control's tooltip.</summary>
 		public static void SetToolTip(Control c, string text) { ToolTipController.DefaultController.SetToolTip(c, text ?? ""); }
 		public static string GetToolTip(Control c) { return ToolTipController.DefaultController.GetToolTip(c); }
-		public static ToolTipIconType GetToolTipIcon(Control c) { object v; return tips.TryGetValue(c, out v) ? (ToolTipIconType)v : ToolTipIconType.None; }
-		public static void SetToolTipIcon(Control c, ToolTipIconType icon) { tips.Remove(c); tips.Add(c, icon); }
+		public static ToolTipIconType GetToolTipIcon(Control c) { object v; return toolTipIcons.TryGetValue(c, out v) ? (ToolTipIconType)v : ToolTipIconType.None; }
+		public static void SetToolTipIcon(Control c, ToolTipIconType icon) { toolTipIcons.Remove(c); toolTipIcons.Add(c, icon); }
 		/// <summary>Turns a format string ("d", "g", "dd/MM/yyyy" ...) into a DateTimePicker custom format.</summary>
 		public static string DatePattern(string format) {
 			if(string.IsNullOrEmpty(format)) return null;
