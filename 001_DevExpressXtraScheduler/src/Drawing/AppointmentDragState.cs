@@ -72,7 +72,7 @@ namespace DevExpress.XtraScheduler.Drawing {
 					canDrop = false;
 				Appointment clone = new Appointment();
 				clone.CopyFrom(fModifiedApts[i]);
-				clone.Interval.Start = (DateTime)(fModifiedApts[i].Interval.Start + offset);
+				clone.Interval.Start = fModifiedApts[i].Interval.Start + offset;
 				SetCloneResourceId(clone, info.ViewInfo.Resource);
 				// In move mode the original is hidden and excluded from layout, so the clone does
 				// not lay out beside its own source.

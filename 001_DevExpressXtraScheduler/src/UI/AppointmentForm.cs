@@ -1138,12 +1138,12 @@ namespace DevExpress.XtraScheduler.UI {
 		#endregion
 		#region edtEndDate_InvalidValue
 		void edtEndDate_InvalidValue(object sender, DevExpress.XtraEditors.Controls.InvalidValueExceptionEventArgs e) {
-			e.ErrorText = (string) SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidEndDate);
+			e.ErrorText = SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidEndDate);
 		}
 		#endregion
 		#region edtEndTime_InvalidValue
 		void edtEndTime_InvalidValue(object sender, DevExpress.XtraEditors.Controls.InvalidValueExceptionEventArgs e) {
-			e.ErrorText = (string) SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidEndDate);
+			e.ErrorText = SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidEndDate);
 		}
 		#endregion
 		#region AppointmentForm_Activated
@@ -1180,7 +1180,7 @@ namespace DevExpress.XtraScheduler.UI {
 		#endregion
 		#region cbReminder_InvalidValue
 		void cbReminder_InvalidValue(object sender, DevExpress.XtraEditors.Controls.InvalidValueExceptionEventArgs e) {
-			e.ErrorText = (string) SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidReminderTimeBeforeStart);
+			e.ErrorText = SchedulerLocalizer.GetString(SchedulerStringId.Msg_InvalidReminderTimeBeforeStart);
 		}
 		#endregion
 	}
