@@ -361,8 +361,7 @@ namespace DevExpress.XtraScheduler.Printing {
 		public TimeOfDayInterval PrintTime { get { return printStyle.PrintTime; } }
 		public DailyPrintStyle PrintStyle { get { return printStyle; } }
 		protected override SchedulerViewInfoBase CreateViewInfo() {
-			DayPrintInfo viewInfo = new DayPrintInfo(this);
-			return viewInfo;
+			return new DayPrintInfo(this);
 		}
 		protected override SchedulerPaintStyle GetPaintStyle() {
 			return new SchedulerFlatPrintPaintStyle(Control);

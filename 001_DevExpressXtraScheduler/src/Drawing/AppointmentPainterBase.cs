@@ -68,7 +68,6 @@ namespace DevExpress.XtraScheduler.Drawing {
 		/// previous ones.
 		/// </summary>
 		protected virtual void DrawAppointmentCore() {
-			Appointment apt = ViewInfo.Appointment;
 			bool longTimeAppointment = ViewInfo.Appointment.LongerThanADay;
 			Brush bgBrush = Cache.GetSolidBrush(ViewInfo.BackColor);
 			DrawBackground(bgBrush);

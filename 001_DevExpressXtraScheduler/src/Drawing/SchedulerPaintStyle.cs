@@ -124,8 +124,7 @@ namespace DevExpress.XtraScheduler.Drawing {
 		}
 		protected override DevExpress.LookAndFeel.UserLookAndFeel CreateLookAndFeel() {
 			// The cast assumes the scheduler's look-and-feel implements ISkinProvider.
-			UserLookAndFeel result = new DevExpress.LookAndFeel.Helpers.SkinEmbeddedLookAndFeel((DevExpress.Skins.ISkinProvider)Scheduler.LookAndFeel);
-			return result;
+			return new DevExpress.LookAndFeel.Helpers.SkinEmbeddedLookAndFeel((DevExpress.Skins.ISkinProvider)Scheduler.LookAndFeel);
 		}
 	}
 	#endregion

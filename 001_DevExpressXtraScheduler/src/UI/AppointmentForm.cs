@@ -949,8 +949,6 @@ namespace DevExpress.XtraScheduler.UI {
 		void ShowRecurrenceForm() {
 			if (!control.SupportsRecurrence)
 				return;
-			Appointment editedAppointment = controller.EditedAppointmentCopy;
-			Appointment editedPattern = controller.EditedPattern;
 			Appointment patternCopy = controller.PrepareToRecurrenceEdit();
 			AppointmentRecurrenceForm frm = new AppointmentRecurrenceForm(patternCopy, control.OptionsView.FirstDayOfWeek);
 			frm.LookAndFeel.ParentLookAndFeel = LookAndFeel;

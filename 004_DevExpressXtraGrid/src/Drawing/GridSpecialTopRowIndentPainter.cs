@@ -23,8 +23,7 @@ namespace DevExpress.XtraGrid.Drawing {
 		/// Fixed minimum of 10 by 5 pixels, whatever the style or content.
 		/// </summary>
 		public override Rectangle CalcObjectMinBounds(ObjectInfoArgs e) {
-			Rectangle res = new Rectangle(0, 0, 10, 5);
-			return res;
+			return new Rectangle(0, 0, 10, 5);
 		}
 	}
 	/// <summary>
