@@ -275,7 +275,7 @@ Partial Public Class MainForm
 #Region " Menu and tool bar items "
 
     ' Items of the menus and the system bar that raise the task and folder commands the views
-    ' listen to, as the neighbouring handlers in MainForm.6.vb do.
+    ' listen to, as the neighbouring handlers in MainForm.MenuHandlers.vb do.
 
     Private Sub viewUncompletedTasks_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles viewUncompletedTasks.ItemClick, btnUncompletedTasks.ItemClick
         Application.DoEvents()
