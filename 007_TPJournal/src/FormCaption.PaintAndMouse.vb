@@ -543,9 +543,9 @@ Partial Public Class FormCaption
                     ' over the press.
                     ReleaseCapture()
 
-                    ' Sending WM_NCLBUTTONDOWN with hit test 2 (HTCAPTION) to the form makes
+                    ' Sending WM_NCLBUTTONDOWN with hit test HTCAPTION to the form makes
                     ' Windows run its own move loop, as if the form's title bar had been pressed.
-                    SendMessage(Me.FindForm.Handle, WM_NCLBUTTONDOWN, 2, 0)
+                    SendMessage(Me.FindForm.Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
                 End If
             End If
         End If
