@@ -272,7 +272,7 @@ Partial Public Class MainForm
         ' The duplicate is removed before this trim, so re-adding a listed path never evicts
         ' another entry. For example, adding F to [A,B,C,D,E] gives [F,A,B,C,D], while adding
         ' c to the same list gives [c,A,B,D,E].
-        If MRU.Count >= 5 Then
+        If MRU.Count >= MaxRecentFiles Then
             MRU.RemoveAt(MRU.Count - 1)
         End If
 
