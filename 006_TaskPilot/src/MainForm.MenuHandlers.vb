@@ -228,9 +228,7 @@ Partial Public Class MainForm
         Dim MRU As ArrayList = CType(applicationSettings.DefaultItem("MRU", New ArrayList), ArrayList)
         list.Strings.Clear()
         For x As Integer = 0 To MRU.Count - 1
-            Dim shortcutDigit As Integer = Integer.Parse((CStr(x + 1)))
-            Dim shortcutChar As String = shortcutDigit.ToString
-            list.Strings.Add("&" & shortcutChar & ". " & MRU(x))
+            list.Strings.Add("&" & (x + 1).ToString & ". " & MRU(x))
         Next
     End Sub
     ''' <summary>
@@ -281,9 +279,7 @@ Partial Public Class MainForm
         For x As Integer = 0 To MRU.Count - 1
             ' Entries are numbered from 1. The "&" marks the digit as the menu access key, so
             ' index 0 with path p becomes "&1. p".
-            Dim shortcutDigit As Integer = Integer.Parse((CStr(x + 1)))
-            Dim shortcutChar As String = shortcutDigit.ToString
-            list.Strings.Add("&" & shortcutChar & ". " & MRU(x))
+            list.Strings.Add("&" & (x + 1).ToString & ". " & MRU(x))
         Next
     End Sub
     Private Sub liMostRecentFiles_ListItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ListItemClickEventArgs)
