@@ -754,7 +754,7 @@ Public Class DB4
         s_Linked = db.Query()
         s_Linked.Constrain(GetType(Document))
         ' Documents with this fixed _ParentUID are the ones listed as unassigned.
-        s_Linked.Descend("_ParentUID").Constrain("2C2FDB4D-CBB6-4cda-A048-A7CCC9102988")
+        s_Linked.Descend("_ParentUID").Constrain(GlobalVariables.UNASSIGNED_KEY)
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Try

@@ -336,7 +336,7 @@ Public Class DocumentEditor
                     If CType(Me._BaseItem, IFolder).SpecialFoldterType = QUAVELOR.TaskPilotPlugin.eSpecialFolderType.AllTasks Then
                         ' Documents added under the All Documents folder get this fixed parent UID
                         ' instead of the folder's own UID.
-                        .ParentUID = "2C2FDB4D-CBB6-4cda-A048-A7CCC9102988"
+                        .ParentUID = GlobalVariables.UNASSIGNED_KEY
                     End If
                 End If
                 ' ParentUID falls back to the base item's UID only when it is still empty, so the

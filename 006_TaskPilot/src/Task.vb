@@ -561,7 +561,7 @@ Imports System.Drawing
         Get
             ' A Nothing FolderUID and this fixed UID are both shown as "Master List" without a
             ' project lookup.
-            If FolderUID Is Nothing OrElse FolderUID = "2C2FDB4D-CBB6-4cda-A048-A7CCC9102988" Then _
+            If FolderUID Is Nothing OrElse FolderUID = GlobalVariables.UNASSIGNED_KEY Then _
             Return "Master List"
             Dim s As String = ProjectManager.Instance.GetFullPath(FolderUID)
             Return s
@@ -569,7 +569,7 @@ Imports System.Drawing
     End Property
     Public ReadOnly Property Folder() As String
         Get
-            If FolderUID Is Nothing OrElse FolderUID = "2C2FDB4D-CBB6-4cda-A048-A7CCC9102988" Then Return "Master List"
+            If FolderUID Is Nothing OrElse FolderUID = GlobalVariables.UNASSIGNED_KEY Then Return "Master List"
             If CBool([Global].applicationSettings.DefaultItem("SHOW_FULL_FOLDER_PATH", True)) Then Return FolderPath
             Return FolderName
         End Get
