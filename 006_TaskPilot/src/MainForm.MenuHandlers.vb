@@ -445,35 +445,35 @@ Partial Public Class MainForm
         Application.DoEvents()
         RaiseEvent TaskEdit()
     End Sub
-    Private Sub BarButtonItem43_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewUnassignedTasks.ItemClick, btnUnassignedTasks.ItemClick
+    Private Sub viewUnassignedTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewUnassignedTasks.ItemClick, btnUnassignedTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewUnassigned()
     End Sub
-    Private Sub BarButtonItem37_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewAllTasks.ItemClick, btnAllTasks.ItemClick
+    Private Sub viewAllTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewAllTasks.ItemClick, btnAllTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewAll()
     End Sub
-    Private Sub BarButtonItem38_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewPastDueTasks.ItemClick, btnPastDueTasks.ItemClick
+    Private Sub viewPastDueTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewPastDueTasks.ItemClick, btnPastDueTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewPastDue()
     End Sub
-    Private Sub BarButtonItem39_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewCompletedTasks.ItemClick, btnCompletedTasks.ItemClick
+    Private Sub viewCompletedTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewCompletedTasks.ItemClick, btnCompletedTasks.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewCompleted()
     End Sub
-    Private Sub BarButtonItem40_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewTodayTasks.ItemClick, btnViewTasksDueToday.ItemClick
+    Private Sub viewTodayTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewTodayTasks.ItemClick, btnViewTasksDueToday.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewToday()
     End Sub
-    Private Sub BarButtonItem41_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext7DaysTasks.ItemClick, btnViewTasksNext7Days.ItemClick
+    Private Sub viewNext7DaysTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext7DaysTasks.ItemClick, btnViewTasksNext7Days.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewNext7Days()
     End Sub
-    Private Sub BarButtonItem42_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext30DaysTasks.ItemClick, btnViewTasksNext30Days.ItemClick
+    Private Sub viewNext30DaysTasks_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles viewNext30DaysTasks.ItemClick, btnViewTasksNext30Days.ItemClick
         Application.DoEvents()
         RaiseEvent TasksViewNext30Days()
     End Sub
-    Private Sub BarButtonItem4_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuNewFolder.ItemClick
+    Private Sub menuNewFolder_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles menuNewFolder.ItemClick
         Application.DoEvents()
         RaiseEvent FoldersNewRoot()
     End Sub
