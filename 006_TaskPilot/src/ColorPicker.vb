@@ -137,20 +137,20 @@ Public Class ColorPicker
 	''' 24-pixel step.
 	''' </summary>
 	Private Sub DrawCustomTab(ByVal e As System.Windows.Forms.PaintEventArgs)
-		Dim left_Renamed As Integer
-		Dim top_Renamed As Integer = LEFT_BORDER
-		left_Renamed = TOP_BORDER
+		Dim cellLeft As Integer
+		Dim cellTop As Integer = TOP_BORDER
+		cellLeft = LEFT_BORDER
 		Dim num As Integer
-		Dim size_Renamed As New Size(19, 19)
+		Dim cellSize As New Size(19, 19)
 
 		' recs is rebuilt on every paint and is the only hit-test source for MouseUp, so
 		' clicks before the first paint select nothing.
 		recs.Clear()
 		For group As Integer = 1 To 6
-			left_Renamed = TOP_BORDER
+			cellLeft = LEFT_BORDER
 			For item As Integer = 1 To 8
-				Dim pnt As New Point(left_Renamed, top_Renamed)
-				Dim rec As New Rectangle(pnt, size_Renamed)
+				Dim pnt As New Point(cellLeft, cellTop)
+				Dim rec As New Rectangle(pnt, cellSize)
 				Dim item2 As New ColorItem(rec, CType(colors.Item(num), Color))
 				If group = 7 OrElse group = 8 Then
 					item2.IsCustom = True
@@ -159,7 +159,7 @@ Public Class ColorPicker
 				End If
 				recs.Add(item2)
 				e.Graphics.FillRectangle(New System.Drawing.SolidBrush(CType(colors.Item(num), Color)), rec)
-				left_Renamed += GUTTER + size_Renamed.Width
+				cellLeft += GUTTER + cellSize.Width
 				num += 1
 
 				' The border is drawn after the fill so it overlays the swatch edge: darker
@@ -176,7 +176,7 @@ Public Class ColorPicker
 				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(241, Byte), CType(239, Byte), CType(226, Byte))), rec.X + 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + rec.Height - 1)
 				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(241, Byte), CType(239, Byte), CType(226, Byte))), rec.X + rec.Width - 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + 1)
 			Next item
-			top_Renamed += GUTTER + size_Renamed.Height
+			cellTop += GUTTER + cellSize.Height
 		Next group
 	End Sub
 
