@@ -292,13 +292,13 @@ Public Class JournalEditor
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         'JOURNAL UPDATING/ADDING
-        Dim stop_Renamed As DateTime
+        Dim stopTime As DateTime
         Dim _Sametype As Boolean
         Dim StartTime As DateTime
         Dim tmr As TimeSpan
 
-        stop_Renamed = GetDuration(tmr)
-        If stop_Renamed = DateTime.MinValue Then Exit Sub
+        stopTime = GetDuration(tmr)
+        If stopTime = DateTime.MinValue Then Exit Sub
 
         ' some validation
         If _journal Is Nothing Then
@@ -315,7 +315,7 @@ Public Class JournalEditor
             StartTime = DateTime.Parse(cboTime.Text)
             .StartTime = New DateTime(dtStart.DateTime.Year, dtStart.DateTime.Month, dtStart.DateTime.Day, StartTime.Hour, StartTime.Minute, 0)
             ' The span was measured from dtStart.DateTime; the stop follows the start built above.
-            .StopTime = .StartTime.Add(stop_Renamed - dtStart.DateTime)
+            .StopTime = .StartTime.Add(stopTime - dtStart.DateTime)
             .Notes = txtDescription.Text.Trim
             .DurationText = cboDuration.Text.Trim
             .Duration = tmr
