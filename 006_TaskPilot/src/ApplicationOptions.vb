@@ -362,14 +362,14 @@ Public Class ApplicationOptions
             If UseGradient Then
                 If UseBackColorAsBackColor Then
                     e.Appearance.BackColor = SystemColors.Window
-                    e.Appearance.BackColor2 = CType(oTask.BackColor, Color)
+                    e.Appearance.BackColor2 = oTask.BackColor
                 Else
-                    e.Appearance.BackColor = CType(oTask.BackColor, Color)
+                    e.Appearance.BackColor = oTask.BackColor
                     e.Appearance.BackColor2 = SystemColors.Window
                 End If
 
             Else
-                e.Appearance.BackColor = CType(oTask.BackColor, Color)
+                e.Appearance.BackColor = oTask.BackColor
             End If
 
         Else
@@ -377,12 +377,12 @@ Public Class ApplicationOptions
         End If
 
         If Not oTask.ForeColor.Equals(Color.Empty) Then
-            e.Appearance.ForeColor = CType(oTask.ForeColor, Color)
+            e.Appearance.ForeColor = oTask.ForeColor
         End If
 
         newColor = e.Appearance.BackColor
 
-        e.Appearance.Font = New Font(CType(e.Appearance.Font, Font), FontStyle.Regular)
+        e.Appearance.Font = New Font(e.Appearance.Font, FontStyle.Regular)
 
     End Sub
 
@@ -413,7 +413,7 @@ Public Class ApplicationOptions
         ' Clear all forms in the cells and replace with window color
 
         If Not oTask.BackColor.Equals(Color.Empty) Then
-            Dim brush As New Drawing2D.LinearGradientBrush(e.Bounds, SystemColors.Window, CType(oTask.BackColor, Color), Drawing2D.LinearGradientMode.Horizontal)
+            Dim brush As New Drawing2D.LinearGradientBrush(e.Bounds, SystemColors.Window, oTask.BackColor, Drawing2D.LinearGradientMode.Horizontal)
 
             Dim rect As New Rectangle(e.Bounds.X + 1, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height)
             rect.Height -= 1

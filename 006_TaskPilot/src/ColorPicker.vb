@@ -164,17 +164,17 @@ Public Class ColorPicker
 
 				' The border is drawn after the fill so it overlays the swatch edge: darker
 				' lines top and left, lighter lines bottom and right give a sunken look.
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(113, Byte), CType(111, Byte), CType(100, Byte))), rec.X, rec.Y, rec.X + rec.Width + 1, rec.Y)
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(113, Byte), CType(111, Byte), CType(100, Byte))), rec.X, rec.Y, rec.X, rec.Y + rec.Height)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(113, 111, 100)), rec.X, rec.Y, rec.X + rec.Width + 1, rec.Y)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(113, 111, 100)), rec.X, rec.Y, rec.X, rec.Y + rec.Height)
 
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(172, Byte), CType(168, Byte), CType(153, Byte))), rec.X + 1, rec.Y + 1, rec.X + rec.Width - 1, rec.Y + 1)
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(172, Byte), CType(168, Byte), CType(153, Byte))), rec.X + 1, rec.Y + 1, rec.X + 1, rec.Y + rec.Height - 1)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(172, 168, 153)), rec.X + 1, rec.Y + 1, rec.X + rec.Width - 1, rec.Y + 1)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(172, 168, 153)), rec.X + 1, rec.Y + 1, rec.X + 1, rec.Y + rec.Height - 1)
 
 				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.White), rec.X, rec.Y + rec.Height, rec.X + rec.Width + 1, rec.Y + rec.Height)
 				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.White), rec.X + rec.Width, rec.Y + rec.Height, rec.X + rec.Width, rec.Y)
 
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(241, Byte), CType(239, Byte), CType(226, Byte))), rec.X + 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + rec.Height - 1)
-				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(241, Byte), CType(239, Byte), CType(226, Byte))), rec.X + rec.Width - 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + 1)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(241, 239, 226)), rec.X + 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + rec.Height - 1)
+				e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.FromArgb(241, 239, 226)), rec.X + rec.Width - 1, rec.Y + rec.Height - 1, rec.X + rec.Width - 1, rec.Y + 1)
 			Next item
 			cellTop += GUTTER + cellSize.Height
 		Next group

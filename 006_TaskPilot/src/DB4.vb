@@ -560,13 +560,13 @@ Public Class DB4
         For Each t As Task In tc
             Select Case dateType
                 Case eSpecialFolderType.DateRange_Completed
-                    If Not CType(t.Completed, Date).Equals(DateTime.MinValue) Then l.Add(t.Completed)
+                    If Not t.Completed.Equals(DateTime.MinValue) Then l.Add(t.Completed)
                 Case eSpecialFolderType.DateRange_Created
                     ' Created is parsed from its string form, so a value that does not parse
                     ' throws here.
                     If Not t.Created Is Nothing AndAlso Date.Parse(CStr(t.Created)) <> Date.MinValue Then l.Add(Date.Parse(CStr(t.Created)))
                 Case eSpecialFolderType.DateRange_DueDate
-                    If Not CType(t.DueDate, Date).Equals(DateTime.MinValue) Then l.Add(t.DueDate)
+                    If Not t.DueDate.Equals(DateTime.MinValue) Then l.Add(t.DueDate)
             End Select
         Next
 
@@ -940,8 +940,8 @@ Public Class DB4
             If t.Checked = False Then
 
                 If Not t.DueDate.Equals(DateTime.MinValue) Then
-                    If CType(t.DueDate, Date).Date >= startDate.Date Then
-                        If CType(t.DueDate, Date).Date <= endDate.Date Then
+                    If t.DueDate.Date >= startDate.Date Then
+                        If t.DueDate.Date <= endDate.Date Then
                             c.AddExisting(t)
                         End If
                     End If
@@ -1273,8 +1273,8 @@ Public Class DB4
         For Each t As Task In WSManager.Instance.ActiveWorkspace.Tasks()
 
             If Not t.Completed.Equals(DateTime.MinValue) Then
-                If CType(t.Completed, Date).Date >= startDate.Date Then
-                    If CType(t.Completed, Date).Date <= endDate.Date Then
+                If t.Completed.Date >= startDate.Date Then
+                    If t.Completed.Date <= endDate.Date Then
                         c.AddExisting(t)
                     End If
                 End If
@@ -1488,7 +1488,7 @@ Public Class DB4
         Dim objSet As com.db4o.ObjectSet
         objSet = db.Get(GetType(Workspace))
         Do While objSet.HasNext()
-            Dim o As Object = CType(objSet.Next(), Object)
+            Dim o As Object = objSet.Next()
             If Not o Is Nothing Then
                 c.Add(CType(o, Workspace))
             End If
@@ -1521,7 +1521,7 @@ Public Class DB4
 
             c.Loading = True
             Do While objSet.HasNext()
-                Dim o As Object = CType(objSet.Next(), Object)
+                Dim o As Object = objSet.Next()
                 ' Search folders come back from the Project query and are left out.
                 If Not o Is Nothing AndAlso Not TypeOf o Is SearchFolder Then
                     c.AddExisting(CType(o, Project))
@@ -1834,7 +1834,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = db.Get(itemType)
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         ' ToArray(itemType) builds an array of that element type, so every result must be
@@ -1882,7 +1882,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         Return c.ToArray(itemType)
@@ -1930,7 +1930,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         Return c.ToArray(itemType)

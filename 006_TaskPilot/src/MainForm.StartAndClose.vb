@@ -87,9 +87,9 @@ Partial Public Class MainForm
         ' The explorers of this window: the folder tree and the system tree. Selecting in one
         ' clears the selection of the other (ExplorerSelectedHandler).
         GlobalVariables.TaskExplorers = New TaskExplorerCollection
-        Dim explorer As ITaskExplorer = TryCast(projectTree1, ITaskExplorer)
+        Dim explorer As ITaskExplorer = projectTree1
         If Not explorer Is Nothing Then GlobalVariables.TaskExplorers.Add(explorer)
-        explorer = TryCast(systemTree1, ITaskExplorer)
+        explorer = systemTree1
         If Not explorer Is Nothing Then GlobalVariables.TaskExplorers.Add(explorer)
 
         ' A licensed copy has nothing left to buy or enter, as after ActivateApplication.

@@ -50,7 +50,7 @@ Public Class OutlookExporter
                     item2.Categories = item.Category
                     ' Only CheckedState 2 marks the Outlook task complete; every other state
                     ' leaves it open.
-                    item2.Complete = CBool(item.CheckedState = 2)
+                    item2.Complete = (item.CheckedState = 2)
 
                     If item.CompletedDateHolder IsNot Nothing Then
                         item2.DateCompleted = item.CompletedDateHolder

@@ -49,7 +49,7 @@ Public Class SyncDB
            ' The label holds mouse capture after the press. Releasing it lets the caption-hit
            ' message below start a normal window drag of the dialog.
            ReleaseCapture()
-           SendMessage(CType(Me.FindForm(), Control).Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
+           SendMessage(Me.FindForm().Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
        End If
    End Sub
 

@@ -529,7 +529,7 @@ Partial Public Class TaskEditor
         If e.Button.Tag Is Nothing Then Return
         Select Case e.Button.Tag
             Case "add"
-                Me.spinPercent.EditValue = CDec(Math.Min(100, Me.spinPercent.Value + Me.spinPercent.Properties.Increment))
+                Me.spinPercent.EditValue = Math.Min(100, Me.spinPercent.Value + Me.spinPercent.Properties.Increment)
             Case "100percent"
                 Me.spinPercent.EditValue = CDec(100)
             Case "clear"

@@ -574,7 +574,7 @@ Public Class TPLinksGrid
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If _DBOpen = False Then Exit Sub
             Dim p As Point
-            p = CType(viewMain.CalcHitInfo(New Point(e.X, e.Y)).HitPoint, Point)
+            p = viewMain.CalcHitInfo(New Point(e.X, e.Y)).HitPoint
             p = GridControl1.PointToScreen(p)
             popupGrid.ShowPopup(p)
         End If
@@ -1037,7 +1037,7 @@ Public Class TPLinksGrid
     Private Sub viewMain_CustomDrawEmptyForeground(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CustomDrawEventArgs) Handles viewMain.CustomDrawEmptyForeground
         If _PluginData IsNot Nothing AndAlso _parentUID Is Nothing AndAlso viewMain.RowCount = 0 Then
             Dim infoText As String = "Current Folder Selected is not a qualified Link container."
-            e.Graphics.DrawString(infoText, New Font(CType(e.Appearance.Font, Font), FontStyle.Bold), New SolidBrush(Color.Black), 40, 40)
+            e.Graphics.DrawString(infoText, New Font(e.Appearance.Font, FontStyle.Bold), New SolidBrush(Color.Black), 40, 40)
         End If
     End Sub
 
