@@ -585,8 +585,7 @@ Public Class DB4
             End If
             Dim set2 As com.db4o.ObjectSet = db.Get(GetType(DatabaseSettings))
             Do While set2.HasNext()
-                Dim dbSettings As DatabaseSettings = CType(set2.Next, DatabaseSettings)
-                Return dbSettings
+                Return CType(set2.Next, DatabaseSettings)
             Loop
 
         Catch ex As Exception
@@ -849,8 +848,7 @@ Public Class DB4
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Try
             Do While objSet.HasNext()
-                Dim t As Task = CType(objSet.Next(), Task)
-                Return t
+                Return CType(objSet.Next(), Task)
             Loop
         Catch ex As Exception
 

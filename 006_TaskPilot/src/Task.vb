@@ -563,8 +563,7 @@ Imports System.Drawing
             ' project lookup.
             If FolderUID Is Nothing OrElse FolderUID = GlobalVariables.UNASSIGNED_KEY Then _
             Return "Master List"
-            Dim s As String = ProjectManager.Instance.GetFullPath(FolderUID)
-            Return s
+            Return ProjectManager.Instance.GetFullPath(FolderUID)
         End Get
     End Property
     Public ReadOnly Property Folder() As String

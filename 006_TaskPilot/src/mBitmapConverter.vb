@@ -17,8 +17,7 @@ Module mBitmapConverter
             Dim objMS As New System.IO.MemoryStream
             Dim b As New Bitmap(sImagePath)
             b.Save(objMS, Drawing.Imaging.ImageFormat.Png)
-            Dim str As String = Convert.ToBase64String(objMS.ToArray)
-            Return str
+            Return Convert.ToBase64String(objMS.ToArray)
         Catch ex As Exception
             ' A missing or unreadable file gives an empty string instead of an exception.
             Return String.Empty
@@ -35,8 +34,7 @@ Module mBitmapConverter
         Try
             Dim objMS As New System.IO.MemoryStream
             bImage.Save(objMS, Drawing.Imaging.ImageFormat.Png)
-            Dim str As String = Convert.ToBase64String(objMS.ToArray)
-            Return str
+            Return Convert.ToBase64String(objMS.ToArray)
         Catch ex As Exception
             ' A save failure gives an empty string instead of an exception.
             Return String.Empty

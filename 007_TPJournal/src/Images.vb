@@ -196,8 +196,7 @@ Public Class Images
   ''' </summary>
   Shared Function GetImageFromPath(ByVal path As String) As Image
     Try
-      Dim bi As Image = GetImageFromStream(path)
-      Return bi
+      Return GetImageFromStream(path)
     Catch ex As Exception
     End Try
     Return Nothing
