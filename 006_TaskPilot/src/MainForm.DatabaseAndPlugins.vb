@@ -131,13 +131,13 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OpeningDatabaseStarted(ByVal optionalMessage As String)
-        Dim msgBald As String = optionalMessage
+        Dim message As String = optionalMessage
 
-        If optionalMessage Is Nothing Then msgBald = "Opening database......Please Wait."
+        If optionalMessage Is Nothing Then message = "Opening database......Please Wait."
 
-        Helper.ShowMessage(msgBald, CType(128, MessageBoxIcon), True)
+        Helper.ShowMessage(message, CType(128, MessageBoxIcon), True)
 
-        statusbarStatus.Caption = msgBald
+        statusbarStatus.Caption = message
         statusbarStatus.OwnFont = New Font(statusbarStatus.OwnFont, FontStyle.Bold)
     End Sub
 
