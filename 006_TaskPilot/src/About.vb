@@ -29,7 +29,7 @@ Public Class About
         System.Diagnostics.Process.Start("mailto:support@vendor.example")
     End Sub
 
-    Private Sub uIButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles simpleButton1.Click
+    Private Sub simpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles simpleButton1.Click
         Me.Close()
     End Sub
 

@@ -84,7 +84,7 @@ Partial Public Class DBProperties
                 Me.popupDefaultFolderIcon.Enabled = False
         End Select
     End Sub
-    Private Sub popupDefaultTaskIcon_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles popupEditTask.ButtonClick
+    Private Sub popupEditTask_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles popupEditTask.ButtonClick
         Select Case e.Button.Tag
             Case "clear"
                 picTaskDefault.Image = Nothing

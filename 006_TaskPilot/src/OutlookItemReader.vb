@@ -68,7 +68,7 @@ Public Class OutlookItemReader
         RaiseEvent FolderChanged(e.OutlookFolder)
     End Sub
 
-    Private Sub popupOutlookImport_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupImport.ItemClick
+    Private Sub popupImport_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popupImport.ItemClick
         If viewOutlook.GetSelectedRows.Length = 0 Then
             Exit Sub
         End If
