@@ -560,13 +560,13 @@ Public Class DB4
         For Each t As Task In tc
             Select Case dateType
                 Case eSpecialFolderType.DateRange_Completed
-                    If Not CType(t.Completed, Date).Equals(DateTime.MinValue) Then l.Add(t.Completed)
+                    If Not t.Completed.Equals(DateTime.MinValue) Then l.Add(t.Completed)
                 Case eSpecialFolderType.DateRange_Created
                     ' Created is parsed from its string form, so a value that does not parse
                     ' throws here.
                     If Not t.Created Is Nothing AndAlso Date.Parse(CStr(t.Created)) <> Date.MinValue Then l.Add(Date.Parse(CStr(t.Created)))
                 Case eSpecialFolderType.DateRange_DueDate
-                    If Not CType(t.DueDate, Date).Equals(DateTime.MinValue) Then l.Add(t.DueDate)
+                    If Not t.DueDate.Equals(DateTime.MinValue) Then l.Add(t.DueDate)
             End Select
         Next
 
@@ -585,8 +585,7 @@ Public Class DB4
             End If
             Dim set2 As com.db4o.ObjectSet = db.Get(GetType(DatabaseSettings))
             Do While set2.HasNext()
-                Dim dbSettings As DatabaseSettings = CType(set2.Next, DatabaseSettings)
-                Return dbSettings
+                Return CType(set2.Next, DatabaseSettings)
             Loop
 
         Catch ex As Exception
@@ -754,7 +753,7 @@ Public Class DB4
         s_Linked = db.Query()
         s_Linked.Constrain(GetType(Document))
         ' Documents with this fixed _ParentUID are the ones listed as unassigned.
-        s_Linked.Descend("_ParentUID").Constrain("2C2FDB4D-CBB6-4cda-A048-A7CCC9102988")
+        s_Linked.Descend("_ParentUID").Constrain(GlobalVariables.UNASSIGNED_KEY)
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Try
@@ -849,8 +848,7 @@ Public Class DB4
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Try
             Do While objSet.HasNext()
-                Dim t As Task = CType(objSet.Next(), Task)
-                Return t
+                Return CType(objSet.Next(), Task)
             Loop
         Catch ex As Exception
 
@@ -940,8 +938,8 @@ Public Class DB4
             If t.Checked = False Then
 
                 If Not t.DueDate.Equals(DateTime.MinValue) Then
-                    If CType(t.DueDate, Date).Date >= startDate.Date Then
-                        If CType(t.DueDate, Date).Date <= endDate.Date Then
+                    If t.DueDate.Date >= startDate.Date Then
+                        If t.DueDate.Date <= endDate.Date Then
                             c.AddExisting(t)
                         End If
                     End If
@@ -1273,8 +1271,8 @@ Public Class DB4
         For Each t As Task In WSManager.Instance.ActiveWorkspace.Tasks()
 
             If Not t.Completed.Equals(DateTime.MinValue) Then
-                If CType(t.Completed, Date).Date >= startDate.Date Then
-                    If CType(t.Completed, Date).Date <= endDate.Date Then
+                If t.Completed.Date >= startDate.Date Then
+                    If t.Completed.Date <= endDate.Date Then
                         c.AddExisting(t)
                     End If
                 End If
@@ -1488,7 +1486,7 @@ Public Class DB4
         Dim objSet As com.db4o.ObjectSet
         objSet = db.Get(GetType(Workspace))
         Do While objSet.HasNext()
-            Dim o As Object = CType(objSet.Next(), Object)
+            Dim o As Object = objSet.Next()
             If Not o Is Nothing Then
                 c.Add(CType(o, Workspace))
             End If
@@ -1521,7 +1519,7 @@ Public Class DB4
 
             c.Loading = True
             Do While objSet.HasNext()
-                Dim o As Object = CType(objSet.Next(), Object)
+                Dim o As Object = objSet.Next()
                 ' Search folders come back from the Project query and are left out.
                 If Not o Is Nothing AndAlso Not TypeOf o Is SearchFolder Then
                     c.AddExisting(CType(o, Project))
@@ -1834,7 +1832,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = db.Get(itemType)
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         ' ToArray(itemType) builds an array of that element type, so every result must be
@@ -1882,7 +1880,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         Return c.ToArray(itemType)
@@ -1930,7 +1928,7 @@ Public Class DB4
 
         Dim objSet As com.db4o.ObjectSet = s_Linked.Execute()
         Do While objSet.HasNext()
-            c.Add(CType(objSet.Next(), Object))
+            c.Add(objSet.Next())
         Loop
 
         Return c.ToArray(itemType)
