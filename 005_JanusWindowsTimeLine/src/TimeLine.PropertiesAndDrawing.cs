@@ -24,7 +24,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get 
 			{
-                return ads;
+                return groupMode;
 			}
 			set 
 			{
@@ -32,9 +32,9 @@ namespace Janus.Windows.TimeLine
 					throw new InvalidEnumArgumentException();
                 if (value == GroupMode.Multiple)
                     value = GroupMode.Expanded;
-                if (this.ads != value)
+                if (this.groupMode != value)
                 {
-                    this.ads = value;
+                    this.groupMode = value;
                     OnGroupModeChanged();
                 }
 			}
@@ -68,10 +68,10 @@ namespace Janus.Windows.TimeLine
         {
             get
             {
-                if (adc && acz != ItemDragType.None)
+                if (dragging && dragType != ItemDragType.None)
                     return Cursors.SizeWE;
 
-                if (this.yp != AllowItemDrag.None)
+                if (this.allowItemDrag != AllowItemDrag.None)
                 {
                     Point mousePosition = this.PointToClient(Cursor.Position);
                     TimeLineItem item = GetItemAt(mousePosition.X, mousePosition.Y);
@@ -80,7 +80,7 @@ namespace Janus.Windows.TimeLine
                         Rectangle itemRectangle = item.Bounds;
                         if (itemRectangle.Width < 10)
                             itemRectangle.Width = 10;
-                        if (itemRectangle.Contains(mousePosition.X, mousePosition.Y) && ((yp & AllowItemDrag.Resize) != 0))
+                        if (itemRectangle.Contains(mousePosition.X, mousePosition.Y) && ((allowItemDrag & AllowItemDrag.Resize) != 0))
                         {
                             if (mousePosition.X >= itemRectangle.Right - 5)
                                 return Cursors.SizeWE;
@@ -88,7 +88,7 @@ namespace Janus.Windows.TimeLine
                                 return Cursors.SizeWE;
                         }
 
-                        if ((yp & AllowItemDrag.Move) != 0)
+                        if ((allowItemDrag & AllowItemDrag.Move) != 0)
                             return Cursors.SizeAll;                        
                     }
                 }
@@ -128,7 +128,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adt;
+				return this.backgroundImageDrawMode;
 			}
 			set
 			{
@@ -138,9 +138,9 @@ namespace Janus.Windows.TimeLine
 				if(value == BackgroundImageDrawMode.Empty)
 					throw new InvalidOperationException(TimeLineStringsResources.EmptyValueNotSupported); 
 
-				if(value != this.adt)
+				if(value != this.backgroundImageDrawMode)
 				{
-					this.adt = value;
+					this.backgroundImageDrawMode = value;
 					this.Invalidate();
 				}
 			}
@@ -161,20 +161,20 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adu;
+				return this.workStartTime;
 			}
 			set
 			{
-				if(this.adu != value)
+				if(this.workStartTime != value)
 				{
-					this.adu = value;
+					this.workStartTime = value;
 					this.Invalidate();
 				}
 			}
 		}
 		public bool ShouldSerializeWorkStartTime()
 		{
-			return !this.adu.Equals(new TimeSpan(8, 0, 0));
+			return !this.workStartTime.Equals(new TimeSpan(8, 0, 0));
 		}
 		public void ResetWorkStartTime()
 		{
@@ -192,13 +192,13 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adv;
+				return this.workEndTime;
 			}
 			set
 			{
-				if(this.adv != value)
+				if(this.workEndTime != value)
 				{
-					this.adv = value;
+					this.workEndTime = value;
 
 					this.Invalidate();
 				}
@@ -207,7 +207,7 @@ namespace Janus.Windows.TimeLine
 
 		public bool ShouldSerializeWorkEndTime()
 		{
-			return !this.adv.Equals(new TimeSpan(17, 0, 0));
+			return !this.workEndTime.Equals(new TimeSpan(17, 0, 0));
 		}
 		public void ResetWorkEndTime()
 		{
@@ -222,16 +222,16 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adw;
+				return this.workWeek;
 			}
 			set
 			{
-				if(this.adw != value)
+				if(this.workWeek != value)
 				{
 					if(value == Janus.Windows.TimeLine.DayOfWeek.Empty)
 						throw new ArgumentException();
 
-					this.adw = value;
+					this.workWeek = value;
 					this.Invalidate();
 				}
 			}
@@ -249,18 +249,18 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adx;
+				return this.selectedFormatStyle;
 			}
 		}
 		public bool ShouldSerializeSelectedFormatStyle()
 		{
-			return this.adx.ShouldSerialize();
+			return this.selectedFormatStyle.ShouldSerialize();
 		}
 		public void ResetSelectedFormatStyle()
 		{
-			if(this.adx.ShouldSerialize())
+			if(this.selectedFormatStyle.ShouldSerialize())
 			{
-				this.adx.Reset();
+				this.selectedFormatStyle.Reset();
 				this.Invalidate();
 			}
 		}
@@ -277,13 +277,13 @@ namespace Janus.Windows.TimeLine
 		{
             get
             {
-                return this.ady;
+                return this.hideSelection;
             }
             set
             {
-                if (this.ady != value)
+                if (this.hideSelection != value)
                 {
-                    this.ady = value;
+                    this.hideSelection = value;
                     this.Invalidate();
                 }
             }
@@ -297,18 +297,18 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.adz;
+				return this.selectedInactiveFormatStyle;
 			}
 		}
 		public bool ShouldSerializeSelectedInactiveFormatStyle()
 		{
-			return this.adz.ShouldSerialize();
+			return this.selectedInactiveFormatStyle.ShouldSerialize();
 		}
 		public void ResetSelectedInactiveFormatStyle()
 		{
-			if(this.adz.ShouldSerialize())
+			if(this.selectedInactiveFormatStyle.ShouldSerialize())
 			{
-				this.adz.Reset();
+				this.selectedInactiveFormatStyle.Reset();
 				this.Invalidate();
 			}
 		}
@@ -324,7 +324,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aea;
+				return this.itemsFormatStyle;
 			}
 		}
 
@@ -337,7 +337,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aeb;
+				return this.backgroundFormatStyle;
 			}
 		}
 
@@ -353,7 +353,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aec;
+				return this.workingTimeFormatStyle;
 			}
 		}
 
@@ -363,13 +363,13 @@ namespace Janus.Windows.TimeLine
 
 		public bool ShouldSerializeItemsFormatStyle()
 		{
-			return this.aea.ShouldSerialize();
+			return this.itemsFormatStyle.ShouldSerialize();
 		}
 		public void ResetItemsFormatStyle()
 		{
-			if(this.aea.ShouldSerialize())
+			if(this.itemsFormatStyle.ShouldSerialize())
 			{
-				this.aea.Reset();
+				this.itemsFormatStyle.Reset();
 				this.Invalidate();
 			}
 		}
@@ -388,7 +388,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aed;
+				return this.topTier;
 			}
 		}
 
@@ -400,7 +400,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aee;
+				return this.middleTier;
 			}
 		}
 
@@ -412,7 +412,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aef;
+				return this.bottomTier;
 			}
 		}
 
@@ -424,15 +424,15 @@ namespace Janus.Windows.TimeLine
 		{
             get
             {
-                return this.aeg;
+                return this.timescaleTiers;
             }
             set
             {
-                if (this.aeg != value)
+                if (this.timescaleTiers != value)
                 {
                     if (this.ValidatingTimeScaleTiers(value))
                     {
-                        this.aeg = value;
+                        this.timescaleTiers = value;
                         this.InvalidateTimescale();
                         return;
                     }
@@ -454,7 +454,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aeh;
+				return this.lowerScaleTierFormatStyle;
 			}
 		}
 
@@ -470,7 +470,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aei;
+				return this.upperScaleTiersFormatStyle;
 			}
 		}
 
@@ -480,22 +480,22 @@ namespace Janus.Windows.TimeLine
 
 		public bool ShouldSerializeLowerScaleTierFormatStyle()
 		{
-			return this.aeh.ShouldSerialize();
+			return this.lowerScaleTierFormatStyle.ShouldSerialize();
 		}
 		public void ResetLowerScaleTierFormatStyle()
 		{
-			if(this.aeh.ShouldSerialize())
-				this.aeh.Reset();
+			if(this.lowerScaleTierFormatStyle.ShouldSerialize())
+				this.lowerScaleTierFormatStyle.Reset();
 		}
 
 		public bool ShouldSerializeUpperScaleTiersFormatStyle()
 		{
-			return  this.aei.ShouldSerialize();
+			return  this.upperScaleTiersFormatStyle.ShouldSerialize();
 		}
 		public void ResetUpperScaleTiersFormatStyle()
 		{
-			if(this.aei.ShouldSerialize())
-				this.aei.Reset();
+			if(this.upperScaleTiersFormatStyle.ShouldSerialize())
+				this.upperScaleTiersFormatStyle.Reset();
 		}
 
 		#endregion 
@@ -510,19 +510,19 @@ namespace Janus.Windows.TimeLine
         [Description("The TimeLineFormatStyle object that will be applied to the duration bar of the items."), Category("Appearance"), DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
         public TimeLineFormatStyle ItemsBarFormatStyle
         {
-            get { return this.aej; }
+            get { return this.itemsBarFormatStyle; }
         }
 
         public bool ShouldSerializeItemsBarFormatStyle()
         {
-            return this.aej.ShouldSerialize();
+            return this.itemsBarFormatStyle.ShouldSerialize();
         }
 
         public void ResetItemsBarFormatStyle()
         {
-            if (this.aej.ShouldSerialize())
+            if (this.itemsBarFormatStyle.ShouldSerialize())
             {
-                this.aej.Reset();
+                this.itemsBarFormatStyle.Reset();
                 this.Invalidate();
             }
         }
@@ -539,7 +539,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aek;
+				return this.rowHeadersFormatStyle;
 			}
 		}
 
@@ -555,7 +555,7 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.ael;
+				return this.groupRowsFormatStyle;
 			}
 		}
 
@@ -563,14 +563,14 @@ namespace Janus.Windows.TimeLine
 
 		public bool ShouldSerializeGroupRowsFormatStyle()
 		{
-			return this.ael.ShouldSerialize();
+			return this.groupRowsFormatStyle.ShouldSerialize();
 		}
 
 		public void ResetGroupRowsFormatStyle()
 		{
 			if(this.ShouldSerializeGroupRowsFormatStyle())
 			{
-				this.ael.Reset();
+				this.groupRowsFormatStyle.Reset();
 				this.Invalidate();
 			}
 		}
@@ -589,16 +589,16 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{				
-				return this.aem;
+				return this.groupIndent;
 			}
 			set
 			{								
-				if(this.aem != value)
+				if(this.groupIndent != value)
 				{
 					if(value < 14)
 						throw new ArgumentOutOfRangeException(TimeLineStringsResources.TheValueIsTooSmall);
 
-					this.aem = value;
+					this.groupIndent = value;
 					this.Invalidate();
 				}
 			}
@@ -608,7 +608,7 @@ namespace Janus.Windows.TimeLine
 
 		internal bool IsVisualStyle(ThemedArea area)
 		{
-			if (aco && (ThemedAreas & area) != 0)
+			if (themed && (ThemedAreas & area) != 0)
 				return true;
 
 			return false;
@@ -624,16 +624,16 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aen;
+				return this.headerAppearance;
 			}
 			set
 			{
 				if(!Enum.IsDefined(typeof(Appearance), value))
 					throw new InvalidEnumArgumentException();
 
-				if(this.aen != value)
+				if(this.headerAppearance != value)
 				{
-					this.aen = value;
+					this.headerAppearance = value;
 					this.Invalidate();
 				}
 			}
@@ -651,16 +651,16 @@ namespace Janus.Windows.TimeLine
 		{
 			get
 			{
-				return this.aeo;
+				return this.itemsLineStyle;
 			}
 			set
 			{
 				if(!Enum.IsDefined(typeof(ItemsLineStyle), value))
 					throw new InvalidEnumArgumentException();
 
-				if(this.aeo != value)
+				if(this.itemsLineStyle != value)
 				{
-					this.aeo = value;
+					this.itemsLineStyle = value;
 					this.Invalidate();
 				}
 			}
@@ -676,7 +676,7 @@ namespace Janus.Windows.TimeLine
         {
             format.LineAlignment = StringAlignment.Far;
             // Prepare format styles to draw.
-            TimeLineFormatStyle formatStyle = new TimeLineFormatStyle(aea, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
+            TimeLineFormatStyle formatStyle = new TimeLineFormatStyle(itemsFormatStyle, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
             TimeLineFormatStyle itemBarFormatStyle = new TimeLineFormatStyle(ItemsBarFormatStyle, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
 
             TimeLineFormatStyle fs;
@@ -690,7 +690,7 @@ namespace Janus.Windows.TimeLine
             itemHeaderWidth = GetScrollableRectangle(cr.Left);
 
             // Draw items.
-            foreach (TimeLineItem item in abx)
+            foreach (TimeLineItem item in visibleItems)
             {
                 if (item.IsVisible)
                 {
@@ -707,7 +707,7 @@ namespace Janus.Windows.TimeLine
                         fs0 = fs;
                         ibfs0 = ibfs;
 
-                        foreach (TimeLineFormatCondition fc in aer)
+                        foreach (TimeLineFormatCondition fc in formatConditions)
                         {
                             if (fc.Enabled && fc.IsMatch(item))
                             {
@@ -735,9 +735,9 @@ namespace Janus.Windows.TimeLine
             }
 
             // Draw items dragging.
-            if (acy != null && acy.Count > 0)
+            if (draggingItems != null && draggingItems.Count > 0)
             {
-                foreach (TimeLineItem item in acy)
+                foreach (TimeLineItem item in draggingItems)
                 {
                     ibr = Rectangle.Intersect(clipRectangle, Janus.Windows._2007._HelperMethods.ConvertBounds(item.bounds));
                     if (!ibr.IsEmpty)
@@ -752,7 +752,7 @@ namespace Janus.Windows.TimeLine
                         fs1 = fs;
                         ibfs1 = ibfs;
 
-                        foreach (TimeLineFormatCondition fc in aer)
+                        foreach (TimeLineFormatCondition fc in formatConditions)
                         {
                             if (fc.Enabled && fc.IsMatch(item))
                             {
@@ -801,13 +801,13 @@ namespace Janus.Windows.TimeLine
 
             if (item.Selected)
             {
-                if (!this.ContainsFocus && ady != HideSelection.NoHighlight)
+                if (!this.ContainsFocus && hideSelection != HideSelection.NoHighlight)
                 {
-                    if (this.ady == HideSelection.HighlightInactive)
-                        format_style = format_style.Merge(adz);
+                    if (this.hideSelection == HideSelection.HighlightInactive)
+                        format_style = format_style.Merge(selectedInactiveFormatStyle);
                 }
                 else
-                    format_style = format_style.Merge(adx);
+                    format_style = format_style.Merge(selectedFormatStyle);
             }
 
             #region Draw item background
@@ -826,7 +826,7 @@ namespace Janus.Windows.TimeLine
 
             #region Draw builtin duration bar
 
-            if (item.ItemDuration > 0 && this.abz)
+            if (item.ItemDuration > 0 && this.drawDurationBars)
             {
                 DrawItem(g, item, itembar_format_style, clip);
             }
@@ -859,7 +859,7 @@ namespace Janus.Windows.TimeLine
 
             #region Draw item text
 
-            if (this.aca)
+            if (this.drawItemTexts)
             {
                 if (item.IsForced && itemBounds.Width > 0)
                 {
@@ -899,24 +899,24 @@ namespace Janus.Windows.TimeLine
             if (this.GridLines == GridLines.None)
                 return;
 
-            Pen gridLinesPen = new Pen(afe);
+            Pen gridLinesPen = new Pen(gridLinesColor);
 
             bool visualStyles = IsVisualStyle(ThemedArea.GridLines);
             VisualStyle visualStyle = GetVisualStyle(ThemedArea.GridLines);
             if (visualStyles)
-                gridLinesPen = acr.GetPen(visualStyle);
+                gridLinesPen = themePainter.GetPen(visualStyle);
 
             if (this.GridLineStyle == GridLineStyle.Dot)
                 gridLinesPen.DashStyle = DashStyle.Dot;
 
             if (this.GridLines == GridLines.Vertical || this.GridLines == GridLines.Both)
             {
-                int x = (int)abt, y = clipRectangle.Top + GetHeaderHeight() + 1, height = clipRectangle.Bottom;
+                int x = (int)timeAreaLeft, y = clipRectangle.Top + GetHeaderHeight() + 1, height = clipRectangle.Bottom;
 
                 while (x <= clipRectangle.Right)
                 {
                     g.DrawLine(gridLinesPen, x, y, x, height);
-                    x += ym;
+                    x += cellWidth;
                 }
             }
 
@@ -927,7 +927,7 @@ namespace Janus.Windows.TimeLine
                 while (y <= clipRectangle.Bottom)
                 {
                     g.DrawLine(gridLinesPen, x, y, width, y);
-                    y += (abs - 1);
+                    y += (rowHeight - 1);
                 }
             }
 
@@ -937,7 +937,7 @@ namespace Janus.Windows.TimeLine
 
         private void DrawRowsItems(Graphics g, Rectangle clipRectangle, StringFormat format)
         {
-            if (aas == null || aas.Count == 0)
+            if (rowHeaders == null || rowHeaders.Count == 0)
                 return; // Nothing to draw.
 
             int top = GetHeaderHeight() + ClientRectangle.Top + 1, iniY = top;
@@ -945,50 +945,50 @@ namespace Janus.Windows.TimeLine
             TimescaleRowHeader prevLevelDrawn = null;
             bool visualStyles = IsVisualStyle(ThemedArea.GroupRows);
             bool visualStylesHeaders = IsVisualStyle(ThemedArea.RowHeader);
-            TimeLineFormatStyle gfs = new TimeLineFormatStyle(ael, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
-            TimeLineFormatStyle fs = new TimeLineFormatStyle(aek, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
+            TimeLineFormatStyle gfs = new TimeLineFormatStyle(groupRowsFormatStyle, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
+            TimeLineFormatStyle fs = new TimeLineFormatStyle(rowHeadersFormatStyle, DefaultGetRowHeaderFormatStyle(), DefaultGetRowTimescaleFormatStyle(), DefaultGetMasterTimescaleFormatStyle());
             TimeLineGroup group = null;
 
             VisualStyle gvs = GetVisualStyle(ThemedArea.GroupRows);
             VisualStyle gvsHeader = GetVisualStyle(ThemedArea.RowHeader);
             int left;
             Rectangle bounds;
-            foreach (TimescaleRowHeader header in aas)
+            foreach (TimescaleRowHeader header in rowHeaders)
             {
                 if (top > ClientRectangle.Bottom)
                     header.bounds = Rectangle.Empty;
-                else if (header.Index >= aep.Index)
+                else if (header.Index >= firstVisibleHeader.Index)
                 {
                     if (header.Type == RowType.Group)
                     {
-                        group = ze[header.group.GroupIndex];
+                        group = groups[header.group.GroupIndex];
                         DrawRowsItemsGroups(g, ClientRectangle, top, header, format, prevLevelDrawn, visualStyles, gvs, group, gfs, clipRectangle);
                     }
                     else
                     {
-                        left = ClientRectangle.Left + (this.aem * header.Level);
+                        left = ClientRectangle.Left + (this.groupIndent * header.Level);
                         if (header.TimelineItem != null)
                             if (!header.Bounds.IsEmpty)
                                 DrawRowsItemRecord(g, top, iniY, header, header.TimelineItem, prevLevelDrawn, format, visualStylesHeaders, gvsHeader, fs, clipRectangle);
 
-                        bounds = new Rectangle(left, top, ClientRectangle.Width + left, abs);
+                        bounds = new Rectangle(left, top, ClientRectangle.Width + left, rowHeight);
                         header.bounds = bounds;
                         DrawRowsItemsGridLines(g, ClientRectangle, header, top, header.Level, visualStyles, gfs, false);
                     }
 
-                    top += (abs - 1);
+                    top += (rowHeight - 1);
                     prevLevelDrawn = header;
                 }
                 else
                 {
                     if (header.TimelineItem != null)
-                        if (header.Index + header.Bounds.Height / (abs - 1) > aep.Index)
+                        if (header.Index + header.Bounds.Height / (rowHeight - 1) > firstVisibleHeader.Index)
                         {
-                            top -= (aep.Index - header.Index) * (abs - 1);
+                            top -= (firstVisibleHeader.Index - header.Index) * (rowHeight - 1);
                             if (header.TimelineItem != null)
                                 if (!header.Bounds.IsEmpty)
                                     DrawRowsItemRecord(g, top, iniY, header, header.TimelineItem, prevLevelDrawn, format, visualStylesHeaders, gvsHeader, gfs, clipRectangle);
-                            top += (aep.Index - header.Index) * (abs - 1);
+                            top += (firstVisibleHeader.Index - header.Index) * (rowHeight - 1);
                         }
                     header.bounds = Rectangle.Empty;
                 }
@@ -999,7 +999,7 @@ namespace Janus.Windows.TimeLine
                 if (visualStyles)
                 {
                     VisualStyle vs = GetVisualStyle(ThemedArea.GroupRows);
-                    Pen gp = acr.GetPen(vs);
+                    Pen gp = themePainter.GetPen(vs);
                     g.DrawLine(gp, ClientRectangle.Left, top + 1, ClientRectangle.Width, top + 1);
                     gp.Dispose();
                     gp = null;
@@ -1016,7 +1016,7 @@ namespace Janus.Windows.TimeLine
             Pen pen = null;
             VisualStyle vs = GetVisualStyle(ThemedArea.GroupRows);
             if (visualStyles)
-                pen = acr.GetPen(vs);
+                pen = themePainter.GetPen(vs);
             else if (overBuffer)
                 pen = new Pen(Color.Black);
             else if (!format.BackColorGradient.IsEmpty)
@@ -1025,20 +1025,20 @@ namespace Janus.Windows.TimeLine
                 pen = new Pen(ControlPaint.Dark(format.BackColor, 0f));
 
             int dBottom;
-            dBottom = top + abs;
+            dBottom = top + rowHeight;
 
-            int pxIndent = level * aem;
+            int pxIndent = level * groupIndent;
             if (zi)
                 pxIndent--;
 
             if (level > 0)
             {
-                Rectangle r = new Rectangle(clientRectangle.Left, top, pxIndent, abs);
+                Rectangle r = new Rectangle(clientRectangle.Left, top, pxIndent, rowHeight);
                 if (!visualStyles)
                 {
                     Rectangle r1 = r;
                     r1.Width = clientRectangle.Width;
-                    TimeLineGroup group1 = ze[level - 1];
+                    TimeLineGroup group1 = groups[level - 1];
                     TimeLineFormatStyle fs1 = format;
                     if (!group1.FormatStyle.IsEmpty)
                         fs1 = fs1.Merge(group1.FormatStyle);
@@ -1063,12 +1063,12 @@ namespace Janus.Windows.TimeLine
                 {
                     Rectangle r1 = r;
                     r1.Width = clientRectangle.Width;
-                    g.FillRectangle(acr.GetBackBrush(r1, vs), r);
+                    g.FillRectangle(themePainter.GetBackBrush(r1, vs), r);
                 }
 
                 for (int i = level - 1; i > 0; i--)
                 {
-                    int x = clientRectangle.Left + i * aem;
+                    int x = clientRectangle.Left + i * groupIndent;
                     g.DrawLine(pen, x, top, x, dBottom - 1);
                 }
             }
@@ -1086,7 +1086,7 @@ namespace Janus.Windows.TimeLine
         {
             get
             {
-                return this.aer;
+                return this.formatConditions;
             }
         }
 
@@ -1096,16 +1096,16 @@ namespace Janus.Windows.TimeLine
         {
             if (expanded)
             {
-                if (aes == null)
-                    aes = Janus.Windows._2007._HelperMethods.CreateExpandedArrow(backColor, foreColor, borderColor, true);
+                if (expandedArrow == null)
+                    expandedArrow = Janus.Windows._2007._HelperMethods.CreateExpandedArrow(backColor, foreColor, borderColor, true);
 
-                return aes;
+                return expandedArrow;
             }
 
-            if (aet == null)
-                aet = Janus.Windows._2007._HelperMethods.CreateArrow(backColor, foreColor, borderColor, true);
+            if (collapsedArrow == null)
+                collapsedArrow = Janus.Windows._2007._HelperMethods.CreateArrow(backColor, foreColor, borderColor, true);
 
-            return aet;
+            return collapsedArrow;
         }
 	}
 }

@@ -39,7 +39,7 @@ namespace Janus.Windows.TimeLine
 							break;
 						default:
 							int firstRow = 0;
-							if (aep != null) firstRow = aep.b();
+							if (firstVisibleHeader != null) firstRow = firstVisibleHeader.b();
                             
 							base.n().f(firstRow);
 							break;
@@ -81,11 +81,11 @@ namespace Janus.Windows.TimeLine
 					return;
 				}
 
-				// The pixel shift must be computed from the previous first row before aep is
-				// replaced below. Moving down from row 4 to row 6 with abs = 21 gives (4 - 6) * 20
+				// The pixel shift must be computed from the previous first row before firstVisibleHeader is
+				// replaced below. Moving down from row 4 to row 6 with rowHeight = 21 gives (4 - 6) * 20
 				// = -40, so everything drawn moves up 40 pixels.
-				int dRow = (aep.b() - base.n().h()) * (abs - 1);
-				aep = (JNSQ)aas[base.n().h()];
+				int dRow = (firstVisibleHeader.b() - base.n().h()) * (rowHeight - 1);
+				firstVisibleHeader = (JNSQ)rowHeaders[base.n().h()];
 
 				if (adl != null)
 				{ // reposition the current textbox.
@@ -103,11 +103,11 @@ namespace Janus.Windows.TimeLine
 						adl.Visible = true;
 					}
 				}
-				if (abx != null)
+				if (visibleItems != null)
 				{ // reposition the current items.
 					// Cached item bounds are shifted in place rather than recomputed, so hit
 					// testing stays in step until the next full layout.
-					foreach (TimeLineItem item in abx)
+					foreach (TimeLineItem item in visibleItems)
 						item.akd.Y += dRow;
 										
 				}
@@ -372,7 +372,7 @@ namespace Janus.Windows.TimeLine
 
 			int sec = 0;
 			if (row.a().a() > 0)
-				sec = (int)((float)(aem * row.a().a()) / (float)ym * acn) + 1;
+				sec = (int)((float)(groupIndent * row.a().a()) / (float)cellWidth * acn) + 1;
 			
 			DateTime startTime = row.a().StartTime;
 			e(ClientRectangle.Left);
@@ -459,34 +459,34 @@ namespace Janus.Windows.TimeLine
 			{
 				case ScrollEventType.SmallDecrement:
 					cells = -1;
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.SmallIncrement:
 					cells = 1;
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.LargeDecrement:
 					// A page is as many cells as fit in d(). For example, d() = 100 and f() = 20
 					// page by 5 cells.
 					cells = -base.m().d() / base.m().f(); 
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.LargeIncrement:
 					cells = base.m().d() / base.m().f();
-					units = ym;
+					units = cellWidth;
 					break;
 				// ThumbPosition and EndScroll leave cells at 0, so FirstDate is set to its current
 				// value.
 				case ScrollEventType.ThumbPosition:
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.EndScroll:
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.ThumbTrack:
 					// While dragging, the move is the thumb distance since the last stored
-					// position. units = 8 instead of ym usually sends the step down the fractional
-					// paths below. With ym = 10 and 3 cells of drag on a month scale, that is 3 *
+					// position. units = 8 instead of cellWidth usually sends the step down the fractional
+					// paths below. With cellWidth = 10 and 3 cells of drag on a month scale, that is 3 *
 					// 0.8 = 2.4 months, times 31 days in a 31-day month, about 74 days per
 					// BottomTier.Count.
 					cells = base.m().h() - hc;
@@ -497,11 +497,11 @@ namespace Janus.Windows.TimeLine
 			{ // intervals are years
 				// Whole cells move by calendar years, so leap years and month lengths are
 				// honoured. Only fractional drags are turned into days.
-				if (units % ym == 0)
-				{ this.FirstDate = yl.AddYears(cells * units / ym * BottomTier.Count);}
+				if (units % cellWidth == 0)
+				{ this.FirstDate = yl.AddYears(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{
-					float interval = cells * ((float)units / (float)ym);
+					float interval = cells * ((float)units / (float)cellWidth);
 					interval *= DateTimeFormatInfo.CurrentInfo.Calendar.GetDaysInYear(yl.Year);
 					// hc is updated only on the fractional paths, so the next ThumbTrack delta
 					// counts from here.
@@ -512,11 +512,11 @@ namespace Janus.Windows.TimeLine
             
 			else if (BottomTier.Interval == TimeLineInterval.Month)
 			{ // intervals are months
-				if (units % ym == 0)
-				{ this.FirstDate = yl.AddMonths(cells * units / ym * BottomTier.Count);}
+				if (units % cellWidth == 0)
+				{ this.FirstDate = yl.AddMonths(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{ // scroll into approximate month
-					float interval = cells * ((float)units / (float)ym);
+					float interval = cells * ((float)units / (float)cellWidth);
 					interval *= DateTime.DaysInMonth(yl.Year, yl.Month);
 					hc = base.m().h();
 					this.FirstDate = yl.AddDays(interval * BottomTier.Count);
@@ -524,9 +524,9 @@ namespace Janus.Windows.TimeLine
 			}
 			else
 			{ // date interval is calculated as actual hours/minutes/seconds
-				// Finer intervals use fixed seconds per cell. With cells = 2, units = ym and acn =
+				// Finer intervals use fixed seconds per cell. With cells = 2, units = cellWidth and acn =
 				// 3600, the date moves 7200 seconds.
-				float ElapsedSeconds = cells * ((float)units / (float)ym * acn);
+				float ElapsedSeconds = cells * ((float)units / (float)cellWidth * acn);
 				hc = base.m().h();
 				this.FirstDate = yl.AddSeconds(ElapsedSeconds);
 			}
@@ -534,12 +534,12 @@ namespace Janus.Windows.TimeLine
         
 		internal bool IsThemed
 		{
-			get { return aco; }
+			get { return themed; }
 			set
 			{ 
-				if (aco != value)
+				if (themed != value)
 				{ 
-					aco = value;
+					themed = value;
 					this.Invalidate();
 					base.i();
 				}
@@ -559,9 +559,9 @@ namespace Janus.Windows.TimeLine
 		{
 			if (this.b(ThemedArea.Border))
 			{
-				if (acr == null)
-					acr = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
-				return acr.a(this.a(ThemedArea.Border));
+				if (themePainter == null)
+					themePainter = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+				return themePainter.a(this.a(ThemedArea.Border));
 			}
 			return new Pen(SystemColors.ControlDarkDark);
 		}
@@ -579,8 +579,8 @@ namespace Janus.Windows.TimeLine
 				{
 					IsThemed = true;
 				
-				if (acr == null)
-					acr = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+				if (themePainter == null)
+					themePainter = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
 
 				}
 				else
@@ -615,7 +615,7 @@ namespace Janus.Windows.TimeLine
 
 				Graphics go = e.Graphics;
 
-				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, yl, ym, (int)abt);
+				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, yl, cellWidth, (int)timeAreaLeft);
 
 				StringFormat builder = new StringFormat();
 				builder.FormatFlags |= StringFormatFlags.NoWrap;
@@ -646,20 +646,20 @@ namespace Janus.Windows.TimeLine
 
 				if (TimescaleTiers != TimescaleTiers.OneTiers)
 				{
-					this.a(go, MiddleTier, yl, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, aeg == TimescaleTiers.TwoTiers);
+					this.a(go, MiddleTier, yl, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, timescaleTiers == TimescaleTiers.TwoTiers);
 					if (TimescaleTiers == TimescaleTiers.ThreeTiers)
 						go.DrawLine(SystemPens.ControlLightLight, MiddleTier.a().Left, MiddleTier.a().Top, MiddleTier.a().Right, MiddleTier.a().Top);
 				}
-				this.a(go, yl, BottomTier.a(), abt, ym, e.ClipRectangle, BottomTier.b());
+				this.a(go, yl, BottomTier.a(), timeAreaLeft, cellWidth, e.ClipRectangle, BottomTier.b());
 
 				clip.Dispose();
 				clip = null;
 
-				// Drawing starts past the group indent columns. With 3 groups, aem = 20 and Left =
+				// Drawing starts past the group indent columns. With 3 groups, groupIndent = 20 and Left =
 				// 0, dx = 2 * 20 + 1 = 41, plus RowHeaderWidth when the last group is shown as a
 				// row header.
-				int dx = (ze.Count - 1) * aem + rect.Left + 1;
-				if (ShowLastGroupAsRowHeader && ze.Count > 0 )
+				int dx = (groups.Count - 1) * groupIndent + rect.Left + 1;
+				if (ShowLastGroupAsRowHeader && groups.Count > 0 )
 					dx += RowHeaderWidth;
 				clip = new Region(new Rectangle( dx , base.h() + rect.Top + 1, ClientRectangle.Width - dx, ClientRectangle.Height - base.h()));
 				go.Clip = clip;
@@ -675,7 +675,7 @@ namespace Janus.Windows.TimeLine
 				builder.Dispose();
 				builder = null;
 
-				base.a(go, base.a(), acr, base.j());
+				base.a(go, base.a(), themePainter, base.j());
 				// Pens and brushes are rebuilt on each paint and freed here, so nothing cached
 				// survives between paints.
 				ReleaseGraphicsResources(); // free GDI+ objects
@@ -689,10 +689,10 @@ namespace Janus.Windows.TimeLine
 
 		private void ReleaseGraphicsResources()
 		{ 
-			if (acr != null) { acr.apr(); acr = null; }
-			if (aes != null) { aes.Dispose(); aes = null; }
+			if (themePainter != null) { themePainter.apr(); themePainter = null; }
+			if (expandedArrow != null) { expandedArrow.Dispose(); expandedArrow = null; }
 			if (aeu != null) { aeu.Dispose(); aeu = null; }
-			if (aet != null) { aet.Dispose(); aet = null; }
+			if (collapsedArrow != null) { collapsedArrow.Dispose(); collapsedArrow = null; }
 			if (aev != null) { aev.Dispose(); aev = null; }
             
 			hq.m();
@@ -761,8 +761,8 @@ namespace Janus.Windows.TimeLine
 
 		private JNSQ GetColumnAt(int x, int y)
 		{
-			if (aas != null)
-				foreach (JNSQ c in aas)
+			if (rowHeaders != null)
+				foreach (JNSQ c in rowHeaders)
 				{
 					if (c.a().Contains(x, y))
 						return c;
@@ -772,7 +772,7 @@ namespace Janus.Windows.TimeLine
 
 		private JNSQ GetColumnByIndex(int index)
 		{
-			foreach (JNSQ c in aas)
+			foreach (JNSQ c in rowHeaders)
 				if (c.b() == index)
 					return c;
 			return null;
@@ -817,9 +817,9 @@ namespace Janus.Windows.TimeLine
 
 				
 				// hit test rows
-				if (aas != null)
+				if (rowHeaders != null)
 				{
-					foreach (JNSQ c in aas)
+					foreach (JNSQ c in rowHeaders)
 					{
 						if (c.a().Contains(x, y))
 						{
@@ -835,9 +835,9 @@ namespace Janus.Windows.TimeLine
 								if (c.c().Contains(x, y))
 									return TimeLineArea.ExpandBox;
 							
-								// The row header starts after c() indent columns of aem pixels.
+								// The row header starts after c() indent columns of groupIndent pixels.
 								// Both edges are exclusive.
-								int j = ClientRectangle.Left + aem * c.c();
+								int j = ClientRectangle.Left + groupIndent * c.c();
 								if (x > j && x < j + RowHeaderWidth)
 									return TimeLineArea.RowHeader;
 							}
@@ -929,11 +929,11 @@ namespace Janus.Windows.TimeLine
 			if (item == null) throw new ArgumentNullException();
 			// sameGroup = false is honoured only when grouping is active. Without groups, the
 			// same-row search is always used.
-			if (sameGroup == false && ze.Count > 0) { MovePrevious(item); return; }
-			if (ze.Count == 0)
-				SelectPreviousItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+			if (sameGroup == false && groups.Count > 0) { MovePrevious(item); return; }
+			if (groups.Count == 0)
+				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
 			else
-				foreach (JNSQ c in aas)
+				foreach (JNSQ c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 						SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d());
@@ -989,11 +989,11 @@ namespace Janus.Windows.TimeLine
 		public void MoveNext(TimeLineItem item, bool sameGroup)
 		{ // move to the closest item in the same row and not to just closest by date
 			if (item == null) throw new ArgumentNullException();
-			if (sameGroup == false && ze.Count > 0) { MoveNext(item); return; }
-			if (ze.Count == 0)
-				SelectNextItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+			if (sameGroup == false && groups.Count > 0) { MoveNext(item); return; }
+			if (groups.Count == 0)
+				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
 			else
-				foreach (JNSQ c in aas)
+				foreach (JNSQ c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 						SelectNextItemInRow(c, item.StartTime, item.ajj, item.d());
@@ -1011,12 +1011,12 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetNextItem(TimeLineItem item)
 		{
-			if (ze.Count == 0)
+			if (groups.Count == 0)
 			{
-				SelectNextItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
 				return ado;
 			}
-			foreach (JNSQ c in aas)
+			foreach (JNSQ c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 				{ SelectNextItemInRow(c, item.StartTime, item.ajj, item.d()); return ado; }
@@ -1029,12 +1029,12 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetPreviousItem(TimeLineItem item)
 		{ 
-			if (ze.Count == 0)
+			if (groups.Count == 0)
 			{ 
-				SelectPreviousItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
 				return ado;
 			}
-			foreach (JNSQ c in aas)
+			foreach (JNSQ c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 				{ SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d()); return ado;}
@@ -1049,14 +1049,14 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetItemAt(int x, int y)
 		{
-			if (abx == null) return null; // the TimeLine might not contain any items
+			if (visibleItems == null) return null; // the TimeLine might not contain any items
 			// Points left of the bound returned by e() are never items.
 			if (x < e(ClientRectangle.Left))
 				return null;
-			// Later entries are tested first, so where bounds overlap the last one in abx wins.
-			for (int i = abx.Count - 1; i >= 0; i--)
+			// Later entries are tested first, so where bounds overlap the last one in visibleItems wins.
+			for (int i = visibleItems.Count - 1; i >= 0; i--)
 			{	// iterate backwards because we are most likely to click on the last added items
-				TimeLineItem item = (TimeLineItem)abx[i];
+				TimeLineItem item = (TimeLineItem)visibleItems[i];
 				if (item.akd.Contains(x, y))
 					return item;
 			}

@@ -19,36 +19,36 @@ namespace Janus.Windows.TimeLine
 	{
 		#region Fields the fragment names
 
-		private GroupMode ads = GroupMode.Expanded;
-		private bool adc;                                   // an item is being dragged
-		private ItemDragType acz;                           // what the drag does
-		private AllowItemDrag yp = AllowItemDrag.Move | AllowItemDrag.Resize;
-		private BackgroundImageDrawMode adt = BackgroundImageDrawMode.Stretch;
-		private TimeSpan adu = new TimeSpan(8, 0, 0), adv = new TimeSpan(17, 0, 0);
-		private DayOfWeek adw = DayOfWeek.Monday | DayOfWeek.Tuesday | DayOfWeek.Wednesday | DayOfWeek.Thursday | DayOfWeek.Friday;
-		private HideSelection ady = HideSelection.HighlightInactive;
+		private GroupMode groupMode = GroupMode.Expanded;
+		private bool dragging;                                   // an item is being dragged
+		private ItemDragType dragType;                           // what the drag does
+		private AllowItemDrag allowItemDrag = AllowItemDrag.Move | AllowItemDrag.Resize;
+		private BackgroundImageDrawMode backgroundImageDrawMode = BackgroundImageDrawMode.Stretch;
+		private TimeSpan workStartTime = new TimeSpan(8, 0, 0), workEndTime = new TimeSpan(17, 0, 0);
+		private DayOfWeek workWeek = DayOfWeek.Monday | DayOfWeek.Tuesday | DayOfWeek.Wednesday | DayOfWeek.Thursday | DayOfWeek.Friday;
+		private HideSelection hideSelection = HideSelection.HighlightInactive;
 		// selected, selected inactive, items, background, working time, lower tier, upper tiers, item bars, row headers, group rows
-		private TimeLineFormatStyle adx, adz, aea, aeb, aec, aeh, aei, aej, aek, ael;
-		private Timescale aed, aee, aef;                    // top, middle, bottom tier
-		private TimescaleTiers aeg = TimescaleTiers.TwoTiers;
-		private int aem = 20;                               // group indent
-		private Appearance aen = Appearance.Light3D;
-		private ItemsLineStyle aeo = ItemsLineStyle.None;
-		private ArrayList acy;                              // the dragged item where it would drop
-		private TimeLineFormatConditionCollection aer = new TimeLineFormatConditionCollection();
-		private Image aes, aet;                             // expanded and collapsed arrows
-		private bool abz = true, aca = true;                // draw duration bars, draw item texts
-		private Color afe = SystemColors.ControlLight;      // grid lines
-		private float abt;                                  // x where the time area starts
-		private int ym = 40;                                // width of a bottom-tier cell
-		private int abs = 22;                               // height of a row
-		private ArrayList aas = new ArrayList();            // rows (TimescaleRowHeader), top to bottom
-		private TimescaleRowHeader aep;                     // first visible row
-		private TimeLineGroupCollection ze;
-		private ThemePainter acr = new ThemePainter();
+		private TimeLineFormatStyle selectedFormatStyle, selectedInactiveFormatStyle, itemsFormatStyle, backgroundFormatStyle, workingTimeFormatStyle, lowerScaleTierFormatStyle, upperScaleTiersFormatStyle, itemsBarFormatStyle, rowHeadersFormatStyle, groupRowsFormatStyle;
+		private Timescale topTier, middleTier, bottomTier;                    // top, middle, bottom tier
+		private TimescaleTiers timescaleTiers = TimescaleTiers.TwoTiers;
+		private int groupIndent = 20;                               // group indent
+		private Appearance headerAppearance = Appearance.Light3D;
+		private ItemsLineStyle itemsLineStyle = ItemsLineStyle.None;
+		private ArrayList draggingItems;                              // the dragged item where it would drop
+		private TimeLineFormatConditionCollection formatConditions = new TimeLineFormatConditionCollection();
+		private Image expandedArrow, collapsedArrow;                             // expanded and collapsed arrows
+		private bool drawDurationBars = true, drawItemTexts = true;                // draw duration bars, draw item texts
+		private Color gridLinesColor = SystemColors.ControlLight;      // grid lines
+		private float timeAreaLeft;                                  // x where the time area starts
+		private int cellWidth = 40;                                // width of a bottom-tier cell
+		private int rowHeight = 22;                               // height of a row
+		private ArrayList rowHeaders = new ArrayList();            // rows (TimescaleRowHeader), top to bottom
+		private TimescaleRowHeader firstVisibleHeader;                     // first visible row
+		private TimeLineGroupCollection groups;
+		private ThemePainter themePainter = new ThemePainter();
 		private bool zi;
-		private ArrayList abx = new ArrayList();            // items laid out in view
-		private bool aco;                                   // visual styles in use
+		private ArrayList visibleItems = new ArrayList();            // items laid out in view
+		private bool themed;                                   // visual styles in use
 
 		#endregion
 
@@ -69,21 +69,21 @@ namespace Janus.Windows.TimeLine
 		public TimeLine()
 		{
 			base.BackColor = SystemColors.Window;
-			ze = new TimeLineGroupCollection(this);
-			adx = new TimeLineFormatStyle { BackColor = SystemColors.Highlight, ForeColor = SystemColors.HighlightText };
-			adz = new TimeLineFormatStyle { BackColor = SystemColors.Control };
-			aea = new TimeLineFormatStyle();
-			aeb = new TimeLineFormatStyle();
-			aec = new TimeLineFormatStyle();
-			aeh = new TimeLineFormatStyle { BackColor = SystemColors.Control };
-			aei = new TimeLineFormatStyle { BackColor = SystemColors.Control };
-			aej = new TimeLineFormatStyle { BackColor = Color.LightSteelBlue };
-			aek = new TimeLineFormatStyle { BackColor = SystemColors.Control };
-			ael = new TimeLineFormatStyle { BackColor = SystemColors.Control };
-			aed = new Timescale(this, TimeLineInterval.Months);
-			aee = new Timescale(this, TimeLineInterval.Weeks);
-			aef = new Timescale(this, TimeLineInterval.Days);
-			abs = Math.Max(Font.Height, 16) + 8;
+			groups = new TimeLineGroupCollection(this);
+			selectedFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Highlight, ForeColor = SystemColors.HighlightText };
+			selectedInactiveFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Control };
+			itemsFormatStyle = new TimeLineFormatStyle();
+			backgroundFormatStyle = new TimeLineFormatStyle();
+			workingTimeFormatStyle = new TimeLineFormatStyle();
+			lowerScaleTierFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Control };
+			upperScaleTiersFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Control };
+			itemsBarFormatStyle = new TimeLineFormatStyle { BackColor = Color.LightSteelBlue };
+			rowHeadersFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Control };
+			groupRowsFormatStyle = new TimeLineFormatStyle { BackColor = SystemColors.Control };
+			topTier = new Timescale(this, TimeLineInterval.Months);
+			middleTier = new Timescale(this, TimeLineInterval.Weeks);
+			bottomTier = new Timescale(this, TimeLineInterval.Days);
+			rowHeight = Math.Max(Font.Height, 16) + 8;
 			// A cursor of its own makes the window ask the Cursor property (the fragment's drag and resize cursors).
 			Cursor = HScroll.Cursor = VScroll.Cursor = Cursors.Default;
 			HScroll.Maximum = 200;
@@ -121,7 +121,7 @@ namespace Janus.Windows.TimeLine
 		public string ToolTipMember { get { return toolTipMember; } set { toolTipMember = value; Refetch(); } }
 
 		public TimeLineFieldCollection Fields { get { return fields; } }
-		public TimeLineGroupCollection Groups { get { return ze; } }
+		public TimeLineGroupCollection Groups { get { return groups; } }
 		public ReadOnlyCollection<TimeLineItem> Items { get { return items.AsReadOnly(); } }
 		public TimeLineItem[] SelectedItems { get { return items.Where(i => i.Selected).ToArray(); } }
 
@@ -208,11 +208,11 @@ namespace Janus.Windows.TimeLine
 		{
 			if (!ViewRectangle.Contains(x, y)) return TimeLineArea.None;
 			LayoutItems();
-			if (aed.bounds.Contains(x, y)) return TimeLineArea.TopTier;
-			if (aee.bounds.Contains(x, y)) return TimeLineArea.MiddleTier;
-			if (aef.bounds.Contains(x, y)) return TimeLineArea.BottomTier;
+			if (topTier.bounds.Contains(x, y)) return TimeLineArea.TopTier;
+			if (middleTier.bounds.Contains(x, y)) return TimeLineArea.MiddleTier;
+			if (bottomTier.bounds.Contains(x, y)) return TimeLineArea.BottomTier;
 			if (GetItemAt(x, y) != null) return TimeLineArea.Item;
-			foreach (TimescaleRowHeader row in aas)
+			foreach (TimescaleRowHeader row in rowHeaders)
 				if (row.Type == RowType.Group && row.bounds.Contains(x, y)) return TimeLineArea.GroupRow;
 			return TimeLineArea.Background;
 		}
@@ -227,10 +227,10 @@ namespace Janus.Windows.TimeLine
 		public TimeLineItem GetItemAt(int x, int y)
 		{
 			LayoutItems();
-			if (x < abt) return null;
-			for (int i = abx.Count - 1; i >= 0; i--)
+			if (x < timeAreaLeft) return null;
+			for (int i = visibleItems.Count - 1; i >= 0; i--)
 			{
-				TimeLineItem item = (TimeLineItem)abx[i];
+				TimeLineItem item = (TimeLineItem)visibleItems[i];
 				if (item.bounds.Contains(x, y)) return item;
 			}
 			return null;
@@ -257,8 +257,8 @@ namespace Janus.Windows.TimeLine
 				if (!IsExpanded(key)) { ToggleGroup(key); rebuild = true; }
 			if (rebuild) RebuildRows();
 			LayoutItems();
-			if (item.bounds.Left < abt || item.bounds.Left >= ViewRectangle.Right || item.Row == null)
-				firstDate = item.StartTime > DateTime.MinValue.AddYears(1) ? aef.Add(aef.Start(item.StartTime), -1) : aef.Start(item.StartTime);
+			if (item.bounds.Left < timeAreaLeft || item.bounds.Left >= ViewRectangle.Right || item.Row == null)
+				firstDate = item.StartTime > DateTime.MinValue.AddYears(1) ? bottomTier.Add(bottomTier.Start(item.StartTime), -1) : bottomTier.Start(item.StartTime);
 			if (item.Row != null)
 			{
 				int first = VScroll.Value, visible = VScroll.LargeChange;
@@ -292,17 +292,17 @@ namespace Janus.Windows.TimeLine
 		/// <summary>Measures the cells again after a change of the tiers, aligns the first date and lays out again.</summary>
 		internal void InvalidateTimescale()
 		{
-			if (aef == null || initializing) return;
-			string widest = aef.Label(new DateTime(2000, 12, 27, 22, 0, 0));
-			ym = Math.Max(16, TextRenderer.MeasureText(widest, aef.Font).Width + 6);
-			firstDate = aef.Start(firstDate);
+			if (bottomTier == null || initializing) return;
+			string widest = bottomTier.Label(new DateTime(2000, 12, 27, 22, 0, 0));
+			cellWidth = Math.Max(16, TextRenderer.MeasureText(widest, bottomTier.Font).Width + 6);
+			firstDate = bottomTier.Start(firstDate);
 			RebuildRows();
 		}
 
 		/// <summary>The x where the time area starts: past the indent of the group levels.</summary>
-		internal int GetScrollableRectangle(int left) { return left + aem * ze.Count; }
+		internal int GetScrollableRectangle(int left) { return left + groupIndent * groups.Count; }
 
-		internal int GetHeaderHeight() { return aed.bounds.Height + aee.bounds.Height + aef.bounds.Height; }
+		internal int GetHeaderHeight() { return topTier.bounds.Height + middleTier.bounds.Height + bottomTier.bounds.Height; }
 
 		internal Image GetItemImage(TimeLineItem item)
 		{
@@ -337,15 +337,15 @@ namespace Janus.Windows.TimeLine
 		private void DrawRowsItemsGroups(Graphics g, Rectangle client, int top, TimescaleRowHeader header, StringFormat format,
 			TimescaleRowHeader previous, bool visualStyles, VisualStyle vs, TimeLineGroup group, TimeLineFormatStyle fs, Rectangle clip)
 		{
-			Rectangle r = new Rectangle(client.Left + aem * header.Level, top, client.Width - aem * header.Level, abs);
+			Rectangle r = new Rectangle(client.Left + groupIndent * header.Level, top, client.Width - groupIndent * header.Level, rowHeight);
 			header.bounds = r;
 			DrawRowsItemsGridLines(g, client, header, top, header.Level, visualStyles, fs, false);
 			TimeLineFormatStyle style = group.FormatStyle.IsEmpty ? fs : fs.Merge(group.FormatStyle);
 			Brush back = style.GetBackgroundBrush(r);
 			if (back != null) g.FillRectangle(back, r);
 			Image arrow = GetArrow(SystemColors.Window, SystemColors.ControlText, SystemColors.ControlDark, header.group.Expanded);
-			g.DrawImage(arrow, r.Left + 5, r.Top + (abs - arrow.Height) / 2);
-			g.DrawString(header.group.Caption, style.MergeFont(Font), style.GetForeBrush(ForeColor), new Rectangle(r.Left + 20, r.Top, r.Width - 20, abs), format);
+			g.DrawImage(arrow, r.Left + 5, r.Top + (rowHeight - arrow.Height) / 2);
+			g.DrawString(header.group.Caption, style.MergeFont(Font), style.GetForeBrush(ForeColor), new Rectangle(r.Left + 20, r.Top, r.Width - 20, rowHeight), format);
 			g.DrawLine(SystemPens.ControlDark, r.Left, r.Bottom - 1, r.Right, r.Bottom - 1);
 			if (style != fs) style.DisposeResources();
 		}
@@ -354,8 +354,8 @@ namespace Janus.Windows.TimeLine
 		private void DrawRowsItemRecord(Graphics g, int top, int firstTop, TimescaleRowHeader header, TimeLineItem item, TimescaleRowHeader previous,
 			StringFormat format, bool visualStyles, VisualStyle vs, TimeLineFormatStyle fs, Rectangle clip)
 		{
-			int left = ClientRectangle.Left + aem * header.Level;
-			Rectangle r = new Rectangle(left, top, (int)abt - left, abs);
+			int left = ClientRectangle.Left + groupIndent * header.Level;
+			Rectangle r = new Rectangle(left, top, (int)timeAreaLeft - left, rowHeight);
 			if (r.Width <= 0) return;
 			Brush back = fs.GetBackgroundBrush(r);
 			if (back != null) g.FillRectangle(back, r);
@@ -396,7 +396,7 @@ namespace Janus.Windows.TimeLine
 			return string.IsNullOrEmpty(name) ? null : props.Find(name, true);
 		}
 
-		private bool IsExpanded(string key) { return (ads != GroupMode.Collapsed) != toggledGroups.Contains(key); }
+		private bool IsExpanded(string key) { return (groupMode != GroupMode.Collapsed) != toggledGroups.Contains(key); }
 
 		private void ToggleGroup(string key)
 		{
@@ -406,8 +406,8 @@ namespace Janus.Windows.TimeLine
 		/// <summary>Builds the rows: a header row per group value, then the items packed into rows where they don't overlap.</summary>
 		internal void RebuildRows()
 		{
-			if (ze == null || initializing) return;
-			aas.Clear();
+			if (groups == null || initializing) return;
+			rowHeaders.Clear();
 			foreach (TimeLineItem item in items)
 			{
 				item.Row = null;
@@ -415,16 +415,16 @@ namespace Janus.Windows.TimeLine
 				item.TextWidth = TextRenderer.MeasureText(GetDuration(item), Font).Width + (GetItemImage(item) != null ? 20 : 4);
 			}
 			BuildRows(items.OrderBy(i => i.StartTime).ToList(), 0, "", null);
-			for (int i = 0; i < aas.Count; i++) ((TimescaleRowHeader)aas[i]).Index = i;
+			for (int i = 0; i < rowHeaders.Count; i++) ((TimescaleRowHeader)rowHeaders[i]).Index = i;
 			UpdateScrollBars();
 			Invalidate();
 		}
 
 		private void BuildRows(List<TimeLineItem> list, int level, string path, TimeLineGroupRow parent)
 		{
-			if (level < ze.Count)
+			if (level < groups.Count)
 			{
-				TimeLineGroup group = ze[level];
+				TimeLineGroup group = groups[level];
 				SortedDictionary<string, List<TimeLineItem>> byValue = new SortedDictionary<string, List<TimeLineItem>>(StringComparer.CurrentCulture);
 				foreach (TimeLineItem item in list)
 				{
@@ -438,7 +438,7 @@ namespace Janus.Windows.TimeLine
 					string key = path + "/" + pair.Key;
 					TimeLineGroupRow row = new TimeLineGroupRow(group, level, key, pair.Key, pair.Value.Count);
 					row.Expanded = IsExpanded(key);
-					aas.Add(new TimescaleRowHeader { Type = RowType.Group, Level = level, group = row });
+					rowHeaders.Add(new TimescaleRowHeader { Type = RowType.Group, Level = level, group = row });
 					foreach (TimeLineItem item in pair.Value) item.GroupKeys.Add(key);
 					if (row.Expanded) BuildRows(pair.Value, level + 1, key, row);
 				}
@@ -449,7 +449,7 @@ namespace Janus.Windows.TimeLine
 			List<TimescaleRowHeader> rows = new List<TimescaleRowHeader>();
 			foreach (TimeLineItem item in list)
 			{
-				DateTime end = item.StartTime.AddSeconds(Math.Min(item.TextWidth / (double)ym * aef.Seconds, (DateTime.MaxValue - item.StartTime).TotalSeconds));
+				DateTime end = item.StartTime.AddSeconds(Math.Min(item.TextWidth / (double)cellWidth * bottomTier.Seconds, (DateTime.MaxValue - item.StartTime).TotalSeconds));
 				if (item.EndTime > end) end = item.EndTime;
 				int r = ends.FindIndex(e => e <= item.StartTime);
 				if (r < 0)
@@ -457,7 +457,7 @@ namespace Janus.Windows.TimeLine
 					r = ends.Count;
 					ends.Add(end);
 					rows.Add(new TimescaleRowHeader { Type = RowType.Record, Level = level, group = parent });
-					aas.Add(rows[r]);
+					rowHeaders.Add(rows[r]);
 				}
 				else ends[r] = end;
 				item.Row = rows[r];
@@ -466,51 +466,51 @@ namespace Janus.Windows.TimeLine
 
 		private int VisibleRows
 		{
-			get { return Math.Max(1, (ViewRectangle.Height - GetHeaderHeight()) / (abs - 1)); }
+			get { return Math.Max(1, (ViewRectangle.Height - GetHeaderHeight()) / (rowHeight - 1)); }
 		}
 
 		private void UpdateScrollBars()
 		{
 			int visible = VisibleRows;
-			VScroll.Maximum = Math.Max(0, aas.Count - 1);
+			VScroll.Maximum = Math.Max(0, rowHeaders.Count - 1);
 			VScroll.LargeChange = visible;
-			VScroll.Enabled = aas.Count > visible;
+			VScroll.Enabled = rowHeaders.Count > visible;
 			SetFirstRow(VScroll.Value);
-			HScroll.LargeChange = Math.Max(1, Math.Min(50, ViewRectangle.Width / ym));
+			HScroll.LargeChange = Math.Max(1, Math.Min(50, ViewRectangle.Width / cellWidth));
 		}
 
 		private void SetFirstRow(int index)
 		{
-			index = Math.Max(0, Math.Min(index, aas.Count - VScroll.LargeChange));
+			index = Math.Max(0, Math.Min(index, rowHeaders.Count - VScroll.LargeChange));
 			if (VScroll.Value != index) VScroll.Value = index;
-			aep = aas.Count == 0 ? null : (TimescaleRowHeader)aas[index];
+			firstVisibleHeader = rowHeaders.Count == 0 ? null : (TimescaleRowHeader)rowHeaders[index];
 			Invalidate();
 		}
 
-		private float X(DateTime t) { return abt + (float)((t - firstDate).TotalSeconds / aef.Seconds * ym); }
+		private float X(DateTime t) { return timeAreaLeft + (float)((t - firstDate).TotalSeconds / bottomTier.Seconds * cellWidth); }
 
 		/// <summary>Places the tiers, the rows and the items on screen for the current first date and first row.</summary>
 		private void LayoutItems()
 		{
-			if (aef == null) return; // asked (by the Cursor property) before construction ends
+			if (bottomTier == null) return; // asked (by the Cursor property) before construction ends
 			Rectangle cr = ViewRectangle;
 			int y = cr.Top;
-			foreach (Timescale tier in new[] { aed, aee, aef })
+			foreach (Timescale tier in new[] { topTier, middleTier, bottomTier })
 			{
-				bool shown = tier == aef || (tier == aee && aeg != TimescaleTiers.OneTiers) || aeg == TimescaleTiers.ThreeTiers;
+				bool shown = tier == bottomTier || (tier == middleTier && timescaleTiers != TimescaleTiers.OneTiers) || timescaleTiers == TimescaleTiers.ThreeTiers;
 				int height = shown ? tier.Font.Height + 6 : 0;
 				tier.bounds = shown ? new Rectangle(cr.Left, y, cr.Width, height) : Rectangle.Empty;
 				y += height;
 			}
-			abt = GetScrollableRectangle(cr.Left);
-			int first = aep == null ? 0 : aep.Index;
-			foreach (TimescaleRowHeader row in aas)
+			timeAreaLeft = GetScrollableRectangle(cr.Left);
+			int first = firstVisibleHeader == null ? 0 : firstVisibleHeader.Index;
+			foreach (TimescaleRowHeader row in rowHeaders)
 			{
-				int top = y + 1 + (row.Index - first) * (abs - 1);
+				int top = y + 1 + (row.Index - first) * (rowHeight - 1);
 				row.bounds = row.Index < first || top > cr.Bottom ? Rectangle.Empty
-					: new Rectangle(cr.Left + aem * row.Level, top, cr.Width - aem * row.Level, abs);
+					: new Rectangle(cr.Left + groupIndent * row.Level, top, cr.Width - groupIndent * row.Level, rowHeight);
 			}
-			abx.Clear();
+			visibleItems.Clear();
 			foreach (TimeLineItem item in items)
 			{
 				item.IsVisible = false;
@@ -520,11 +520,11 @@ namespace Janus.Windows.TimeLine
 				float xs = X(item.StartTime), xe = X(item.EndTime);
 				if (xs < -1e6f || xs > 1e6f) continue;
 				int top = item.Row.bounds.Top + 2;
-				item.bounds = new RectangleF(xs, top, Math.Max(xe - xs, item.TextWidth), abs - 5);
+				item.bounds = new RectangleF(xs, top, Math.Max(xe - xs, item.TextWidth), rowHeight - 5);
 				item.Bounds = new Rectangle((int)xs, top, Math.Max((int)(xe - xs), 2), 5);
 				item.IsForced = true;
-				item.IsVisible = item.bounds.Right > abt && xs < cr.Right;
-				if (item.IsVisible) abx.Add(item);
+				item.IsVisible = item.bounds.Right > timeAreaLeft && xs < cr.Right;
+				if (item.IsVisible) visibleItems.Add(item);
 			}
 		}
 
@@ -538,10 +538,10 @@ namespace Janus.Windows.TimeLine
 			LayoutItems();
 			Rectangle cr = ClientRectangle;
 			using (Brush back = new SolidBrush(BackColor)) g.FillRectangle(back, cr);
-			Brush styled = aeb.GetBackgroundBrush(cr);
+			Brush styled = backgroundFormatStyle.GetBackgroundBrush(cr);
 			if (styled != null) g.FillRectangle(styled, cr);
-			aeb.DisposeResources();
-			if (BackgroundImage != null) DrawBackgroundImage(g, cr, BackgroundImage, adt, e.ClipRectangle);
+			backgroundFormatStyle.DisposeResources();
+			if (BackgroundImage != null) DrawBackgroundImage(g, cr, BackgroundImage, backgroundImageDrawMode, e.ClipRectangle);
 
 			using (StringFormat format = new StringFormat(StringFormatFlags.NoWrap))
 			{
@@ -551,12 +551,12 @@ namespace Janus.Windows.TimeLine
 				DrawRowsItems(g, e.ClipRectangle, format);
 				int header = GetHeaderHeight();
 				Region saved = g.Clip;
-				g.SetClip(new Rectangle((int)abt, header + 1, cr.Width - (int)abt, cr.Height - header - 1), CombineMode.Intersect);
+				g.SetClip(new Rectangle((int)timeAreaLeft, header + 1, cr.Width - (int)timeAreaLeft, cr.Height - header - 1), CombineMode.Intersect);
 				DrawScaleLines(g, format, e.ClipRectangle);
 				g.Clip = saved;
-				DrawTier(aed, g, aei, false);
-				DrawTier(aee, g, aei, false);
-				DrawTier(aef, g, aeh, true);
+				DrawTier(topTier, g, upperScaleTiersFormatStyle, false);
+				DrawTier(middleTier, g, upperScaleTiersFormatStyle, false);
+				DrawTier(bottomTier, g, lowerScaleTierFormatStyle, true);
 			}
 			ControlPaint.DrawBorder(g, cr, SystemColors.ControlDark, ButtonBorderStyle.Solid);
 			base.OnPaint(e);
@@ -572,7 +572,7 @@ namespace Janus.Windows.TimeLine
 			Brush fore = style.GetForeBrush(ForeColor);
 			Font font = style.MergeFont(tier.Font);
 			Region saved = g.Clip;
-			g.SetClip(new Rectangle((int)abt, r.Top, Math.Max(0, r.Right - (int)abt), r.Height), CombineMode.Intersect);
+			g.SetClip(new Rectangle((int)timeAreaLeft, r.Top, Math.Max(0, r.Right - (int)timeAreaLeft), r.Height), CombineMode.Intersect);
 			using (StringFormat format = new StringFormat(StringFormatFlags.NoWrap))
 			{
 				format.LineAlignment = StringAlignment.Center;
@@ -580,9 +580,9 @@ namespace Janus.Windows.TimeLine
 				for (DateTime t = tier.Start(firstDate); X(t) < r.Right; t = tier.Add(t, 1))
 				{
 					float x = X(t), next = X(tier.Add(t, 1));
-					if (aen == Appearance.Light3D) g.DrawLine(SystemPens.ControlLightLight, x + 1, r.Top, x + 1, r.Bottom);
+					if (headerAppearance == Appearance.Light3D) g.DrawLine(SystemPens.ControlLightLight, x + 1, r.Top, x + 1, r.Bottom);
 					g.DrawLine(SystemPens.ControlDark, next, r.Top, next, r.Bottom);
-					float left = lower ? x : Math.Max(x, abt);
+					float left = lower ? x : Math.Max(x, timeAreaLeft);
 					g.DrawString(tier.Label(t), font, fore, new RectangleF(left + 2, r.Top, next - left - 4, r.Height), format);
 				}
 			}
@@ -599,7 +599,7 @@ namespace Janus.Windows.TimeLine
 		{
 			int cells = e.NewValue - hValue;
 			hValue = e.NewValue;
-			if (cells != 0) FirstDate = aef.Add(firstDate, cells);
+			if (cells != 0) FirstDate = bottomTier.Add(firstDate, cells);
 			// The bar has no ends: after each scroll its thumb goes back to the middle.
 			if (e.Type == ScrollEventType.EndScroll || e.NewValue <= HScroll.Minimum || e.NewValue >= HScroll.Maximum - HScroll.LargeChange)
 				BeginInvoke((MethodInvoker)delegate { hValue = 100; HScroll.Value = 100; });
@@ -612,7 +612,7 @@ namespace Janus.Windows.TimeLine
 		protected override void OnFontChanged(EventArgs e)
 		{
 			base.OnFontChanged(e);
-			abs = Math.Max(Font.Height, 16) + 8;
+			rowHeight = Math.Max(Font.Height, 16) + 8;
 			InvalidateTimescale();
 		}
 
@@ -646,13 +646,13 @@ namespace Janus.Windows.TimeLine
 					dragX = e.X;
 					Rectangle bar = item.Bounds;
 					if (bar.Width < 10) bar.Width = 10;
-					acz = ItemDragType.None;
-					if ((yp & AllowItemDrag.Resize) != 0 && bar.Contains(e.X, e.Y) && e.X >= bar.Right - 5) acz = ItemDragType.ResizeEnd;
-					else if ((yp & AllowItemDrag.Resize) != 0 && bar.Contains(e.X, e.Y) && e.X <= bar.X + 5) acz = ItemDragType.ResizeStart;
-					else if ((yp & AllowItemDrag.Move) != 0) acz = ItemDragType.Move;
+					dragType = ItemDragType.None;
+					if ((allowItemDrag & AllowItemDrag.Resize) != 0 && bar.Contains(e.X, e.Y) && e.X >= bar.Right - 5) dragType = ItemDragType.ResizeEnd;
+					else if ((allowItemDrag & AllowItemDrag.Resize) != 0 && bar.Contains(e.X, e.Y) && e.X <= bar.X + 5) dragType = ItemDragType.ResizeStart;
+					else if ((allowItemDrag & AllowItemDrag.Move) != 0) dragType = ItemDragType.Move;
 					break;
 				case TimeLineArea.GroupRow:
-					foreach (TimescaleRowHeader row in aas)
+					foreach (TimescaleRowHeader row in rowHeaders)
 						if (row.Type == RowType.Group && row.bounds.Contains(e.X, e.Y)) { ToggleGroup(row.group.Key); RebuildRows(); break; }
 					break;
 				case TimeLineArea.TopTier:
@@ -674,20 +674,20 @@ namespace Janus.Windows.TimeLine
 		protected override void OnMouseMove(MouseEventArgs e)
 		{
 			base.OnMouseMove(e);
-			if (dragItem != null && e.Button == MouseButtons.Left && acz != ItemDragType.None)
+			if (dragItem != null && e.Button == MouseButtons.Left && dragType != ItemDragType.None)
 			{
-				if (!adc && Math.Abs(e.X - dragX) < 4) return;
-				adc = true;
-				double seconds = (e.X - dragX) / (double)ym * aef.Seconds;
-				if (ForceDropOnIntervals) seconds = Math.Round(seconds / aef.Seconds) * aef.Seconds;
+				if (!dragging && Math.Abs(e.X - dragX) < 4) return;
+				dragging = true;
+				double seconds = (e.X - dragX) / (double)cellWidth * bottomTier.Seconds;
+				if (ForceDropOnIntervals) seconds = Math.Round(seconds / bottomTier.Seconds) * bottomTier.Seconds;
 				dragDelta = TimeSpan.FromSeconds(seconds);
-				float dx = (float)(seconds / aef.Seconds * ym);
+				float dx = (float)(seconds / bottomTier.Seconds * cellWidth);
 				RectangleF whole = dragItem.bounds;
 				Rectangle bar = dragItem.Bounds;
-				if (acz == ItemDragType.Move) { whole.X += dx; bar.X += (int)dx; }
-				else if (acz == ItemDragType.ResizeEnd) { whole.Width = Math.Max(2, whole.Width + dx); bar.Width = Math.Max(2, bar.Width + (int)dx); }
+				if (dragType == ItemDragType.Move) { whole.X += dx; bar.X += (int)dx; }
+				else if (dragType == ItemDragType.ResizeEnd) { whole.Width = Math.Max(2, whole.Width + dx); bar.Width = Math.Max(2, bar.Width + (int)dx); }
 				else { whole.X += dx; whole.Width = Math.Max(2, whole.Width - dx); bar.X += (int)dx; bar.Width = Math.Max(2, bar.Width - (int)dx); }
-				acy = new ArrayList { dragItem.CopyAt(whole, bar) };
+				draggingItems = new ArrayList { dragItem.CopyAt(whole, bar) };
 				Invalidate();
 				return;
 			}
@@ -697,18 +697,18 @@ namespace Janus.Windows.TimeLine
 		protected override void OnMouseUp(MouseEventArgs e)
 		{
 			base.OnMouseUp(e);
-			if (adc && dragItem != null)
+			if (dragging && dragItem != null)
 			{
 				DateTime start = dragItem.StartTime, end = dragItem.EndTime;
-				if (acz == ItemDragType.Move) { start += dragDelta; end += dragDelta; }
-				else if (acz == ItemDragType.ResizeEnd) end = end + dragDelta < start ? start : end + dragDelta;
+				if (dragType == ItemDragType.Move) { start += dragDelta; end += dragDelta; }
+				else if (dragType == ItemDragType.ResizeEnd) end = end + dragDelta < start ? start : end + dragDelta;
 				else start = start + dragDelta > end ? end : start + dragDelta;
 				object row = dragItem.DataRow;
 				PropertyDescriptorCollection props = ItemProperties();
 				PropertyDescriptor ps = Find(props, startTimeMember), pe = Find(props, endTimeMember);
 				if (ps != null && !ps.IsReadOnly) ps.SetValue(row, start);
 				if (pe != null && !pe.IsReadOnly) pe.SetValue(row, end);
-				ItemDragType type = acz;
+				ItemDragType type = dragType;
 				EndDrag();
 				Refetch();
 				TimeLineItem moved = items.FirstOrDefault(i => i.DataRow == row);
@@ -723,9 +723,9 @@ namespace Janus.Windows.TimeLine
 
 		private void EndDrag()
 		{
-			adc = false;
-			acz = ItemDragType.None;
-			acy = null;
+			dragging = false;
+			dragType = ItemDragType.None;
+			draggingItems = null;
 			dragItem = null;
 			Invalidate();
 		}
