@@ -26,7 +26,7 @@ namespace Janus.Windows.TimeLine
 			try
 			{
 				// While aa() is false, only the current scroll positions are recorded and nothing
-				// is repainted. Codes 7, 8 and 12 record the horizontal position in hc; all others
+				// is repainted. Codes 7, 8 and 12 record the horizontal position in thumbPosition; all others
 				// record the first visible row.
 				if (!aa())
 				{
@@ -35,7 +35,7 @@ namespace Janus.Windows.TimeLine
 						case 7:
 						case 8:
 						case 12:
-							base.m().f(hc);
+							base.m().f(thumbPosition);
 							break;
 						default:
 							int firstRow = 0;
@@ -73,9 +73,9 @@ namespace Janus.Windows.TimeLine
 								base.m().xh = base.m().n() - base.m().d();
 								base.m().o();
 							}
-							// hc stores the thumb position that OnHorizontalScroll measures the
+							// thumbPosition stores the thumb position that OnHorizontalScroll measures the
 							// next ThumbTrack delta from.
-							hc = base.m().h(); 
+							thumbPosition = base.m().h(); 
 							break; 
 					}
 					return;
@@ -87,20 +87,20 @@ namespace Janus.Windows.TimeLine
 				int dRow = (firstVisibleHeader.b() - base.n().h()) * (rowHeight - 1);
 				firstVisibleHeader = (JNSQ)rowHeaders[base.n().h()];
 
-				if (adl != null)
+				if (editor != null)
 				{ // reposition the current textbox.
 					// The editor is hidden, not clipped, once its shifted top leaves the band
 					// between the header height and the client bottom. It is still moved, so it
 					// reappears in the right place when scrolled back.
-					if (adl.Top + dRow > ClientRectangle.Bottom || adl.Top + dRow < base.h()) 
+					if (editor.Top + dRow > ClientRectangle.Bottom || editor.Top + dRow < base.h()) 
 					{
-						adl.Visible = false;
-						adl.Top += dRow;
+						editor.Visible = false;
+						editor.Top += dRow;
 					}
 					else
 					{
-						adl.Top += dRow;
-						adl.Visible = true;
+						editor.Top += dRow;
+						editor.Visible = true;
 					}
 				}
 				if (visibleItems != null)
@@ -108,7 +108,7 @@ namespace Janus.Windows.TimeLine
 					// Cached item bounds are shifted in place rather than recomputed, so hit
 					// testing stays in step until the next full layout.
 					foreach (TimeLineItem item in visibleItems)
-						item.akd.Y += dRow;
+						item.bounds.Y += dRow;
 										
 				}
 				Invalidate();
@@ -141,16 +141,16 @@ namespace Janus.Windows.TimeLine
 				else
 				{
 					parentRow = row.a().a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRow = aal;
-				parentRows = aat;
+				parentRow = rootRow;
+				parentRows = itemRows;
 			}            
 			if (parentRows != null)
 			{
-				// Rows of one parent are contiguous in aat. Once a match is found, leaving that
+				// Rows of one parent are contiguous in itemRows. Once a match is found, leaving that
 				// parent's block, or any further row when there is no parent filter, ends the
 				// search. This depends on that ordering.
 				foreach (JNSY tlr in parentRows)
@@ -188,11 +188,11 @@ namespace Janus.Windows.TimeLine
 				else
 				{
 					parentRow = tlgr.a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRows = aat;
+				parentRows = itemRows;
 			}
             
 			if (parentRows != null)
@@ -217,29 +217,29 @@ namespace Janus.Windows.TimeLine
 					{
 						TimeLineItem parent = tlr.a();
 						if (date >= parent.StartTime)
-							if (!(date == parent.StartTime) || (parent.ajj != hashCode && parent.d() < rank))
+							if (!(date == parent.StartTime) || (parent.hashCode != hashCode && parent.d() < rank))
 								if (item == null || item.a().StartTime < parent.StartTime)
 									item = tlr;
 					}
 				}
 				if (item != null)
 				{
-					ado = item.a();
-					q(ado);
+					focusedItem = item.a();
+					q(focusedItem);
 					ScrollRowIntoView(item);
 					this.Update();
-					adn = GetColumnAt((int)ado.akd.Location.X, (int)ado.akd.Location.Y);
+					focusedColumn = GetColumnAt((int)focusedItem.bounds.Location.X, (int)focusedItem.bounds.Location.Y);
 				}
 				else
 				{
-					ado = null;
-					adn = g();
+					focusedItem = null;
+					focusedColumn = g();
 					// With nothing found, focus moves to the row returned by g(), which may be
 					// null.
-					if (adn != null)
+					if (focusedColumn != null)
 					{
-						this.b(adn);
-						ScrollRowIntoView(adn.a());
+						this.b(focusedColumn);
+						ScrollRowIntoView(focusedColumn.a());
 					}
 				}
 			}
@@ -255,12 +255,12 @@ namespace Janus.Windows.TimeLine
 				else
 				{
 					parentRow = tlgr.a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRow = aal;
-				parentRows = aat;
+				parentRow = rootRow;
+				parentRows = itemRows;
 			}
 
 			if (parentRows != null)
@@ -284,18 +284,18 @@ namespace Janus.Windows.TimeLine
 					{
 						TimeLineItem parent = tlr.a();
 						if (date <= parent.StartTime)
-							if (!(date == parent.StartTime) || (parent.ajj != hashCode && parent.d() > rank))
+							if (!(date == parent.StartTime) || (parent.hashCode != hashCode && parent.d() > rank))
 								if (item == null || item.a().StartTime > parent.StartTime)
 									item = tlr;
 					}
 				}
 				if (item != null)
 				{
-					ado = item.a();
-					q(ado);
-					EnsureVisible(ado);
+					focusedItem = item.a();
+					q(focusedItem);
+					EnsureVisible(focusedItem);
 					this.Update();
-					adn = GetColumnAt((int)ado.akd.Location.X, (int)ado.akd.Location.Y);
+					focusedColumn = GetColumnAt((int)focusedItem.bounds.Location.X, (int)focusedItem.bounds.Location.Y);
 				}
 				else
 				{
@@ -306,12 +306,12 @@ namespace Janus.Windows.TimeLine
 						SelectPreviousItemInRow(tlgr, date, hashCode, rank);
 						return;
 					}
-					ado = null;
-					adn = g();
-					if (adn != null) 
+					focusedItem = null;
+					focusedColumn = g();
+					if (focusedColumn != null) 
 					{
-						this.b(adn);
-						ScrollRowIntoView(adn.a());
+						this.b(focusedColumn);
+						ScrollRowIntoView(focusedColumn.a());
 					}
 				}
 			}
@@ -326,9 +326,9 @@ namespace Janus.Windows.TimeLine
 
 			// The row tree is built on demand, as in OnPaint, so EnsureVisible works before the
 			// first paint.
-			if (aal == null)
-			{ p(); acj = false; }
-			JNSY tlr = FindItemRow(aal.a(), item);
+			if (rootRow == null)
+			{ p(); rowsInvalid = false; }
+			JNSY tlr = FindItemRow(rootRow.a(), item);
 			if (tlr != null) ScrollRowIntoView(tlr);
 		}
 
@@ -372,7 +372,7 @@ namespace Janus.Windows.TimeLine
 
 			int sec = 0;
 			if (row.a().a() > 0)
-				sec = (int)((float)(groupIndent * row.a().a()) / (float)cellWidth * acn) + 1;
+				sec = (int)((float)(groupIndent * row.a().a()) / (float)cellWidth * secondsPerCell) + 1;
 			
 			DateTime startTime = row.a().StartTime;
 			e(ClientRectangle.Left);
@@ -406,11 +406,11 @@ namespace Janus.Windows.TimeLine
 				else
 				{
 					parentRow = row.a().a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else 
 			{
-				parentRows = aat;
+				parentRows = itemRows;
 			}
             
 			if (parentRows != null)
@@ -437,7 +437,7 @@ namespace Janus.Windows.TimeLine
                         
 						// Only items starting strictly before the first visible date qualify. The
 						// latest of them wins.
-						if (yl > tlr.a().StartTime)
+						if (firstDate > tlr.a().StartTime)
 							if (item == null || item.a().StartTime < tlr.a().StartTime)
 								item = tlr;
 					}
@@ -489,7 +489,7 @@ namespace Janus.Windows.TimeLine
 					// paths below. With cellWidth = 10 and 3 cells of drag on a month scale, that is 3 *
 					// 0.8 = 2.4 months, times 31 days in a 31-day month, about 74 days per
 					// BottomTier.Count.
-					cells = base.m().h() - hc;
+					cells = base.m().h() - thumbPosition;
 					units = 8;
 					break;
 			}
@@ -498,37 +498,37 @@ namespace Janus.Windows.TimeLine
 				// Whole cells move by calendar years, so leap years and month lengths are
 				// honoured. Only fractional drags are turned into days.
 				if (units % cellWidth == 0)
-				{ this.FirstDate = yl.AddYears(cells * units / cellWidth * BottomTier.Count);}
+				{ this.FirstDate = firstDate.AddYears(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{
 					float interval = cells * ((float)units / (float)cellWidth);
-					interval *= DateTimeFormatInfo.CurrentInfo.Calendar.GetDaysInYear(yl.Year);
-					// hc is updated only on the fractional paths, so the next ThumbTrack delta
+					interval *= DateTimeFormatInfo.CurrentInfo.Calendar.GetDaysInYear(firstDate.Year);
+					// thumbPosition is updated only on the fractional paths, so the next ThumbTrack delta
 					// counts from here.
-					hc = base.m().h();
-					this.FirstDate = yl.AddDays(interval * BottomTier.Count);
+					thumbPosition = base.m().h();
+					this.FirstDate = firstDate.AddDays(interval * BottomTier.Count);
 				}
 			}
             
 			else if (BottomTier.Interval == TimeLineInterval.Month)
 			{ // intervals are months
 				if (units % cellWidth == 0)
-				{ this.FirstDate = yl.AddMonths(cells * units / cellWidth * BottomTier.Count);}
+				{ this.FirstDate = firstDate.AddMonths(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{ // scroll into approximate month
 					float interval = cells * ((float)units / (float)cellWidth);
-					interval *= DateTime.DaysInMonth(yl.Year, yl.Month);
-					hc = base.m().h();
-					this.FirstDate = yl.AddDays(interval * BottomTier.Count);
+					interval *= DateTime.DaysInMonth(firstDate.Year, firstDate.Month);
+					thumbPosition = base.m().h();
+					this.FirstDate = firstDate.AddDays(interval * BottomTier.Count);
 				}					
 			}
 			else
 			{ // date interval is calculated as actual hours/minutes/seconds
-				// Finer intervals use fixed seconds per cell. With cells = 2, units = cellWidth and acn =
+				// Finer intervals use fixed seconds per cell. With cells = 2, units = cellWidth and secondsPerCell =
 				// 3600, the date moves 7200 seconds.
-				float ElapsedSeconds = cells * ((float)units / (float)cellWidth * acn);
-				hc = base.m().h();
-				this.FirstDate = yl.AddSeconds(ElapsedSeconds);
+				float ElapsedSeconds = cells * ((float)units / (float)cellWidth * secondsPerCell);
+				thumbPosition = base.m().h();
+				this.FirstDate = firstDate.AddSeconds(ElapsedSeconds);
 			}
 		}
         
@@ -589,17 +589,17 @@ namespace Janus.Windows.TimeLine
 				// Deferred work runs in a fixed order before drawing: timescale validation, row
 				// building (p), then the later rebuild steps. Each flag is cleared by its own step
 				// so it runs once.
-				if (acm)
+				if (timescaleInvalid)
 				{
 				
 					if (!ack)
 						ResumeTimescaleValidation();
 					this.b(e.Graphics);
 				}
-				if (acj)
+				if (rowsInvalid)
 				{
 					p();
-					acj = false;
+					rowsInvalid = false;
 				}
 				if (aci)
 					J();
@@ -615,7 +615,7 @@ namespace Janus.Windows.TimeLine
 
 				Graphics go = e.Graphics;
 
-				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, yl, cellWidth, (int)timeAreaLeft);
+				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, firstDate, cellWidth, (int)timeAreaLeft);
 
 				StringFormat builder = new StringFormat();
 				builder.FormatFlags |= StringFormatFlags.NoWrap;
@@ -642,15 +642,15 @@ namespace Janus.Windows.TimeLine
 
 				// draw the TimescaleTiers
 				if (TimescaleTiers == TimescaleTiers.ThreeTiers)
-					this.a(go, TopTier, yl, TopTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, true);
+					this.a(go, TopTier, firstDate, TopTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, true);
 
 				if (TimescaleTiers != TimescaleTiers.OneTiers)
 				{
-					this.a(go, MiddleTier, yl, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, timescaleTiers == TimescaleTiers.TwoTiers);
+					this.a(go, MiddleTier, firstDate, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, timescaleTiers == TimescaleTiers.TwoTiers);
 					if (TimescaleTiers == TimescaleTiers.ThreeTiers)
 						go.DrawLine(SystemPens.ControlLightLight, MiddleTier.a().Left, MiddleTier.a().Top, MiddleTier.a().Right, MiddleTier.a().Top);
 				}
-				this.a(go, yl, BottomTier.a(), timeAreaLeft, cellWidth, e.ClipRectangle, BottomTier.b());
+				this.a(go, firstDate, BottomTier.a(), timeAreaLeft, cellWidth, e.ClipRectangle, BottomTier.b());
 
 				clip.Dispose();
 				clip = null;
@@ -863,7 +863,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
 			// Strict < keeps the first item enumerated among equal earliest times. An empty
 			// collection leaves CurrentItem unchanged.
-			foreach (TimeLineItem item in abg)
+			foreach (TimeLineItem item in items)
 				if (item.StartTime < earliest) { earliest = item.StartTime; found = item; }
 			this.b(FocusZone.Items);
 			if (found != null) CurrentItem = found;
@@ -877,7 +877,7 @@ namespace Janus.Windows.TimeLine
 			DateTime latest = DateTime.MinValue;
 			TimeLineItem found = null;
 
-			foreach (TimeLineItem item in abg)
+			foreach (TimeLineItem item in items)
 				if (item.StartTime > latest) { latest = item.StartTime; found = item; }
 			this.b(FocusZone.Items);
 			if (found != null) CurrentItem = found;
@@ -905,7 +905,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
             
 			DateTime itemDate;
-			foreach (TimeLineItem currItem in abg)
+			foreach (TimeLineItem currItem in items)
 			{
 				itemDate = currItem.StartTime;
 				// >= here lets later items enumerated at the same date replace earlier ones. Ties
@@ -931,18 +931,18 @@ namespace Janus.Windows.TimeLine
 			// same-row search is always used.
 			if (sameGroup == false && groups.Count > 0) { MovePrevious(item); return; }
 			if (groups.Count == 0)
-				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
+				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
 				foreach (JNSQ c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-						SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d());
+						SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d());
 				}
 			this.b(FocusZone.Items);
-			if (ado != null)
+			if (focusedItem != null)
 			{
-				EnsureVisible(ado);
-				q(ado);
+				EnsureVisible(focusedItem);
+				q(focusedItem);
 			}
 		}
 
@@ -967,7 +967,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
 
 			DateTime itemDate;
-			foreach (TimeLineItem currItem in abg)
+			foreach (TimeLineItem currItem in items)
 			{
 				itemDate = currItem.StartTime;
 				// Strict < keeps the first item enumerated at the closest date. Items at
@@ -991,18 +991,18 @@ namespace Janus.Windows.TimeLine
 			if (item == null) throw new ArgumentNullException();
 			if (sameGroup == false && groups.Count > 0) { MoveNext(item); return; }
 			if (groups.Count == 0)
-				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
+				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
 				foreach (JNSQ c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-						SelectNextItemInRow(c, item.StartTime, item.ajj, item.d());
+						SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d());
 				}
 			this.b(FocusZone.Items);
-			if (ado != null)
+			if (focusedItem != null)
 			{
-				EnsureVisible(ado);
-				q(ado);
+				EnsureVisible(focusedItem);
+				q(focusedItem);
 			}
 		}
 
@@ -1013,13 +1013,13 @@ namespace Janus.Windows.TimeLine
 		{
 			if (groups.Count == 0)
 			{
-				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
-				return ado;
+				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				return focusedItem;
 			}
 			foreach (JNSQ c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-				{ SelectNextItemInRow(c, item.StartTime, item.ajj, item.d()); return ado; }
+				{ SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem; }
 			}
 			return null;
 		}
@@ -1031,13 +1031,13 @@ namespace Janus.Windows.TimeLine
 		{ 
 			if (groups.Count == 0)
 			{ 
-				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.ajj, item.d());
-				return ado;
+				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				return focusedItem;
 			}
 			foreach (JNSQ c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-				{ SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d()); return ado;}
+				{ SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem;}
 			}
 			return null;
 		}
@@ -1057,7 +1057,7 @@ namespace Janus.Windows.TimeLine
 			for (int i = visibleItems.Count - 1; i >= 0; i--)
 			{	// iterate backwards because we are most likely to click on the last added items
 				TimeLineItem item = (TimeLineItem)visibleItems[i];
-				if (item.akd.Contains(x, y))
+				if (item.bounds.Contains(x, y))
 					return item;
 			}
 			return null;
@@ -1085,26 +1085,26 @@ namespace Janus.Windows.TimeLine
 		#region Other Methods
 		private JNSQ HotColumn
 		{
-			get { return acs; }
+			get { return hotColumn; }
 			set
 			{
 				// Only the old and new hot rows are repainted, and only when group rows are
 				// themed.
-				if (acs != value)
+				if (hotColumn != value)
 				{
-					if (acs != null)
+					if (hotColumn != null)
 					{
-						acs.b(false);
+						hotColumn.b(false);
 						if (this.b(ThemedArea.GroupRows))
-							Invalidate(acs.c());
+							Invalidate(hotColumn.c());
 					}
-					acs = value;
+					hotColumn = value;
 
-					if (acs != null) 
+					if (hotColumn != null) 
 					{
-						acs.b(true);
+						hotColumn.b(true);
 						if (this.b(ThemedArea.GroupRows))
-							Invalidate(acs.c());
+							Invalidate(hotColumn.c());
 					}
 				}
 			}
@@ -1112,39 +1112,39 @@ namespace Janus.Windows.TimeLine
 		
 		private TimeLineItem ToolTipItem
 		{
-			get { return acv; }
+			get { return toolTipItem; }
 			set
 			{
-				if (acv != value)
+				if (toolTipItem != value)
 				{
 					// The previous tooltip is torn down before the new item is stored, so at most
 					// one is shown.
-					if (acv != null)
+					if (toolTipItem != null)
 					{
-						if (acu != null) { acu.Dispose(); acu = null; }
-						if (act != null) { act.q(); act = null; }
+						if (standardToolTip != null) { standardToolTip.Dispose(); standardToolTip = null; }
+						if (customToolTip != null) { customToolTip.q(); customToolTip = null; }
 					}
-					acv = value;
+					toolTipItem = value;
 
-					if (acv != null)
+					if (toolTipItem != null)
 					{
 						string toolTip = global::b.a("");
-						switch (aaq)
+						switch (itemToolTip)
 						{
 							case ItemToolTip.UseToolTipText:
-								toolTip = acv.ToolTipText;
+								toolTip = toolTipItem.ToolTipText;
 								break;
 							case ItemToolTip.UseItemText:
-								toolTip = acv.Text;
+								toolTip = toolTipItem.Text;
 								break;
 							case ItemToolTip.UseToolTipMember:
-								toolTip = k(acv);
+								toolTip = k(toolTipItem);
 								break;
 						}
 						// An empty tooltip text shows nothing, but the item is still remembered,
 						// so the same item does not retry.
 						if (toolTip.Length > 0)
-							ShowItemToolTip(acv, toolTip);
+							ShowItemToolTip(toolTipItem, toolTip);
 					}
 				}
 			}
@@ -1161,12 +1161,12 @@ namespace Janus.Windows.TimeLine
 		]
 		public TimeFormat TimeFormat
 		{
-			get { return acw; }
+			get { return timeFormat; }
 			set
 			{
-				if (acw != value)
+				if (timeFormat != value)
 				{
-					acw = value;
+					timeFormat = value;
 					
 					Invalidate();
 				}
@@ -1179,7 +1179,7 @@ namespace Janus.Windows.TimeLine
 		[Browsable(false),DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden),]
 		public WorkingHoursSchema WorkingHourSchema
 		{
-			get { return acx; }
+			get { return workingHoursSchema; }
 		}
 		#endregion
 
@@ -1195,23 +1195,23 @@ namespace Janus.Windows.TimeLine
 				{
 					if (JNSV.b()) 
 					{
-						if (act == null)
+						if (customToolTip == null)
 						{
-							if (act == null)
+							if (customToolTip == null)
 							{
-								act = new JNSAA();
+								customToolTip = new JNSAA();
 							}
-							Rectangle tr = JNSAH.a(item.akd);
+							Rectangle tr = JNSAH.a(item.bounds);
 							tr = Rectangle.Intersect(ClientRectangle, tr);
-							act.a(new Size(0, 0));
-							act.a(toolTip, this);
+							customToolTip.a(new Size(0, 0));
+							customToolTip.a(toolTip, this);
 						}
 					}
-					else if (acu == null)
+					else if (standardToolTip == null)
 					{
-						acu = new ToolTip();
-						acu.ShowAlways = true;
-						acu.SetToolTip(this, toolTip);
+						standardToolTip = new ToolTip();
+						standardToolTip.ShowAlways = true;
+						standardToolTip.SetToolTip(this, toolTip);
 					}
 				}
 			}
