@@ -85,7 +85,7 @@ namespace Janus.Windows.TimeLine
 				// replaced below. Moving down from row 4 to row 6 with rowHeight = 21 gives (4 - 6) * 20
 				// = -40, so everything drawn moves up 40 pixels.
 				int dRow = (firstVisibleHeader.b() - base.n().h()) * (rowHeight - 1);
-				firstVisibleHeader = (JNSQ)rowHeaders[base.n().h()];
+				firstVisibleHeader = (TimescaleRowHeader)rowHeaders[base.n().h()];
 
 				if (editor != null)
 				{ // reposition the current textbox.
@@ -132,9 +132,9 @@ namespace Janus.Windows.TimeLine
 					if (row.a().a().a().a() == null) break;
 				}
 
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (row != null)
 				if (row.a().a().a().a() == null)
 					parentRows = row.a().a().a();
@@ -153,7 +153,7 @@ namespace Janus.Windows.TimeLine
 				// Rows of one parent are contiguous in itemRows. Once a match is found, leaving that
 				// parent's block, or any further row when there is no parent filter, ends the
 				// search. This depends on that ordering.
-				foreach (JNSY tlr in parentRows)
+				foreach (TimeLineRow tlr in parentRows)
 				{
 					bool ok = true;
 					if (parentRow != null)
@@ -177,11 +177,11 @@ namespace Janus.Windows.TimeLine
 				if (item != null) EnsureVisible(item.a());
 			}
 		}
-		private void SelectPreviousItemInRow(JNSQ tlgr, DateTime date, int hashCode, int rank)
+		private void SelectPreviousItemInRow(TimescaleRowHeader tlgr, DateTime date, int hashCode, int rank)
 		{
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (tlgr != null)
 				if (tlgr.a().a().a() == null)
 					parentRows = tlgr.a().a();
@@ -200,7 +200,7 @@ namespace Janus.Windows.TimeLine
 				for (int i = parentRows.Count - 1; i >= 0; i--)
 				{
 					bool ok = true;
-					JNSY tlr = parentRows.c(i);
+					TimeLineRow tlr = parentRows.c(i);
 					if (parentRow != null)
 					{
 						if (tlr.a(parentRow))
@@ -244,11 +244,11 @@ namespace Janus.Windows.TimeLine
 				}
 			}
 		}
-		private void SelectNextItemInRow(JNSQ tlgr, DateTime date, int hashCode, int rank)
+		private void SelectNextItemInRow(TimescaleRowHeader tlgr, DateTime date, int hashCode, int rank)
 		{
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (tlgr != null)
 				if (tlgr.a().a().a() == null)
 					parentRows = tlgr.a().a();
@@ -265,7 +265,7 @@ namespace Janus.Windows.TimeLine
 
 			if (parentRows != null)
 			{
-				foreach (JNSY tlr in parentRows)
+				foreach (TimeLineRow tlr in parentRows)
 				{
 					bool ok = true;
 					if (parentRow != null)
@@ -327,22 +327,22 @@ namespace Janus.Windows.TimeLine
 			// The row tree is built on demand, as in OnPaint, so EnsureVisible works before the
 			// first paint.
 			if (rootRow == null)
-			{ p(); rowsInvalid = false; }
-			JNSY tlr = FindItemRow(rootRow.a(), item);
+			{ BuildRows(); rowsInvalid = false; }
+			TimeLineRow tlr = FindItemRow(rootRow.a(), item);
 			if (tlr != null) ScrollRowIntoView(tlr);
 		}
 
 		/// <summary>
 		/// Recursively locates a TimeLineRow by its corresponding TimeLineItem.
 		/// </summary>
-		private JNSY FindItemRow(JNSZ rows, TimeLineItem item)
+		private TimeLineRow FindItemRow(TimeLineRowCollection rows, TimeLineItem item)
 		{
-			foreach (JNSY tlr in rows)
+			foreach (TimeLineRow tlr in rows)
 			{
 				// Group rows are searched depth first. The first matching leaf found is returned.
 				if (tlr.a() != null)
 				{ // row is a group
-					JNSY found = FindItemRow(tlr.a(), item);
+					TimeLineRow found = FindItemRow(tlr.a(), item);
 					if (found == null) continue;
 					return found;
 				}
@@ -351,14 +351,14 @@ namespace Janus.Windows.TimeLine
 			}
 			return null;
 		}
-		private void ScrollRowIntoView(JNSY row)
+		private void ScrollRowIntoView(TimeLineRow row)
 		{
 			if (row.a() == null) return; // no need going any further, the row has no group
 
 			bool flag = false;
 			// Every collapsed ancestor group is expanded so the row can be shown. Layout is
 			// rebuilt and repainted only if something actually changed.
-			for (JNSY x = row.a(); x != null; x = x.a())
+			for (TimeLineRow x = row.a(); x != null; x = x.a())
 				if (!x.a()) { x.a(true); flag = true; }
 
 			if (flag) { r(); F(); this.Invalidate(); }
@@ -375,7 +375,7 @@ namespace Janus.Windows.TimeLine
 				sec = (int)((float)(groupIndent * row.a().a()) / (float)cellWidth * secondsPerCell) + 1;
 			
 			DateTime startTime = row.a().StartTime;
-			e(ClientRectangle.Left);
+			GetScrollableRectangle(ClientRectangle.Left);
 			// An item with no start time scrolls to abv instead of to DateTime.MinValue.
 			if (startTime > DateTime.MinValue) this.FirstDate = startTime.AddSeconds(-sec);
 			else this.FirstDate = abv;
@@ -397,9 +397,9 @@ namespace Janus.Windows.TimeLine
 					if (row.a().a().a().a() == null) break;
 				}
 
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (row != null)
 				if (row.a().a().a().a() == null)
 					parentRows = row.a().a().a();
@@ -419,7 +419,7 @@ namespace Janus.Windows.TimeLine
 				{
                     
 					bool ok = true;
-					JNSY tlr = parentRows.c(i);
+					TimeLineRow tlr = parentRows.c(i);
 					if (parentRow != null)
 					{
 						if (tlr.a(parentRow))
@@ -557,11 +557,11 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		internal Pen GetBorderPen()
 		{
-			if (this.b(ThemedArea.Border))
+			if (this.IsVisualStyle(ThemedArea.Border))
 			{
 				if (themePainter == null)
-					themePainter = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
-				return themePainter.a(this.a(ThemedArea.Border));
+					themePainter = new ThemePainter(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+				return themePainter.GetPen(this.GetVisualStyle(ThemedArea.Border));
 			}
 			return new Pen(SystemColors.ControlDarkDark);
 		}
@@ -580,14 +580,14 @@ namespace Janus.Windows.TimeLine
 					IsThemed = true;
 				
 				if (themePainter == null)
-					themePainter = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+					themePainter = new ThemePainter(ys.Images[0], ys.Images[1], SystemColors.ControlText);
 
 				}
 				else
 					IsThemed = false;
 
 				// Deferred work runs in a fixed order before drawing: timescale validation, row
-				// building (p), then the later rebuild steps. Each flag is cleared by its own step
+				// building (BuildRows), then the later rebuild steps. Each flag is cleared by its own step
 				// so it runs once.
 				if (timescaleInvalid)
 				{
@@ -598,7 +598,7 @@ namespace Janus.Windows.TimeLine
 				}
 				if (rowsInvalid)
 				{
-					p();
+					BuildRows();
 					rowsInvalid = false;
 				}
 				if (aci)
@@ -628,10 +628,10 @@ namespace Janus.Windows.TimeLine
 
                 if (GridLines != GridLines.None)
                 {
-                    this.a(go, ClientRectangle);
+                    this.DrawGridLines(go, ClientRectangle);
                 }
 
-				this.a(go, e.ClipRectangle, builder);
+				this.DrawRowsItems(go, e.ClipRectangle, builder);
 
                 
 				// The original clip is kept so tiers and the area past the group columns can each
@@ -666,7 +666,7 @@ namespace Janus.Windows.TimeLine
 
 				// draw things that are outside the column boundaries
                 
-				this.a(go, builder, e.ClipRectangle);
+				this.DrawScaleLines(go, builder, e.ClipRectangle);
 
 				clip.Dispose();
 				clip = null;
@@ -730,7 +730,7 @@ namespace Janus.Windows.TimeLine
 		public TimeLineGroupRow GetGroupRowAt(int x, int y)
 		{
 			try {
-				JNSQ c = GetColumnAt(x, y); // retrieve column object at passed location relative to the control
+				TimescaleRowHeader c = GetColumnAt(x, y); // retrieve column object at passed location relative to the control
 				// For a non-group row, parents are walked upward until a group row is found. Any
 				// exception yields null instead of propagating.
 				if (c != null && c.a() != RowType.None)
@@ -756,13 +756,13 @@ namespace Janus.Windows.TimeLine
 
 		// returns the column object which exists at the specified point, otherwise
 		// returns null.
-		private JNSQ GetColumnAt(Point pt)
+		private TimescaleRowHeader GetColumnAt(Point pt)
 		{ return GetColumnAt(pt.X, pt.Y); }
 
-		private JNSQ GetColumnAt(int x, int y)
+		private TimescaleRowHeader GetColumnAt(int x, int y)
 		{
 			if (rowHeaders != null)
-				foreach (JNSQ c in rowHeaders)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a().Contains(x, y))
 						return c;
@@ -770,9 +770,9 @@ namespace Janus.Windows.TimeLine
 			return null;
 		}
 
-		private JNSQ GetColumnByIndex(int index)
+		private TimescaleRowHeader GetColumnByIndex(int index)
 		{
-			foreach (JNSQ c in rowHeaders)
+			foreach (TimescaleRowHeader c in rowHeaders)
 				if (c.b() == index)
 					return c;
 			return null;
@@ -819,7 +819,7 @@ namespace Janus.Windows.TimeLine
 				// hit test rows
 				if (rowHeaders != null)
 				{
-					foreach (JNSQ c in rowHeaders)
+					foreach (TimescaleRowHeader c in rowHeaders)
 					{
 						if (c.a().Contains(x, y))
 						{
@@ -931,9 +931,9 @@ namespace Janus.Windows.TimeLine
 			// same-row search is always used.
 			if (sameGroup == false && groups.Count > 0) { MovePrevious(item); return; }
 			if (groups.Count == 0)
-				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				SelectPreviousItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
-				foreach (JNSQ c in rowHeaders)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 						SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d());
@@ -991,9 +991,9 @@ namespace Janus.Windows.TimeLine
 			if (item == null) throw new ArgumentNullException();
 			if (sameGroup == false && groups.Count > 0) { MoveNext(item); return; }
 			if (groups.Count == 0)
-				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				SelectNextItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
-				foreach (JNSQ c in rowHeaders)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 						SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d());
@@ -1013,10 +1013,10 @@ namespace Janus.Windows.TimeLine
 		{
 			if (groups.Count == 0)
 			{
-				SelectNextItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				SelectNextItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 				return focusedItem;
 			}
-			foreach (JNSQ c in rowHeaders)
+			foreach (TimescaleRowHeader c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 				{ SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem; }
@@ -1031,10 +1031,10 @@ namespace Janus.Windows.TimeLine
 		{ 
 			if (groups.Count == 0)
 			{ 
-				SelectPreviousItemInRow((JNSQ)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				SelectPreviousItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 				return focusedItem;
 			}
-			foreach (JNSQ c in rowHeaders)
+			foreach (TimescaleRowHeader c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
 				{ SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem;}
@@ -1050,8 +1050,8 @@ namespace Janus.Windows.TimeLine
 		public TimeLineItem GetItemAt(int x, int y)
 		{
 			if (visibleItems == null) return null; // the TimeLine might not contain any items
-			// Points left of the bound returned by e() are never items.
-			if (x < e(ClientRectangle.Left))
+			// Points left of the bound returned by GetScrollableRectangle() are never items.
+			if (x < GetScrollableRectangle(ClientRectangle.Left))
 				return null;
 			// Later entries are tested first, so where bounds overlap the last one in visibleItems wins.
 			for (int i = visibleItems.Count - 1; i >= 0; i--)
@@ -1083,7 +1083,7 @@ namespace Janus.Windows.TimeLine
 		#endregion
 
 		#region Other Methods
-		private JNSQ HotColumn
+		private TimescaleRowHeader HotColumn
 		{
 			get { return hotColumn; }
 			set
@@ -1095,7 +1095,7 @@ namespace Janus.Windows.TimeLine
 					if (hotColumn != null)
 					{
 						hotColumn.b(false);
-						if (this.b(ThemedArea.GroupRows))
+						if (this.IsVisualStyle(ThemedArea.GroupRows))
 							Invalidate(hotColumn.c());
 					}
 					hotColumn = value;
@@ -1103,7 +1103,7 @@ namespace Janus.Windows.TimeLine
 					if (hotColumn != null) 
 					{
 						hotColumn.b(true);
-						if (this.b(ThemedArea.GroupRows))
+						if (this.IsVisualStyle(ThemedArea.GroupRows))
 							Invalidate(hotColumn.c());
 					}
 				}
@@ -1138,7 +1138,7 @@ namespace Janus.Windows.TimeLine
 								toolTip = toolTipItem.Text;
 								break;
 							case ItemToolTip.UseToolTipMember:
-								toolTip = k(toolTipItem);
+								toolTip = GetToolTipMemberText(toolTipItem);
 								break;
 						}
 						// An empty tooltip text shows nothing, but the item is still remembered,
