@@ -26,7 +26,7 @@ namespace Janus.Windows.TimeLine
 			try
 			{
 				// While aa() is false, only the current scroll positions are recorded and nothing
-				// is repainted. Codes 7, 8 and 12 record the horizontal position in hc; all others
+				// is repainted. Codes 7, 8 and 12 record the horizontal position in thumbPosition; all others
 				// record the first visible row.
 				if (!aa())
 				{
@@ -35,11 +35,11 @@ namespace Janus.Windows.TimeLine
 						case 7:
 						case 8:
 						case 12:
-							base.m().f(hc);
+							base.m().f(thumbPosition);
 							break;
 						default:
 							int firstRow = 0;
-							if (aep != null) firstRow = aep.b();
+							if (firstVisibleHeader != null) firstRow = firstVisibleHeader.b();
                             
 							base.n().f(firstRow);
 							break;
@@ -73,42 +73,42 @@ namespace Janus.Windows.TimeLine
 								base.m().xh = base.m().n() - base.m().d();
 								base.m().o();
 							}
-							// hc stores the thumb position that OnHorizontalScroll measures the
+							// thumbPosition stores the thumb position that OnHorizontalScroll measures the
 							// next ThumbTrack delta from.
-							hc = base.m().h(); 
+							thumbPosition = base.m().h(); 
 							break; 
 					}
 					return;
 				}
 
-				// The pixel shift must be computed from the previous first row before aep is
-				// replaced below. Moving down from row 4 to row 6 with abs = 21 gives (4 - 6) * 20
+				// The pixel shift must be computed from the previous first row before firstVisibleHeader is
+				// replaced below. Moving down from row 4 to row 6 with rowHeight = 21 gives (4 - 6) * 20
 				// = -40, so everything drawn moves up 40 pixels.
-				int dRow = (aep.b() - base.n().h()) * (abs - 1);
-				aep = (JNSQ)aas[base.n().h()];
+				int dRow = (firstVisibleHeader.b() - base.n().h()) * (rowHeight - 1);
+				firstVisibleHeader = (TimescaleRowHeader)rowHeaders[base.n().h()];
 
-				if (adl != null)
+				if (editor != null)
 				{ // reposition the current textbox.
 					// The editor is hidden, not clipped, once its shifted top leaves the band
 					// between the header height and the client bottom. It is still moved, so it
 					// reappears in the right place when scrolled back.
-					if (adl.Top + dRow > ClientRectangle.Bottom || adl.Top + dRow < base.h()) 
+					if (editor.Top + dRow > ClientRectangle.Bottom || editor.Top + dRow < base.h()) 
 					{
-						adl.Visible = false;
-						adl.Top += dRow;
+						editor.Visible = false;
+						editor.Top += dRow;
 					}
 					else
 					{
-						adl.Top += dRow;
-						adl.Visible = true;
+						editor.Top += dRow;
+						editor.Visible = true;
 					}
 				}
-				if (abx != null)
+				if (visibleItems != null)
 				{ // reposition the current items.
 					// Cached item bounds are shifted in place rather than recomputed, so hit
 					// testing stays in step until the next full layout.
-					foreach (TimeLineItem item in abx)
-						item.akd.Y += dRow;
+					foreach (TimeLineItem item in visibleItems)
+						item.bounds.Y += dRow;
 										
 				}
 				Invalidate();
@@ -132,28 +132,28 @@ namespace Janus.Windows.TimeLine
 					if (row.a().a().a().a() == null) break;
 				}
 
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (row != null)
 				if (row.a().a().a().a() == null)
 					parentRows = row.a().a().a();
 				else
 				{
 					parentRow = row.a().a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRow = aal;
-				parentRows = aat;
+				parentRow = rootRow;
+				parentRows = itemRows;
 			}            
 			if (parentRows != null)
 			{
-				// Rows of one parent are contiguous in aat. Once a match is found, leaving that
+				// Rows of one parent are contiguous in itemRows. Once a match is found, leaving that
 				// parent's block, or any further row when there is no parent filter, ends the
 				// search. This depends on that ordering.
-				foreach (JNSY tlr in parentRows)
+				foreach (TimeLineRow tlr in parentRows)
 				{
 					bool ok = true;
 					if (parentRow != null)
@@ -177,22 +177,22 @@ namespace Janus.Windows.TimeLine
 				if (item != null) EnsureVisible(item.a());
 			}
 		}
-		private void SelectPreviousItemInRow(JNSQ tlgr, DateTime date, int hashCode, int rank)
+		private void SelectPreviousItemInRow(TimescaleRowHeader tlgr, DateTime date, int hashCode, int rank)
 		{
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (tlgr != null)
 				if (tlgr.a().a().a() == null)
 					parentRows = tlgr.a().a();
 				else
 				{
 					parentRow = tlgr.a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRows = aat;
+				parentRows = itemRows;
 			}
             
 			if (parentRows != null)
@@ -200,7 +200,7 @@ namespace Janus.Windows.TimeLine
 				for (int i = parentRows.Count - 1; i >= 0; i--)
 				{
 					bool ok = true;
-					JNSY tlr = parentRows.c(i);
+					TimeLineRow tlr = parentRows.c(i);
 					if (parentRow != null)
 					{
 						if (tlr.a(parentRow))
@@ -217,55 +217,55 @@ namespace Janus.Windows.TimeLine
 					{
 						TimeLineItem parent = tlr.a();
 						if (date >= parent.StartTime)
-							if (!(date == parent.StartTime) || (parent.ajj != hashCode && parent.d() < rank))
+							if (!(date == parent.StartTime) || (parent.hashCode != hashCode && parent.d() < rank))
 								if (item == null || item.a().StartTime < parent.StartTime)
 									item = tlr;
 					}
 				}
 				if (item != null)
 				{
-					ado = item.a();
-					q(ado);
+					focusedItem = item.a();
+					q(focusedItem);
 					ScrollRowIntoView(item);
 					this.Update();
-					adn = GetColumnAt((int)ado.akd.Location.X, (int)ado.akd.Location.Y);
+					focusedColumn = GetColumnAt((int)focusedItem.bounds.Location.X, (int)focusedItem.bounds.Location.Y);
 				}
 				else
 				{
-					ado = null;
-					adn = g();
+					focusedItem = null;
+					focusedColumn = g();
 					// With nothing found, focus moves to the row returned by g(), which may be
 					// null.
-					if (adn != null)
+					if (focusedColumn != null)
 					{
-						this.b(adn);
-						ScrollRowIntoView(adn.a());
+						this.b(focusedColumn);
+						ScrollRowIntoView(focusedColumn.a());
 					}
 				}
 			}
 		}
-		private void SelectNextItemInRow(JNSQ tlgr, DateTime date, int hashCode, int rank)
+		private void SelectNextItemInRow(TimescaleRowHeader tlgr, DateTime date, int hashCode, int rank)
 		{
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (tlgr != null)
 				if (tlgr.a().a().a() == null)
 					parentRows = tlgr.a().a();
 				else
 				{
 					parentRow = tlgr.a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else
 			{
-				parentRow = aal;
-				parentRows = aat;
+				parentRow = rootRow;
+				parentRows = itemRows;
 			}
 
 			if (parentRows != null)
 			{
-				foreach (JNSY tlr in parentRows)
+				foreach (TimeLineRow tlr in parentRows)
 				{
 					bool ok = true;
 					if (parentRow != null)
@@ -284,18 +284,18 @@ namespace Janus.Windows.TimeLine
 					{
 						TimeLineItem parent = tlr.a();
 						if (date <= parent.StartTime)
-							if (!(date == parent.StartTime) || (parent.ajj != hashCode && parent.d() > rank))
+							if (!(date == parent.StartTime) || (parent.hashCode != hashCode && parent.d() > rank))
 								if (item == null || item.a().StartTime > parent.StartTime)
 									item = tlr;
 					}
 				}
 				if (item != null)
 				{
-					ado = item.a();
-					q(ado);
-					EnsureVisible(ado);
+					focusedItem = item.a();
+					q(focusedItem);
+					EnsureVisible(focusedItem);
 					this.Update();
-					adn = GetColumnAt((int)ado.akd.Location.X, (int)ado.akd.Location.Y);
+					focusedColumn = GetColumnAt((int)focusedItem.bounds.Location.X, (int)focusedItem.bounds.Location.Y);
 				}
 				else
 				{
@@ -306,12 +306,12 @@ namespace Janus.Windows.TimeLine
 						SelectPreviousItemInRow(tlgr, date, hashCode, rank);
 						return;
 					}
-					ado = null;
-					adn = g();
-					if (adn != null) 
+					focusedItem = null;
+					focusedColumn = g();
+					if (focusedColumn != null) 
 					{
-						this.b(adn);
-						ScrollRowIntoView(adn.a());
+						this.b(focusedColumn);
+						ScrollRowIntoView(focusedColumn.a());
 					}
 				}
 			}
@@ -326,23 +326,23 @@ namespace Janus.Windows.TimeLine
 
 			// The row tree is built on demand, as in OnPaint, so EnsureVisible works before the
 			// first paint.
-			if (aal == null)
-			{ p(); acj = false; }
-			JNSY tlr = FindItemRow(aal.a(), item);
+			if (rootRow == null)
+			{ BuildRows(); rowsInvalid = false; }
+			TimeLineRow tlr = FindItemRow(rootRow.a(), item);
 			if (tlr != null) ScrollRowIntoView(tlr);
 		}
 
 		/// <summary>
 		/// Recursively locates a TimeLineRow by its corresponding TimeLineItem.
 		/// </summary>
-		private JNSY FindItemRow(JNSZ rows, TimeLineItem item)
+		private TimeLineRow FindItemRow(TimeLineRowCollection rows, TimeLineItem item)
 		{
-			foreach (JNSY tlr in rows)
+			foreach (TimeLineRow tlr in rows)
 			{
 				// Group rows are searched depth first. The first matching leaf found is returned.
 				if (tlr.a() != null)
 				{ // row is a group
-					JNSY found = FindItemRow(tlr.a(), item);
+					TimeLineRow found = FindItemRow(tlr.a(), item);
 					if (found == null) continue;
 					return found;
 				}
@@ -351,14 +351,14 @@ namespace Janus.Windows.TimeLine
 			}
 			return null;
 		}
-		private void ScrollRowIntoView(JNSY row)
+		private void ScrollRowIntoView(TimeLineRow row)
 		{
 			if (row.a() == null) return; // no need going any further, the row has no group
 
 			bool flag = false;
 			// Every collapsed ancestor group is expanded so the row can be shown. Layout is
 			// rebuilt and repainted only if something actually changed.
-			for (JNSY x = row.a(); x != null; x = x.a())
+			for (TimeLineRow x = row.a(); x != null; x = x.a())
 				if (!x.a()) { x.a(true); flag = true; }
 
 			if (flag) { r(); F(); this.Invalidate(); }
@@ -372,10 +372,10 @@ namespace Janus.Windows.TimeLine
 
 			int sec = 0;
 			if (row.a().a() > 0)
-				sec = (int)((float)(aem * row.a().a()) / (float)ym * acn) + 1;
+				sec = (int)((float)(groupIndent * row.a().a()) / (float)cellWidth * secondsPerCell) + 1;
 			
 			DateTime startTime = row.a().StartTime;
-			e(ClientRectangle.Left);
+			GetScrollableRectangle(ClientRectangle.Left);
 			// An item with no start time scrolls to abv instead of to DateTime.MinValue.
 			if (startTime > DateTime.MinValue) this.FirstDate = startTime.AddSeconds(-sec);
 			else this.FirstDate = abv;
@@ -397,20 +397,20 @@ namespace Janus.Windows.TimeLine
 					if (row.a().a().a().a() == null) break;
 				}
 
-			JNSZ parentRows = null;
-			JNSY parentRow = null;
-			JNSY item = null;
+			TimeLineRowCollection parentRows = null;
+			TimeLineRow parentRow = null;
+			TimeLineRow item = null;
 			if (row != null)
 				if (row.a().a().a().a() == null)
 					parentRows = row.a().a().a();
 				else
 				{
 					parentRow = row.a().a();
-					parentRows = aat;
+					parentRows = itemRows;
 				}
 			else 
 			{
-				parentRows = aat;
+				parentRows = itemRows;
 			}
             
 			if (parentRows != null)
@@ -419,7 +419,7 @@ namespace Janus.Windows.TimeLine
 				{
                     
 					bool ok = true;
-					JNSY tlr = parentRows.c(i);
+					TimeLineRow tlr = parentRows.c(i);
 					if (parentRow != null)
 					{
 						if (tlr.a(parentRow))
@@ -437,7 +437,7 @@ namespace Janus.Windows.TimeLine
                         
 						// Only items starting strictly before the first visible date qualify. The
 						// latest of them wins.
-						if (yl > tlr.a().StartTime)
+						if (firstDate > tlr.a().StartTime)
 							if (item == null || item.a().StartTime < tlr.a().StartTime)
 								item = tlr;
 					}
@@ -459,37 +459,37 @@ namespace Janus.Windows.TimeLine
 			{
 				case ScrollEventType.SmallDecrement:
 					cells = -1;
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.SmallIncrement:
 					cells = 1;
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.LargeDecrement:
 					// A page is as many cells as fit in d(). For example, d() = 100 and f() = 20
 					// page by 5 cells.
 					cells = -base.m().d() / base.m().f(); 
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.LargeIncrement:
 					cells = base.m().d() / base.m().f();
-					units = ym;
+					units = cellWidth;
 					break;
 				// ThumbPosition and EndScroll leave cells at 0, so FirstDate is set to its current
 				// value.
 				case ScrollEventType.ThumbPosition:
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.EndScroll:
-					units = ym;
+					units = cellWidth;
 					break;
 				case ScrollEventType.ThumbTrack:
 					// While dragging, the move is the thumb distance since the last stored
-					// position. units = 8 instead of ym usually sends the step down the fractional
-					// paths below. With ym = 10 and 3 cells of drag on a month scale, that is 3 *
+					// position. units = 8 instead of cellWidth usually sends the step down the fractional
+					// paths below. With cellWidth = 10 and 3 cells of drag on a month scale, that is 3 *
 					// 0.8 = 2.4 months, times 31 days in a 31-day month, about 74 days per
 					// BottomTier.Count.
-					cells = base.m().h() - hc;
+					cells = base.m().h() - thumbPosition;
 					units = 8;
 					break;
 			}
@@ -497,49 +497,49 @@ namespace Janus.Windows.TimeLine
 			{ // intervals are years
 				// Whole cells move by calendar years, so leap years and month lengths are
 				// honoured. Only fractional drags are turned into days.
-				if (units % ym == 0)
-				{ this.FirstDate = yl.AddYears(cells * units / ym * BottomTier.Count);}
+				if (units % cellWidth == 0)
+				{ this.FirstDate = firstDate.AddYears(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{
-					float interval = cells * ((float)units / (float)ym);
-					interval *= DateTimeFormatInfo.CurrentInfo.Calendar.GetDaysInYear(yl.Year);
-					// hc is updated only on the fractional paths, so the next ThumbTrack delta
+					float interval = cells * ((float)units / (float)cellWidth);
+					interval *= DateTimeFormatInfo.CurrentInfo.Calendar.GetDaysInYear(firstDate.Year);
+					// thumbPosition is updated only on the fractional paths, so the next ThumbTrack delta
 					// counts from here.
-					hc = base.m().h();
-					this.FirstDate = yl.AddDays(interval * BottomTier.Count);
+					thumbPosition = base.m().h();
+					this.FirstDate = firstDate.AddDays(interval * BottomTier.Count);
 				}
 			}
             
 			else if (BottomTier.Interval == TimeLineInterval.Month)
 			{ // intervals are months
-				if (units % ym == 0)
-				{ this.FirstDate = yl.AddMonths(cells * units / ym * BottomTier.Count);}
+				if (units % cellWidth == 0)
+				{ this.FirstDate = firstDate.AddMonths(cells * units / cellWidth * BottomTier.Count);}
 				else
 				{ // scroll into approximate month
-					float interval = cells * ((float)units / (float)ym);
-					interval *= DateTime.DaysInMonth(yl.Year, yl.Month);
-					hc = base.m().h();
-					this.FirstDate = yl.AddDays(interval * BottomTier.Count);
+					float interval = cells * ((float)units / (float)cellWidth);
+					interval *= DateTime.DaysInMonth(firstDate.Year, firstDate.Month);
+					thumbPosition = base.m().h();
+					this.FirstDate = firstDate.AddDays(interval * BottomTier.Count);
 				}					
 			}
 			else
 			{ // date interval is calculated as actual hours/minutes/seconds
-				// Finer intervals use fixed seconds per cell. With cells = 2, units = ym and acn =
+				// Finer intervals use fixed seconds per cell. With cells = 2, units = cellWidth and secondsPerCell =
 				// 3600, the date moves 7200 seconds.
-				float ElapsedSeconds = cells * ((float)units / (float)ym * acn);
-				hc = base.m().h();
-				this.FirstDate = yl.AddSeconds(ElapsedSeconds);
+				float ElapsedSeconds = cells * ((float)units / (float)cellWidth * secondsPerCell);
+				thumbPosition = base.m().h();
+				this.FirstDate = firstDate.AddSeconds(ElapsedSeconds);
 			}
 		}
         
 		internal bool IsThemed
 		{
-			get { return aco; }
+			get { return themed; }
 			set
 			{ 
-				if (aco != value)
+				if (themed != value)
 				{ 
-					aco = value;
+					themed = value;
 					this.Invalidate();
 					base.i();
 				}
@@ -557,11 +557,11 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		internal Pen GetBorderPen()
 		{
-			if (this.b(ThemedArea.Border))
+			if (this.IsVisualStyle(ThemedArea.Border))
 			{
-				if (acr == null)
-					acr = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
-				return acr.a(this.a(ThemedArea.Border));
+				if (themePainter == null)
+					themePainter = new ThemePainter(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+				return themePainter.GetPen(this.GetVisualStyle(ThemedArea.Border));
 			}
 			return new Pen(SystemColors.ControlDarkDark);
 		}
@@ -579,27 +579,27 @@ namespace Janus.Windows.TimeLine
 				{
 					IsThemed = true;
 				
-				if (acr == null)
-					acr = new JNSU(ys.Images[0], ys.Images[1], SystemColors.ControlText);
+				if (themePainter == null)
+					themePainter = new ThemePainter(ys.Images[0], ys.Images[1], SystemColors.ControlText);
 
 				}
 				else
 					IsThemed = false;
 
 				// Deferred work runs in a fixed order before drawing: timescale validation, row
-				// building (p), then the later rebuild steps. Each flag is cleared by its own step
+				// building (BuildRows), then the later rebuild steps. Each flag is cleared by its own step
 				// so it runs once.
-				if (acm)
+				if (timescaleInvalid)
 				{
 				
 					if (!ack)
 						ResumeTimescaleValidation();
 					this.b(e.Graphics);
 				}
-				if (acj)
+				if (rowsInvalid)
 				{
-					p();
-					acj = false;
+					BuildRows();
+					rowsInvalid = false;
 				}
 				if (aci)
 					J();
@@ -615,7 +615,7 @@ namespace Janus.Windows.TimeLine
 
 				Graphics go = e.Graphics;
 
-				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, yl, ym, (int)abt);
+				this.a(go, ClientRectangle, BackgroundImage, e.ClipRectangle, firstDate, cellWidth, (int)timeAreaLeft);
 
 				StringFormat builder = new StringFormat();
 				builder.FormatFlags |= StringFormatFlags.NoWrap;
@@ -628,10 +628,10 @@ namespace Janus.Windows.TimeLine
 
                 if (GridLines != GridLines.None)
                 {
-                    this.a(go, ClientRectangle);
+                    this.DrawGridLines(go, ClientRectangle);
                 }
 
-				this.a(go, e.ClipRectangle, builder);
+				this.DrawRowsItems(go, e.ClipRectangle, builder);
 
                 
 				// The original clip is kept so tiers and the area past the group columns can each
@@ -642,31 +642,31 @@ namespace Janus.Windows.TimeLine
 
 				// draw the TimescaleTiers
 				if (TimescaleTiers == TimescaleTiers.ThreeTiers)
-					this.a(go, TopTier, yl, TopTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, true);
+					this.a(go, TopTier, firstDate, TopTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, true);
 
 				if (TimescaleTiers != TimescaleTiers.OneTiers)
 				{
-					this.a(go, MiddleTier, yl, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, aeg == TimescaleTiers.TwoTiers);
+					this.a(go, MiddleTier, firstDate, MiddleTier.a(), e.ClipRectangle, ThemedArea.UpperTierScale, timescaleTiers == TimescaleTiers.TwoTiers);
 					if (TimescaleTiers == TimescaleTiers.ThreeTiers)
 						go.DrawLine(SystemPens.ControlLightLight, MiddleTier.a().Left, MiddleTier.a().Top, MiddleTier.a().Right, MiddleTier.a().Top);
 				}
-				this.a(go, yl, BottomTier.a(), abt, ym, e.ClipRectangle, BottomTier.b());
+				this.a(go, firstDate, BottomTier.a(), timeAreaLeft, cellWidth, e.ClipRectangle, BottomTier.b());
 
 				clip.Dispose();
 				clip = null;
 
-				// Drawing starts past the group indent columns. With 3 groups, aem = 20 and Left =
+				// Drawing starts past the group indent columns. With 3 groups, groupIndent = 20 and Left =
 				// 0, dx = 2 * 20 + 1 = 41, plus RowHeaderWidth when the last group is shown as a
 				// row header.
-				int dx = (ze.Count - 1) * aem + rect.Left + 1;
-				if (ShowLastGroupAsRowHeader && ze.Count > 0 )
+				int dx = (groups.Count - 1) * groupIndent + rect.Left + 1;
+				if (ShowLastGroupAsRowHeader && groups.Count > 0 )
 					dx += RowHeaderWidth;
 				clip = new Region(new Rectangle( dx , base.h() + rect.Top + 1, ClientRectangle.Width - dx, ClientRectangle.Height - base.h()));
 				go.Clip = clip;
 
 				// draw things that are outside the column boundaries
                 
-				this.a(go, builder, e.ClipRectangle);
+				this.DrawScaleLines(go, builder, e.ClipRectangle);
 
 				clip.Dispose();
 				clip = null;
@@ -675,7 +675,7 @@ namespace Janus.Windows.TimeLine
 				builder.Dispose();
 				builder = null;
 
-				base.a(go, base.a(), acr, base.j());
+				base.a(go, base.a(), themePainter, base.j());
 				// Pens and brushes are rebuilt on each paint and freed here, so nothing cached
 				// survives between paints.
 				ReleaseGraphicsResources(); // free GDI+ objects
@@ -689,10 +689,10 @@ namespace Janus.Windows.TimeLine
 
 		private void ReleaseGraphicsResources()
 		{ 
-			if (acr != null) { acr.apr(); acr = null; }
-			if (aes != null) { aes.Dispose(); aes = null; }
+			if (themePainter != null) { themePainter.apr(); themePainter = null; }
+			if (expandedArrow != null) { expandedArrow.Dispose(); expandedArrow = null; }
 			if (aeu != null) { aeu.Dispose(); aeu = null; }
-			if (aet != null) { aet.Dispose(); aet = null; }
+			if (collapsedArrow != null) { collapsedArrow.Dispose(); collapsedArrow = null; }
 			if (aev != null) { aev.Dispose(); aev = null; }
             
 			hq.m();
@@ -730,7 +730,7 @@ namespace Janus.Windows.TimeLine
 		public TimeLineGroupRow GetGroupRowAt(int x, int y)
 		{
 			try {
-				JNSQ c = GetColumnAt(x, y); // retrieve column object at passed location relative to the control
+				TimescaleRowHeader c = GetColumnAt(x, y); // retrieve column object at passed location relative to the control
 				// For a non-group row, parents are walked upward until a group row is found. Any
 				// exception yields null instead of propagating.
 				if (c != null && c.a() != RowType.None)
@@ -756,13 +756,13 @@ namespace Janus.Windows.TimeLine
 
 		// returns the column object which exists at the specified point, otherwise
 		// returns null.
-		private JNSQ GetColumnAt(Point pt)
+		private TimescaleRowHeader GetColumnAt(Point pt)
 		{ return GetColumnAt(pt.X, pt.Y); }
 
-		private JNSQ GetColumnAt(int x, int y)
+		private TimescaleRowHeader GetColumnAt(int x, int y)
 		{
-			if (aas != null)
-				foreach (JNSQ c in aas)
+			if (rowHeaders != null)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a().Contains(x, y))
 						return c;
@@ -770,9 +770,9 @@ namespace Janus.Windows.TimeLine
 			return null;
 		}
 
-		private JNSQ GetColumnByIndex(int index)
+		private TimescaleRowHeader GetColumnByIndex(int index)
 		{
-			foreach (JNSQ c in aas)
+			foreach (TimescaleRowHeader c in rowHeaders)
 				if (c.b() == index)
 					return c;
 			return null;
@@ -817,9 +817,9 @@ namespace Janus.Windows.TimeLine
 
 				
 				// hit test rows
-				if (aas != null)
+				if (rowHeaders != null)
 				{
-					foreach (JNSQ c in aas)
+					foreach (TimescaleRowHeader c in rowHeaders)
 					{
 						if (c.a().Contains(x, y))
 						{
@@ -835,9 +835,9 @@ namespace Janus.Windows.TimeLine
 								if (c.c().Contains(x, y))
 									return TimeLineArea.ExpandBox;
 							
-								// The row header starts after c() indent columns of aem pixels.
+								// The row header starts after c() indent columns of groupIndent pixels.
 								// Both edges are exclusive.
-								int j = ClientRectangle.Left + aem * c.c();
+								int j = ClientRectangle.Left + groupIndent * c.c();
 								if (x > j && x < j + RowHeaderWidth)
 									return TimeLineArea.RowHeader;
 							}
@@ -863,7 +863,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
 			// Strict < keeps the first item enumerated among equal earliest times. An empty
 			// collection leaves CurrentItem unchanged.
-			foreach (TimeLineItem item in abg)
+			foreach (TimeLineItem item in items)
 				if (item.StartTime < earliest) { earliest = item.StartTime; found = item; }
 			this.b(FocusZone.Items);
 			if (found != null) CurrentItem = found;
@@ -877,7 +877,7 @@ namespace Janus.Windows.TimeLine
 			DateTime latest = DateTime.MinValue;
 			TimeLineItem found = null;
 
-			foreach (TimeLineItem item in abg)
+			foreach (TimeLineItem item in items)
 				if (item.StartTime > latest) { latest = item.StartTime; found = item; }
 			this.b(FocusZone.Items);
 			if (found != null) CurrentItem = found;
@@ -905,7 +905,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
             
 			DateTime itemDate;
-			foreach (TimeLineItem currItem in abg)
+			foreach (TimeLineItem currItem in items)
 			{
 				itemDate = currItem.StartTime;
 				// >= here lets later items enumerated at the same date replace earlier ones. Ties
@@ -929,20 +929,20 @@ namespace Janus.Windows.TimeLine
 			if (item == null) throw new ArgumentNullException();
 			// sameGroup = false is honoured only when grouping is active. Without groups, the
 			// same-row search is always used.
-			if (sameGroup == false && ze.Count > 0) { MovePrevious(item); return; }
-			if (ze.Count == 0)
-				SelectPreviousItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+			if (sameGroup == false && groups.Count > 0) { MovePrevious(item); return; }
+			if (groups.Count == 0)
+				SelectPreviousItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
-				foreach (JNSQ c in aas)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-						SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d());
+						SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d());
 				}
 			this.b(FocusZone.Items);
-			if (ado != null)
+			if (focusedItem != null)
 			{
-				EnsureVisible(ado);
-				q(ado);
+				EnsureVisible(focusedItem);
+				q(focusedItem);
 			}
 		}
 
@@ -967,7 +967,7 @@ namespace Janus.Windows.TimeLine
 			TimeLineItem found = null;
 
 			DateTime itemDate;
-			foreach (TimeLineItem currItem in abg)
+			foreach (TimeLineItem currItem in items)
 			{
 				itemDate = currItem.StartTime;
 				// Strict < keeps the first item enumerated at the closest date. Items at
@@ -989,20 +989,20 @@ namespace Janus.Windows.TimeLine
 		public void MoveNext(TimeLineItem item, bool sameGroup)
 		{ // move to the closest item in the same row and not to just closest by date
 			if (item == null) throw new ArgumentNullException();
-			if (sameGroup == false && ze.Count > 0) { MoveNext(item); return; }
-			if (ze.Count == 0)
-				SelectNextItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
+			if (sameGroup == false && groups.Count > 0) { MoveNext(item); return; }
+			if (groups.Count == 0)
+				SelectNextItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
 			else
-				foreach (JNSQ c in aas)
+				foreach (TimescaleRowHeader c in rowHeaders)
 				{
 					if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-						SelectNextItemInRow(c, item.StartTime, item.ajj, item.d());
+						SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d());
 				}
 			this.b(FocusZone.Items);
-			if (ado != null)
+			if (focusedItem != null)
 			{
-				EnsureVisible(ado);
-				q(ado);
+				EnsureVisible(focusedItem);
+				q(focusedItem);
 			}
 		}
 
@@ -1011,15 +1011,15 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetNextItem(TimeLineItem item)
 		{
-			if (ze.Count == 0)
+			if (groups.Count == 0)
 			{
-				SelectNextItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
-				return ado;
+				SelectNextItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				return focusedItem;
 			}
-			foreach (JNSQ c in aas)
+			foreach (TimescaleRowHeader c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-				{ SelectNextItemInRow(c, item.StartTime, item.ajj, item.d()); return ado; }
+				{ SelectNextItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem; }
 			}
 			return null;
 		}
@@ -1029,15 +1029,15 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetPreviousItem(TimeLineItem item)
 		{ 
-			if (ze.Count == 0)
+			if (groups.Count == 0)
 			{ 
-				SelectPreviousItemInRow((JNSQ)aas[item.d()], item.StartTime, item.ajj, item.d());
-				return ado;
+				SelectPreviousItemInRow((TimescaleRowHeader)rowHeaders[item.d()], item.StartTime, item.hashCode, item.d());
+				return focusedItem;
 			}
-			foreach (JNSQ c in aas)
+			foreach (TimescaleRowHeader c in rowHeaders)
 			{
 				if (c.a() == RowType.Group && c.c() == item.a() && c.b() == item.b() - 1)
-				{ SelectPreviousItemInRow(c, item.StartTime, item.ajj, item.d()); return ado;}
+				{ SelectPreviousItemInRow(c, item.StartTime, item.hashCode, item.d()); return focusedItem;}
 			}
 			return null;
 		}
@@ -1049,15 +1049,15 @@ namespace Janus.Windows.TimeLine
 		/// </summary>
 		public TimeLineItem GetItemAt(int x, int y)
 		{
-			if (abx == null) return null; // the TimeLine might not contain any items
-			// Points left of the bound returned by e() are never items.
-			if (x < e(ClientRectangle.Left))
+			if (visibleItems == null) return null; // the TimeLine might not contain any items
+			// Points left of the bound returned by GetScrollableRectangle() are never items.
+			if (x < GetScrollableRectangle(ClientRectangle.Left))
 				return null;
-			// Later entries are tested first, so where bounds overlap the last one in abx wins.
-			for (int i = abx.Count - 1; i >= 0; i--)
+			// Later entries are tested first, so where bounds overlap the last one in visibleItems wins.
+			for (int i = visibleItems.Count - 1; i >= 0; i--)
 			{	// iterate backwards because we are most likely to click on the last added items
-				TimeLineItem item = (TimeLineItem)abx[i];
-				if (item.akd.Contains(x, y))
+				TimeLineItem item = (TimeLineItem)visibleItems[i];
+				if (item.bounds.Contains(x, y))
 					return item;
 			}
 			return null;
@@ -1083,28 +1083,28 @@ namespace Janus.Windows.TimeLine
 		#endregion
 
 		#region Other Methods
-		private JNSQ HotColumn
+		private TimescaleRowHeader HotColumn
 		{
-			get { return acs; }
+			get { return hotColumn; }
 			set
 			{
 				// Only the old and new hot rows are repainted, and only when group rows are
 				// themed.
-				if (acs != value)
+				if (hotColumn != value)
 				{
-					if (acs != null)
+					if (hotColumn != null)
 					{
-						acs.b(false);
-						if (this.b(ThemedArea.GroupRows))
-							Invalidate(acs.c());
+						hotColumn.b(false);
+						if (this.IsVisualStyle(ThemedArea.GroupRows))
+							Invalidate(hotColumn.c());
 					}
-					acs = value;
+					hotColumn = value;
 
-					if (acs != null) 
+					if (hotColumn != null) 
 					{
-						acs.b(true);
-						if (this.b(ThemedArea.GroupRows))
-							Invalidate(acs.c());
+						hotColumn.b(true);
+						if (this.IsVisualStyle(ThemedArea.GroupRows))
+							Invalidate(hotColumn.c());
 					}
 				}
 			}
@@ -1112,39 +1112,39 @@ namespace Janus.Windows.TimeLine
 		
 		private TimeLineItem ToolTipItem
 		{
-			get { return acv; }
+			get { return toolTipItem; }
 			set
 			{
-				if (acv != value)
+				if (toolTipItem != value)
 				{
 					// The previous tooltip is torn down before the new item is stored, so at most
 					// one is shown.
-					if (acv != null)
+					if (toolTipItem != null)
 					{
-						if (acu != null) { acu.Dispose(); acu = null; }
-						if (act != null) { act.q(); act = null; }
+						if (standardToolTip != null) { standardToolTip.Dispose(); standardToolTip = null; }
+						if (customToolTip != null) { customToolTip.q(); customToolTip = null; }
 					}
-					acv = value;
+					toolTipItem = value;
 
-					if (acv != null)
+					if (toolTipItem != null)
 					{
 						string toolTip = global::b.a("");
-						switch (aaq)
+						switch (itemToolTip)
 						{
 							case ItemToolTip.UseToolTipText:
-								toolTip = acv.ToolTipText;
+								toolTip = toolTipItem.ToolTipText;
 								break;
 							case ItemToolTip.UseItemText:
-								toolTip = acv.Text;
+								toolTip = toolTipItem.Text;
 								break;
 							case ItemToolTip.UseToolTipMember:
-								toolTip = k(acv);
+								toolTip = GetToolTipMemberText(toolTipItem);
 								break;
 						}
 						// An empty tooltip text shows nothing, but the item is still remembered,
 						// so the same item does not retry.
 						if (toolTip.Length > 0)
-							ShowItemToolTip(acv, toolTip);
+							ShowItemToolTip(toolTipItem, toolTip);
 					}
 				}
 			}
@@ -1161,12 +1161,12 @@ namespace Janus.Windows.TimeLine
 		]
 		public TimeFormat TimeFormat
 		{
-			get { return acw; }
+			get { return timeFormat; }
 			set
 			{
-				if (acw != value)
+				if (timeFormat != value)
 				{
-					acw = value;
+					timeFormat = value;
 					
 					Invalidate();
 				}
@@ -1179,7 +1179,7 @@ namespace Janus.Windows.TimeLine
 		[Browsable(false),DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden),]
 		public WorkingHoursSchema WorkingHourSchema
 		{
-			get { return acx; }
+			get { return workingHoursSchema; }
 		}
 		#endregion
 
@@ -1195,23 +1195,23 @@ namespace Janus.Windows.TimeLine
 				{
 					if (JNSV.b()) 
 					{
-						if (act == null)
+						if (customToolTip == null)
 						{
-							if (act == null)
+							if (customToolTip == null)
 							{
-								act = new JNSAA();
+								customToolTip = new JNSAA();
 							}
-							Rectangle tr = JNSAH.a(item.akd);
+							Rectangle tr = JNSAH.a(item.bounds);
 							tr = Rectangle.Intersect(ClientRectangle, tr);
-							act.a(new Size(0, 0));
-							act.a(toolTip, this);
+							customToolTip.a(new Size(0, 0));
+							customToolTip.a(toolTip, this);
 						}
 					}
-					else if (acu == null)
+					else if (standardToolTip == null)
 					{
-						acu = new ToolTip();
-						acu.ShowAlways = true;
-						acu.SetToolTip(this, toolTip);
+						standardToolTip = new ToolTip();
+						standardToolTip.ShowAlways = true;
+						standardToolTip.SetToolTip(this, toolTip);
 					}
 				}
 			}
