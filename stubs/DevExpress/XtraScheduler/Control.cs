@@ -1,6 +1,6 @@
 // Stand-in for the missing control part of DevExpress.XtraScheduler: SchedulerControl, the view
 // base and the week, work-week and month views, their options and enums. Written from the calls
-// that the 001 fragment and TaskPilot make; the scheduler draws its views plainly.
+// that the scheduler fragment and TaskPilot make; the scheduler draws its views plainly.
 using System;
 using System.Collections;
 using System.ComponentModel;

@@ -1,6 +1,6 @@
 // Stand-in for the missing data layer of DevExpress.XtraScheduler (time intervals, appointments,
 // resources, collections, data managers, mappings, labels, statuses, reminders), written from the
-// calls that the 001 fragment and TaskPilot make. Compiled into the fragment's own assembly.
+// calls that the scheduler fragment and TaskPilot make. Compiled into the fragment's own assembly.
 using System;
 using System.Collections;
 using System.Collections.Generic;

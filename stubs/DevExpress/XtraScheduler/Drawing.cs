@@ -1,6 +1,6 @@
 // Stand-in for the missing drawing part of DevExpress.XtraScheduler: view infos, cells, headers,
 // painters, paint style base, selection and scroll controllers, written from the calls that the
-// 001 fragment makes. The stand-in SchedulerControl draws plainly and does not go through them.
+// scheduler fragment makes. The stand-in SchedulerControl draws plainly and does not go through them.
 using System;
 using System.Collections;
 using System.Drawing;

@@ -1,5 +1,5 @@
 // Stand-in for the helpers of DevExpress.XtraScheduler: date and rectangle utilities, the
-// localizer, menu helpers and the exchange factory, written from the 001 fragment's calls.
+// localizer, menu helpers and the exchange factory, written from the scheduler fragment's calls.
 using System;
 using System.Collections;
 using System.Collections.Specialized;

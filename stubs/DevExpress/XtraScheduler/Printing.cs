@@ -1,5 +1,5 @@
 // Stand-in for the missing printing part of DevExpress.XtraScheduler: print style bases, the
-// printer, page builders, table rows and header painters, written from the 001 fragment's calls.
+// printer, page builders, table rows and header painters, written from the scheduler fragment's calls.
 using System;
 using System.Collections;
 using System.Drawing;

@@ -1,4 +1,4 @@
-// Stand-in for the DevExpress core library: what the XtraGrid fragment (004) needs from it and the
+// Stand-in for the DevExpress core library: what the XtraGrid fragment needs from it and the
 // core stand-in lacks, written from the fragment's calls.
 using System.Drawing;
 using System.Windows.Forms;

@@ -1,4 +1,4 @@
-// Stand-in for the DevExpress core library: what the XtraScheduler fragment (001) needs from it and
+// Stand-in for the DevExpress core library: what the XtraScheduler fragment needs from it and
 // the core stand-in lacks. The fragment's files import these namespaces; each holds one marker type.
 namespace DevExpress.Data.Native { internal static class SchedulerImports { } }
 namespace DevExpress.Data.Helpers { internal static class SchedulerImports { } }

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' The shell's file information as FileSystemIcons asks for it: the large or small icon and the
 ''' type name of a file name. There is no shell here, so the answer is made in managed code from
-''' the name's extension alone, as SHGFI_USEFILEATTRIBUTES asks; 006 shares this class.
+''' the name's extension alone, as SHGFI_USEFILEATTRIBUTES asks; TaskPilot shares this class.
 ''' </summary>
 Public Class Shell32
 
