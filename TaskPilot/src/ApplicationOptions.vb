@@ -112,9 +112,9 @@ Public Class ApplicationOptions
         _LookAndFeel = cboLookAndFeel.SelectedIndex
 
         If [Global].applicationSettings.DefaultItem("TASK_BACKCOLOR_FIRST", True) = True Then
-            [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = False
-        Else
             [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = True
+        Else
+            [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = False
         End If
 
         [Global].applicationSettings.Item("SHOW_FOLDER_TASK_COUNT") = chkDisplayTaskCount.Checked
@@ -226,7 +226,7 @@ Public Class ApplicationOptions
                 ' The Run key is created when absent and then reopened for writing. blnRes is true
                 ' only when a writable key was obtained.
                 If regWindowsStartup Is Nothing Then
-                    regLocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+                    regLocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
                     regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 
                     If regWindowsStartup IsNot Nothing Then
@@ -249,6 +249,7 @@ Public Class ApplicationOptions
                         chkStartup.Checked = True
                     End If
                 End If
+                If regWindowsStartup IsNot Nothing Then regWindowsStartup.Close()
 
 
             Catch ex As Exception
@@ -321,6 +322,7 @@ Public Class ApplicationOptions
             regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 
             regWindowsStartup.SetValue("TaskPilot", [Global].appInfo.CurrentApplicationPath)
+            regWindowsStartup.Close()
 
 
         Catch ex As Exception
@@ -335,7 +337,8 @@ Public Class ApplicationOptions
 
             regLocalMachine = Microsoft.Win32.Registry.CurrentUser
             regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
-            regWindowsStartup.DeleteValue("TaskPilot")
+            regWindowsStartup.DeleteValue("TaskPilot", False)
+            regWindowsStartup.Close()
 
 
         Catch ex As Exception
