@@ -241,6 +241,7 @@ Public Class BackupRestore
 
             Catch ex As Exception
                 ShowMessageDialog("Unable to restore file. Please ensure path is correct.", "Restore Error", MessageBoxIcon.Exclamation, MessageBoxButtons.OK, False, False, False, Nothing, False)
+                Exit Sub
             End Try
             Me.DialogResult = DialogResult.OK
             Me.Close()
