@@ -18,6 +18,7 @@ Public Class BaseForm
 
         ' Check for updates to the look and feel from the options
         AddHandler OptionsManager.LookAndFeelChanged, AddressOf LookAndFeelChangedHandler
+        AddHandler Me.Disposed, AddressOf BaseFormDisposedHandler
 
         ' Get the current look and feel from the options
         Options.Load()
@@ -71,6 +72,10 @@ Public Class BaseForm
             End If
         Catch ex As Exception
         End Try
+    End Sub
+
+    Private Sub BaseFormDisposedHandler(ByVal sender As Object, ByVal e As EventArgs)
+        RemoveHandler OptionsManager.LookAndFeelChanged, AddressOf LookAndFeelChangedHandler
     End Sub
 
     Protected Sub RefreshLookAndFeel()
