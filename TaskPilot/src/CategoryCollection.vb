@@ -170,12 +170,21 @@ Public Class CategoryCollection
 
   Private _Categories As Hashtable
 
+  Protected Overrides Sub OnClearComplete()
+    If Not _Categories Is Nothing Then
+      _Categories.Clear()
+    End If
+    OnListChanged(New ListChangedEventArgs(ListChangedType.Reset, -1))
+  End Sub
+
   ''' <summary>
-  ''' The new category is returned without being added. The caller must Add it to get events and
-  ''' indexing.
+  ''' The new category is added to the list, which raises ListChanged and indexes it, and is then
+  ''' returned.
   ''' </summary>
   Public Function AddNew() As Object Implements System.ComponentModel.IBindingList.AddNew
-    Return New Category
+    Dim newCategory As New Category
+    List.Add(newCategory)
+    Return newCategory
   End Function
 
   Friend Sub OnListChanged(ByVal args As ListChangedEventArgs)
