@@ -477,8 +477,9 @@ Public Class AppDB4
 
   Public Function GetItems(ByVal itemType As Type) As ArrayList
     Dim tempList As New ArrayList
-    ' Passing a Type returns every stored instance of that class. db is Nothing until Open
-    ' succeeds.
+    ' Passing a Type returns every stored instance of that class. A store that could not be
+    ' opened lists nothing.
+    If _Closed Then Return tempList
     Dim sets As com.db4o.ObjectSet = db.Get(itemType)
 
     While sets.HasNext
@@ -493,6 +494,7 @@ Public Class AppDB4
       If Not db Is Nothing Then db.Close()
     Catch ex As Exception
     End Try
+    _Closed = True
   End Sub
 
   Public Sub Save(ByVal item As Object)
