@@ -96,6 +96,7 @@ Public Class CustomerSupport
             ShowMessageDialog("Unable to connect to send your Feedback to QUAVELOR Software. Your Firewall permissions may be blocking Internet access for TaskPilot.", "Internet Access Denied", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)
 
         Finally
+            Me.Cursor = Cursors.Default
             If Not (webService Is Nothing) Then
                 webService.Dispose()
             End If
