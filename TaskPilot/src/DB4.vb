@@ -130,6 +130,7 @@ Public Class DB4
         If Convert.ToDouble(GlobalVariables.DBSettings.Version) < 2.41 Then
             Dim l As New System.Collections.ArrayList
             Dim obj As com.db4o.ObjectSet
+            Dim p As String = FileName
             Try
                 Dim sc As com.db4o.ext.StoredClass = db.Ext.StoredClass(GetType(DatabaseSettings))
                 Dim sf3 As com.db4o.ext.StoredField
@@ -355,19 +356,22 @@ Public Class DB4
                 Catch ex As Exception
 
                 End Try
-                ' ColumnPref is not among the types ObjectsToReplicate copies, so these objects
-                ' are read out now and stored into the rebuilt file by hand further down.
+                ' ColumnPref and CategoryListDef are not among the types ObjectsToReplicate
+                ' copies, so these objects are read out now and stored into the rebuilt file by
+                ' hand further down. The settings are stored again from DBSettings after the reopen.
                 Dim l2 As New System.Collections.ArrayList
 
-                Try
-                    obj = db.Get(GetType(ColumnPref))
+                For Each keptType As System.Type In New System.Type() {GetType(ColumnPref), GetType(CategoryListDef)}
+                    Try
+                        obj = db.Get(keptType)
 
-                    Do While obj.HasNext()
-                        l2.Add(CType(obj.Next(), ColumnPref))
-                    Loop
-                Catch ex As Exception
+                        Do While obj.HasNext()
+                            l2.Add(obj.Next())
+                        Loop
+                    Catch ex As Exception
 
-                End Try
+                    End Try
+                Next
 
                 ' Projects and Tasks are stored again before the rebuild; cascade-on-update stores
                 ' their whole object graphs.
@@ -404,7 +408,6 @@ Public Class DB4
                 Closed = True
                 db.Close()
                 Dim syncPath As String = FileName & ".Sync"
-                Dim p As String = FileName
                 ' A leftover .Sync file would be opened instead of a fresh one, so it is removed
                 ' first.
                 If System.IO.File.Exists(syncPath) Then
@@ -424,25 +427,26 @@ Public Class DB4
                 Try
                     ' These objects came from the closed original container, so here they are
                     ' stored as new objects in the rebuilt file.
-                    For Each cp As ColumnPref In l2
+                    For Each cp As Object In l2
                         db.Set(cp)
                         db.Commit()
                     Next
-                    Closed = True
-                    db.Close()
 
                 Catch ex As Exception
 
+                Finally
+                    Closed = True
+                    db.Close()
                 End Try
 
                 ' The rebuilt file replaces the original under the original name and is reopened,
                 ' so db and FileName refer to it again.
-                System.IO.File.Delete(p)
-                System.IO.File.Copy(syncPath, p)
+                System.IO.File.Copy(syncPath, p, True)
                 System.IO.File.Delete(syncPath)
                 Open(p)
+                SaveSettings(GlobalVariables.DBSettings)
             Catch ex As Exception
-
+                If Closed OrElse FileName <> p Then Open(p)
             End Try
         End If
         ' Link items of files from 2.41 up to, but not including, 2.44 have their stored link type
@@ -1596,8 +1600,11 @@ Public Class DB4
                 End Try
             End If
 
-            Replicate(db, objectContainer2, sync)
-            objectContainer2.Close()
+            Try
+                Replicate(db, objectContainer2, sync)
+            Finally
+                objectContainer2.Close()
+            End Try
 
             Return True
         Catch ex As Exception
@@ -1631,8 +1638,8 @@ Public Class DB4
             Close()
 
             Configure()
-            Closed = False
             db = com.db4o.Db4o.OpenFile(filePath)
+            Closed = False
             GlobalVariables.LastDatabaseSaved = DateTime.Now
             FileName = filePath
             Return filePath
@@ -1652,8 +1659,8 @@ Public Class DB4
         If System.IO.File.Exists(filePath) Then
             System.IO.File.Delete(filePath)
         End If
-        Closed = False
         db = com.db4o.Db4o.OpenFile(filePath)
+        Closed = False
         GlobalVariables.LastDatabaseSaved = DateTime.Now
         FileName = filePath
         Return filePath

@@ -319,6 +319,12 @@ Public Class DatabaseJobTests
     Public Sub Job02_OpenAsksThePasswordAndUpgradesAnOldFile()
         Dim file As String = _Data.PathOf("Old.tpt")
         _Data.MakeDatabase(file, "Old database", "Folder", "Kept task", "secret", 2.3D)
+        DB4.Instance.Open(file)
+        Dim def As New CategoryListDef
+        def.Key = "UserList"
+        def.SortType = eCategoryListSortType.User
+        DB4.Instance.Save(def)
+        DB4.Instance.Close()
 
         Using answers As New DialogAnswers
             answers.Add(Of DatabasePassword)(Sub(d)
@@ -337,6 +343,19 @@ Public Class DatabaseJobTests
             names.Add(t.Name)
         Next
         CollectionAssert.AreEqual(New String() {"Kept task"}, names)
+
+        ' The rebuilt file keeps the list definition, and once the settings are saved (as opening
+        ' another database does) it holds one settings object, of the program's version.
+        DataManager.Instance.SaveAll()
+        DB4.Instance.Close()
+        DB4.Instance.Open(file)
+        Dim settings() As Object = DB4.Instance.GetItems(GetType(DatabaseSettings))
+        Dim defs() As Object = DB4.Instance.GetItems(GetType(CategoryListDef))
+        DB4.Instance.Close()
+        Assert.AreEqual(1, defs.Length, "list definitions in the file")
+        Assert.AreEqual(eCategoryListSortType.User, CType(defs(0), CategoryListDef).SortType)
+        Assert.AreEqual(1, settings.Length, "settings objects in the file")
+        Assert.AreEqual([Global].appInfo.VersionMajorMinor, CType(settings(0), DatabaseSettings).Version)
     End Sub
 
     <Test()> _
