@@ -112,6 +112,7 @@ Public Class DocumentEditor
         'set the base item for this folder
         If Not projectFolder Is Nothing AndAlso projectFolder.IsNew Then
             projectFolder.IsNew = False
+            _BaseItem = projectFolder
             _Docs = Nothing
         ElseIf projectFolder Is Nothing Then
             _BaseItem = Nothing
@@ -183,11 +184,11 @@ Public Class DocumentEditor
             Me.grdDocs.BestFitColumns()
             Me.SetButtons()
             RaiseEvent DocumentCountChanged(Me.Count)
-            ' Syncs the task's cached document count with the grid. For example, a task with
-            ' DocumentCount 3 whose list shows 5 is set to 5, and it is saved only if the task is
+            ' Syncs the task's cached document count with its document list. For example, a task with
+            ' DocumentCount 3 whose list holds 5 is set to 5, and it is saved only if the task is
             ' already stored.
-            If Not Me._BaseItem Is Nothing AndAlso TypeOf Me._BaseItem Is Task AndAlso Me.Count <> CType(Me._BaseItem, Task).DocumentCount Then
-                CType(Me._BaseItem, Task).DocumentCount = Me.Count
+            If Not Me._BaseItem Is Nothing AndAlso TypeOf Me._BaseItem Is Task AndAlso Not _Docs Is Nothing AndAlso _Docs.Count <> CType(Me._BaseItem, Task).DocumentCount Then
+                CType(Me._BaseItem, Task).DocumentCount = _Docs.Count
                 If Not CType(Me._BaseItem, Task).IsNew Then
                     CType(Me._BaseItem, Task).Save()
                 End If
@@ -348,9 +349,10 @@ Public Class DocumentEditor
             .Section = DocumentSection
             .IsNew = True
         End With
-        Dim DocEditor As New DocumentEditorForm(doc)
-        ' Cancelling the editor drops the new document: nothing is saved or added to the list.
-        If DocEditor.ShowDialog(Me.FindForm) <> DialogResult.OK Then Exit Sub
+        Using DocEditor As New DocumentEditorForm(doc)
+            ' Cancelling the editor drops the new document: nothing is saved or added to the list.
+            If DocEditor.ShowDialog(Me.FindForm) <> DialogResult.OK Then Exit Sub
+        End Using
 
         If Not Me._BaseItem Is Nothing Then
             If Not Me._BaseItem.IsNew Then
@@ -504,7 +506,9 @@ Public Class DocumentEditor
                 Dim st As SizeF = e.Graphics.MeasureString(doc.FileName, e.Appearance.Font)
                 Dim filenameStr As String = doc.FileName
                 Dim rect As New RectangleF(e.Bounds.X + 20, e.Bounds.Y + 2, e.Column.Width - 20, 16)
-                e.Graphics.DrawString(doc.FileName, e.Appearance.Font, New SolidBrush(e.Appearance.ForeColor), rect)
+                Using textBrush As New SolidBrush(e.Appearance.ForeColor)
+                    e.Graphics.DrawString(doc.FileName, e.Appearance.Font, textBrush, rect)
+                End Using
                 e.Handled = True
             End If
         ElseIf (e.Column.FieldName = "FileSize") Then
@@ -512,7 +516,9 @@ Public Class DocumentEditor
             If (Not doc Is Nothing) Then
                 ' The cell shows FileSizeDescription, while the column's SortMode of Value sorts
                 ' by the FileSize value behind it.
-                e.Graphics.DrawString(doc.FileSizeDescription, e.Appearance.Font, New SolidBrush(e.Appearance.ForeColor), New PointF(e.Bounds.X, e.Bounds.Y + 2))
+                Using textBrush As New SolidBrush(e.Appearance.ForeColor)
+                    e.Graphics.DrawString(doc.FileSizeDescription, e.Appearance.Font, textBrush, New PointF(e.Bounds.X, e.Bounds.Y + 2))
+                End Using
                 e.Handled = True
             End If
         End If
@@ -556,6 +562,7 @@ Public Class DocumentEditor
             End With
             CurrentDoc.SaveAs(Me.saveFileDialog1.FileName)
         Catch ex As Exception
+            MessageBox.Show(Me.FindForm(), ex.Message, "Save As", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
     End Sub
@@ -605,7 +612,7 @@ Public Class DocumentEditor
             Me.FillDocuments()
             Me.grdDocs.EndUpdate()
             ' Clears the task's attachment flag once its list is empty.
-            If _Docs.Count = 0 AndAlso TypeOf _BaseItem Is Task Then
+            If Not _Docs Is Nothing AndAlso _Docs.Count = 0 AndAlso TypeOf _BaseItem Is Task Then
                 CType(_BaseItem, Task).HasAttachments = False
             End If
         End If

@@ -133,6 +133,28 @@ Public Class AttachmentOutlookTests
     End Sub
 
     ''' <summary>
+    ''' Job 56: with the attachments grouped by type, a task's attachments are shown and its stored
+    ''' attachment count is still the number of its attachments, not the number of grid rows.
+    ''' </summary>
+    <Test()> _
+    Public Sub GroupedAttachmentsKeepTheTasksDocumentCount()
+        Dim t As Global.TaskPilot.Task = NewTask("Mulch beds")
+        For Each name As String In New String() {"bark.txt", "straw.txt"}
+            Dim file As String = IO.Path.Combine(_Folder, name)
+            IO.File.WriteAllText(file, name)
+            Global.TaskPilot.DocumentManager.Instance.SaveDocument(file, t, Nothing, Nothing, Nothing, False)
+        Next
+
+        Dim editor As New Global.TaskPilot.DocumentEditor
+        ' What dragging the Type column onto the group panel does.
+        editor.grdDocs.Columns("FileType").GroupIndex = 0
+        editor.LoadItem(t)
+        editor.StartLoading()
+        editor.Dispose()
+        Assert.AreEqual(2, t.DocumentCount)
+    End Sub
+
+    ''' <summary>
     ''' Job 57: an attachment's title, description and category edited in its dialog, the opened
     ''' copy saved back, saved as a file, and deleted.
     ''' </summary>
