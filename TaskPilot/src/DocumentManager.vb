@@ -107,13 +107,14 @@ Public Class DocumentManager
                     .ParentUID = parentUID
                     .IsNew = True
                 End With
-                Dim dce As New DocumentEditorForm(currentDocument)
+                Using dce As New DocumentEditorForm(currentDocument)
                 ' Nothing is saved unless the editor returns OK; cancelling discards the document.
                 If dce.ShowDialog(parentForm) = Windows.Forms.DialogResult.OK Then
                     currentDocument.IsNew = False
                     DB4.Instance().Save(currentDocument)
                     Return currentDocument
                 End If
+                End Using
 
             End If
         End If
@@ -171,12 +172,14 @@ Public Class DocumentManager
     Public Function RefreshDocument(ByVal currentDocument As Document, ByVal filePath As String)
         Dim damFile As New System.IO.FileInfo(filePath)
         Try
-            Dim s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
+            Dim buf() As Byte
+            Using s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
             Dim br As New System.IO.BinaryReader(s)
             ' The whole file is read into memory. The Long length is converted to Integer, so
             ' files of 2 GB or more fail here.
-            Dim buf() As Byte = br.ReadBytes(s.Length)
+            buf = br.ReadBytes(s.Length)
             s.Close()
+            End Using
             With currentDocument
                 .FileCreated = damFile.CreationTime
                 .FileModified = damFile.LastWriteTime
@@ -213,10 +216,12 @@ Public Class DocumentManager
             ' inspected.
             If getIcon Then fsic.GetFileIconFromFilename(filePath, largeImage, smallImage, fileType)
 
-            Dim s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
+            Dim buf() As Byte
+            Using s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
             Dim br As New System.IO.BinaryReader(s)
-            Dim buf() As Byte = br.ReadBytes(s.Length)
+            buf = br.ReadBytes(s.Length)
             s.Close()
+            End Using
             Dim currentDocument As New Document()
             With currentDocument
                 .FileCreated = damFile.CreationTime
