@@ -59,8 +59,9 @@ Public Class FeedbackItems
 #End Region
 
     Private Sub gridView1_CustomDrawEmptyForeground(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CustomDrawEventArgs) Handles gridView1.CustomDrawEmptyForeground
-        e.Graphics.DrawString("There are no Feedback Items.", New Font(Me.gridView1.Appearance.Row.Font, FontStyle.Bold), _
-         New SolidBrush(Color.Black), 100, 100)
+        Using boldFont As New Font(Me.gridView1.Appearance.Row.Font, FontStyle.Bold)
+            e.Graphics.DrawString("There are no Feedback Items.", boldFont, Brushes.Black, 100, 100)
+        End Using
     End Sub
 
     Public ReadOnly Property FeedbackItem() As TaskPilot.FeedbackItem
