@@ -22,12 +22,14 @@ Public Class FileSystemIcons
         ' SHGFI_USEFILEATTRIBUTES makes the shell answer from the name alone, so no file with that
         ' name needs to exist. This call gets the large icon.
         Shell32.SHGetFileInfo(name, Shell32.FILE_ATTRIBUTE_NORMAL, info, Convert.ToUInt32(Marshal.SizeOf(info)), Convert.ToUInt32(Convert.ToInt32(Shell32.SHGFI_USEFILEATTRIBUTES) Or Convert.ToInt32(Shell32.SHGFI_ICON)))
-        largeIcon = Icon.FromHandle(info.hIcon)
+        largeIcon = CType(Icon.FromHandle(info.hIcon).Clone(), Icon)
+        User32.FreeIcon(info.hIcon)
 
         info = New Shell32.SHFILEINFO
         ' The second call returns the small icon and, in the same structure, the type name.
         Shell32.SHGetFileInfo(name, Shell32.FILE_ATTRIBUTE_NORMAL, info, Convert.ToUInt32(Marshal.SizeOf(info)), Convert.ToUInt32(Convert.ToInt32(Shell32.SHGFI_ICON) Or Convert.ToInt32(Shell32.SHGFI_TYPENAME) Or Convert.ToInt32(Shell32.SHGFI_SMALLICON) Or Convert.ToInt32(Shell32.SHGFI_USEFILEATTRIBUTES)))
-        smallIcon = Icon.FromHandle(info.hIcon)
+        smallIcon = CType(Icon.FromHandle(info.hIcon).Clone(), Icon)
+        User32.FreeIcon(info.hIcon)
 
         fileType = info.szTypeName
 
