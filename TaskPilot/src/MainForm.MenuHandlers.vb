@@ -346,8 +346,8 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Estimates the size of text word-wrapped to desWidth. The width returned is always
-    ''' desWidth. The height is TotalLines times this form's own height, not the font height.
-    ''' For example, 3 lines on a form 400 pixels high gives (desWidth, 1200).
+    ''' desWidth. The height is TotalLines times the font's line height.
+    ''' For example, 3 lines in a font with a line height of 15 gives (desWidth, 45).
     ''' </summary>
     Public Function MeasureStringExtend(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal desWidth As Integer, ByRef TotalLines As Integer) As SizeF
         Dim str As String = text
@@ -396,7 +396,7 @@ Partial Public Class MainForm
                 startPos += 1
             Loop
         End If
-        Return New SizeF(desWidth, TotalLines * Me.Size.Height)
+        Return New SizeF(desWidth, TotalLines * font.GetHeight(g))
     End Function
 
     ''' <summary>
