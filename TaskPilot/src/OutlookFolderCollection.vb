@@ -37,6 +37,7 @@ Public Class OutlookFolder
                             ' changed item, and RefreshView is not raised.
                             If oOLI.LastModifiedTime <> oMailItem.LastModificationTime Then
                                 oOLI.Subject = oMailItem.Subject
+                                oOLI.LastModifiedTime = oMailItem.LastModificationTime
                                 RaiseEvent RefreshItem(oOLI)
                             End If
 
@@ -45,12 +46,13 @@ Public Class OutlookFolder
                             oTaskItem = oOLI.OutlookItem
                             If oOLI.LastModifiedTime <> oTaskItem.LastModificationTime Then
                                 oOLI.Subject = oTaskItem.Subject
+                                oOLI.LastModifiedTime = oTaskItem.LastModificationTime
                                 RaiseEvent RefreshItem(oOLI)
                             End If
                     End Select
                 Next
             Catch ex As Exception
-                MessageBox.Show("Error trying to RefreshItems in OutlookFolder.vb")
+                System.Diagnostics.Trace.WriteLine("Error trying to RefreshItems in OutlookFolder.vb " & ex.Message)
             End Try
 
             'See if there are new items to add
@@ -125,7 +127,7 @@ Public Class OutlookFolder
                     End If
                 Next
             Catch ex As Exception
-                MessageBox.Show("Error trying to remove Mapi Item in RefreshItems.OutlookFolder.vb " & ex.Message)
+                System.Diagnostics.Trace.WriteLine("Error trying to remove Mapi Item in RefreshItems.OutlookFolder.vb " & ex.Message)
             End Try
 
             ' The view is refreshed once per pass, and only when an item was added or removed.
