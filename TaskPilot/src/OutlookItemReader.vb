@@ -28,6 +28,9 @@ Public Class OutlookItemReader
         Set(ByVal Value As OutlookList)
             ' Removing before adding keeps a single subscription when the same list is assigned
             ' again.
+            If Not _DataSource Is Nothing Then
+                RemoveHandler _DataSource.SelectionChanged, AddressOf CurrentFolderChanged
+            End If
             _DataSource = Value
             If Not Value Is Nothing Then
                 RemoveHandler Value.SelectionChanged, AddressOf CurrentFolderChanged
@@ -107,6 +110,9 @@ Public Class OutlookItemReader
         Dim olItem As OutlookItem
 
         olItem = viewOutlook.GetRow(viewOutlook.FocusedRowHandle)
+        If olItem Is Nothing Then
+            Exit Sub
+        End If
 
         Select Case olItem.OutlookItemType
             Case eOutlookFolderType.olAppointmentItem
