@@ -109,7 +109,9 @@ Public Class OutlookList
     Private Sub tlOutlook_CustomDrawEmptyArea(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CustomDrawEmptyAreaEventArgs) Handles tlOutlook.CustomDrawEmptyArea
         If _Loaded = False Then
             If tlOutlook.Nodes.Count = 0 Then
-                e.Graphics.DrawString("Loading Folders...Please wait", New Font(Me.tlOutlook.Appearance.Row.Font, FontStyle.Bold), New SolidBrush(Color.Red), 20, 20)
+                Using boldFont As New Font(Me.tlOutlook.Appearance.Row.Font, FontStyle.Bold), redBrush As New SolidBrush(Color.Red)
+                    e.Graphics.DrawString("Loading Folders...Please wait", boldFont, redBrush, 20, 20)
+                End Using
                 e.Handled = True
             End If
         End If
