@@ -70,6 +70,7 @@ Public Class ProjectCollection
             Dim p As Project = CType(_Projects(key), Project)
             Return Me.List.IndexOf(p)
         End If
+        Return -1
     End Function
 
     ''' <summary>
@@ -184,6 +185,10 @@ Public Class ProjectCollection
     Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
         ' A UID missing from the table is ignored by Hashtable.Remove.
         _Projects.Remove(CType(value, Project).UID)
+        If Not Me.List.Contains(value) Then
+            RemoveHandler CType(value, Project).TaskCountChanged, AddressOf Me.TaskCountChangedHandler
+            RemoveHandler CType(value, Project).CompletedCountChanged, AddressOf Me.CompletedCountChangedHandler
+        End If
         Me.OnListChanged(New System.ComponentModel.ListChangedEventArgs(System.ComponentModel.ListChangedType.ItemDeleted, index))
     End Sub
 
