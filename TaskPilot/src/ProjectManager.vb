@@ -100,6 +100,25 @@ Public Class ProjectManager
                 Me.DeleteColumnPrefs(_ColPrefsHash(strItem))
                 _ColPrefsHash.Remove(strItem)
             Next
+
+            ' Prefs never loaded through GetColumnPrefs are not cached, so they are found in the
+            ' full list.
+            If _ColumnPrefs Is Nothing Then
+                _ColumnPrefs = DB4.Instance.GetColumnPrefs()
+            End If
+            Dim uncached As New System.Collections.ArrayList()
+            Dim colPref As ColumnPref
+            For Each colPref In _ColumnPrefs
+                If colPref.ProjectUID = strProjectUID AndAlso Not strList.Contains(colPref.ProjectUID & colPref.ControlUID) Then
+                    uncached.Add(colPref)
+                End If
+            Next
+            For Each colPref In uncached
+                DB4.Instance.Delete(colPref)
+            Next
+
+            ' The next GetColumnPrefs reloads the list without the deleted prefs.
+            Me.ResetColumnPrefsCollection()
         Catch ex As Exception
         End Try
     End Sub
