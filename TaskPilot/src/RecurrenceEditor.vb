@@ -316,9 +316,9 @@ Public Class RecurrenceEditor
                         ' Yearly.Interval is used as the day of the month. If this year's date is
                         ' before the start, next year's is used, e.g. a start in month 6 with
                         ' month 3 gives month 3 of the following year.
-                        .StartDate = New Date(dtStartDate.DateTime.Year, .Yearly.MonthNumber, .Yearly.Interval)
+                        .StartDate = New Date(dtStartDate.DateTime.Year, .Yearly.MonthNumber, Math.Min(.Yearly.Interval, Date.DaysInMonth(dtStartDate.DateTime.Year, .Yearly.MonthNumber)))
                         If .StartDate < Me.dtStartDate.DateTime.Date Then
-                            .StartDate = New Date(dtStartDate.DateTime.Year + 1, .Yearly.MonthNumber, .Yearly.Interval)
+                            .StartDate = New Date(dtStartDate.DateTime.Year + 1, .Yearly.MonthNumber, Math.Min(.Yearly.Interval, Date.DaysInMonth(dtStartDate.DateTime.Year + 1, .Yearly.MonthNumber)))
                         End If
                     ElseIf .Yearly.IsNamedDate Then
                         ' Starts from a base one year before the start date, then retries from the
