@@ -48,11 +48,11 @@ Public Class RecurringTaskEditor
 
     Public ReadOnly Property Recurrence() As RecurrenceInfo
         Get
-            If dailyRecurrenceControl1.Visible Then
+            If _Current Is dailyRecurrenceControl1 Then
                 Return dailyRecurrenceControl1.RecurrenceInfo
-            ElseIf weeklyRecurrenceControl1.Visible Then
+            ElseIf _Current Is weeklyRecurrenceControl1 Then
                 Return weeklyRecurrenceControl1.RecurrenceInfo
-            ElseIf monthlyRecurrenceControl1.Visible Then
+            ElseIf _Current Is monthlyRecurrenceControl1 Then
                 Return monthlyRecurrenceControl1.RecurrenceInfo
             Else
                 Return yearlyRecurrenceControl1.RecurrenceInfo
