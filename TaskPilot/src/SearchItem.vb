@@ -260,7 +260,7 @@ Public Class SearchItem
                 Me.spinEdit1.Visible = True
 
                 Me.cboEquiv.Properties.Items.Clear()
-                Me.cboEquiv.Properties.Items.AddRange(New String() {"is", "isn't", "is before", "is after"})
+                Me.cboEquiv.Properties.Items.AddRange(New String() {"is", "isn't", "is below", "is above"})
                 Select Case _Param.Equilizer
                     Case eSearchEquiv.[is]
                         Me.cboEquiv.SelectedIndex = 0
