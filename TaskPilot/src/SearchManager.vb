@@ -52,11 +52,13 @@ Public Class SearchManager
         AddHandler frm.FolderUpdated, AddressOf Me.FolderUpdated
         frm.LoadSearchFolder(folder)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Public Sub Search()
         Dim frm As New SearchDialog
         AddHandler frm.FolderAdded, AddressOf Me.FolderAdded
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 #End Region
 
