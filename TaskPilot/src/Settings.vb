@@ -79,9 +79,9 @@ Public Class AppSettings
         Dim bf As New BinaryFormatter
         Try
             'Save the user settings
-            Dim stream As New FileStream([Global].appInfo.CurrentDirectory & _File, FileMode.Create, FileAccess.Write, FileShare.None)
-            bf.Serialize(stream, Me)
-            stream.Close()
+            Using stream As New FileStream([Global].appInfo.CurrentDirectory & _File, FileMode.Create, FileAccess.Write, FileShare.None)
+                bf.Serialize(stream, Me)
+            End Using
 
         Catch ex As Exception
 
