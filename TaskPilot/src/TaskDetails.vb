@@ -61,12 +61,12 @@ Partial Public Class TaskDetails
     ''' </summary>
     Private _Loading As Boolean
     Private Sub TaskUpdatedFromEditFormHandler(ByVal item As Task)
+        _Loading = True
+
         If item Is Nothing Then
             memoEdit1.Text = Nothing
         End If
 
-
-        _Loading = True
 
         If item IsNot Nothing Then
 
@@ -100,7 +100,7 @@ Partial Public Class TaskDetails
 
         ' Attachments reload only when their tab is visible and the update is for the task on
         ' display.
-        If tabMain.SelectedTabPage Is tabDocuments AndAlso Not Me._Task Is Nothing AndAlso Me._Task.UID.Equals(item.UID) Then
+        If tabMain.SelectedTabPage Is tabDocuments AndAlso Not Me._Task Is Nothing AndAlso item IsNot Nothing AndAlso Me._Task.UID.Equals(item.UID) Then
             Me.documentEditor1.LoadItem(item)
             Me.documentEditor1.StartLoading()
         End If
@@ -185,6 +185,11 @@ Partial Public Class TaskDetails
         ' The look-and-feel event fires only on change, so the current style is applied once
         ' on load.
         LookAndFeelChangedHandler(OptionsManager.CurrentLookAndFeel)
+    End Sub
+
+    Private Sub TaskDetails_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler TaskManager.TaskUpdatedFromEditForm, AddressOf TaskUpdatedFromEditFormHandler
+        RemoveHandler OptionsManager.LookAndFeelChanged, AddressOf LookAndFeelChangedHandler
     End Sub
 
 End Class
