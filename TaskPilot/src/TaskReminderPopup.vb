@@ -92,6 +92,7 @@ Public Class TaskReminderPopup
 
   Private Sub cmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEdit.Click
     Dim item As TaskReminderItem = taskList.SelectedItem
+    If item Is Nothing Then Exit Sub
     taskList.Items.Remove(item)
     GlobalVariables.ReminderItems.Remove(item)
     ' The caller reads TaskToEdit after the form closes.

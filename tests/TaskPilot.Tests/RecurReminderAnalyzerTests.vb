@@ -559,6 +559,12 @@ Public Class RecurReminderAnalyzerTests
             Assert.AreEqual(1, popup.taskList.Items.Count, "dismissed")
             Assert.IsTrue(popup.Visible)
 
+            ' Open Task with no reminder selected (Ctrl+click took the selection off) does nothing.
+            popup.taskList.ClearSelected()
+            popup.cmdEdit.PerformClick()
+            Assert.AreEqual(1, popup.taskList.Items.Count, "nothing to open")
+            Assert.IsTrue(popup.Visible)
+
             popup.taskList.SelectedIndex = 0
             popup.cmdEdit.PerformClick()
             System.Windows.Forms.Application.DoEvents()
