@@ -59,9 +59,10 @@ Public Class Helper
         Try
             ' FileMode.Create truncates any existing file, and FileShare.None blocks other access
             ' while writing.
-            Dim fileStream As New FileStream(path, FileMode.Create, FileAccess.Write, FileShare.None)
-            binaryFormatter.Serialize(fileStream, objectToSave)
-            fileStream.Close()
+            Using fileStream As New FileStream(path, FileMode.Create, FileAccess.Write, FileShare.None)
+                binaryFormatter.Serialize(fileStream, objectToSave)
+                fileStream.Close()
+            End Using
         Catch
             Throw
         End Try
@@ -73,11 +74,12 @@ Public Class Helper
             ' A missing file yields Nothing instead of an exception; all other errors propagate to
             ' the caller.
             If Not File.Exists(path) Then Return Nothing
-            Dim fileStream As New FileStream(path, FileMode.Open, FileAccess.Read)
-            Dim objectToSerialize As Object
-            objectToSerialize = binaryFormatter.Deserialize(fileStream)
-            fileStream.Close()
-            Return objectToSerialize
+            Using fileStream As New FileStream(path, FileMode.Open, FileAccess.Read)
+                Dim objectToSerialize As Object
+                objectToSerialize = binaryFormatter.Deserialize(fileStream)
+                fileStream.Close()
+                Return objectToSerialize
+            End Using
         Catch ex As Exception
             Throw
         End Try
@@ -169,6 +171,7 @@ Public Class Helper
     Public Shared Sub HideMessage()
         ' Does nothing until an auto-hide message has created the timer.
         If HideTimer Is Nothing Then Exit Sub
+        HideTimer.SynchronizingObject = _Notification
         HideTimer.Start()
         _TimeStarted = True
     End Sub

@@ -289,6 +289,41 @@ Public Class DatabaseJobTests
         Assert.IsTrue(DataManager.Instance.Opened, "the database did not open")
     End Sub
 
+    ''' <summary>
+    ''' The "please wait" message closes itself 3 s after it shows; the next open shows a new one,
+    ''' which its end takes down on the window thread.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job02_TheWaitMessageOfTheNextOpenIsTakenDown()
+        Helper.ShowMessage("Opening database......Please Wait.", CType(128, MessageBoxIcon), True)
+        Helper.HideMessage()
+        Dim until As DateTime = DateTime.Now.AddSeconds(1)
+        While DateTime.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        ' The message closes itself (its 3 s timer) or the user closes it.
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            If TypeOf f Is Notifier Then f.Close()
+        Next
+        Helper.ShowMessage("Opening database......Please Wait.", CType(128, MessageBoxIcon), True)
+        Dim shown As Notifier = Nothing
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is Notifier Then shown = CType(f, Notifier)
+        Next
+        Assert.IsNotNull(shown)
+        Dim hideThread As Integer = -1
+        AddHandler shown.VisibleChanged, Sub() hideThread = Threading.Thread.CurrentThread.ManagedThreadId
+        Helper.HideMessage()
+        until = DateTime.Now.AddSeconds(2)
+        While DateTime.Now < until AndAlso shown.Visible
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.IsFalse(shown.Visible, "the wait message was taken down")
+        Assert.AreEqual(Threading.Thread.CurrentThread.ManagedThreadId, hideThread, "hidden on the window thread")
+    End Sub
+
     ' ---- 1. New database, blank and from a template ------------------------------------------
 
     <Test()> _
