@@ -21,6 +21,7 @@ Public Class InternetFunctions
             Return True
         Catch ex As Exception
             If Response IsNot Nothing Then Response.Close()
+            If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then DirectCast(ex, WebException).Response.Close()
             Request = Nothing
             Return False
         End Try
