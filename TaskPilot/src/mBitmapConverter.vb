@@ -15,8 +15,9 @@ Module mBitmapConverter
 
         Try
             Dim objMS As New System.IO.MemoryStream
-            Dim b As New Bitmap(sImagePath)
-            b.Save(objMS, Drawing.Imaging.ImageFormat.Png)
+            Using b As New Bitmap(sImagePath)
+                b.Save(objMS, Drawing.Imaging.ImageFormat.Png)
+            End Using
             Return Convert.ToBase64String(objMS.ToArray)
         Catch ex As Exception
             ' A missing or unreadable file gives an empty string instead of an exception.
