@@ -155,7 +155,7 @@ Public Class Notifier
         If ShowAtTopRightCorner Then
             ' The form's right edge sits flush with the working area, and its top sits below any
             ' top taskbar.
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             Me.Top = Screen.PrimaryScreen.WorkingArea.Top
         Else
             ' Centre on the primary working area. For example, a width of 1920 and a form width of
