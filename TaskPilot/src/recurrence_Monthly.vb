@@ -114,10 +114,13 @@ Public Class recurrence_Monthly : Inherits DevExpress.XtraEditors.XtraUserContro
             End With
             _Loading = False
         Else
+            Dim wasLoading As Boolean = _Loading
+            _Loading = True
             ' A null value also clears _MonthlyInfo, so the next read of MonthlyInfo creates a new
             ' object.
             numEvery.Value = Date.Now.Day
             cboNamedDateValue.Text = Date.Now.DayOfWeek.ToString
+            _Loading = wasLoading
         End If
     End Sub
 
