@@ -30,9 +30,10 @@ Public Class recurrence_Weekly
     End Sub
 
     ''' <summary>
-    ''' Returns True as soon as any weekday is ticked, whichever option is selected.
+    ''' Returns True when the regenerate option is selected, or as soon as any weekday is ticked.
     ''' </summary>
     Public Function CanSave() As Boolean
+        If optRegen.Checked Then Return True
         If chkFriday.Checked Then Return True
         If chkMonday.Checked Then Return True
         If chkSaturday.Checked Then Return True
