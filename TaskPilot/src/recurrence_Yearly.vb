@@ -92,8 +92,8 @@ Public Class recurrence_Yearly
                 End If
 
                 ' Interval is 0 outside the fixed-date mode, which leaves the day spinner
-                ' unchanged.
-                If .Interval > 0 Then numEveryDay.Value = .Interval
+                ' unchanged. A day past the month's last (29 February) shows as the last.
+                If .Interval > 0 Then numEveryDay.Value = Math.Min(.Interval, numEveryDay.Properties.MaxValue)
                 If .IsRegenNewTask Then optRegen.Checked = True
                 If .RegenNewTaskInterval > 0 Then
                     numRegen.Value = .RegenNewTaskInterval
@@ -119,9 +119,6 @@ Public Class recurrence_Yearly
     End Sub
 
     Private Sub cboEveryMonthy_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboEveryMonthy.SelectedIndexChanged
-        ' Editing any field selects its own option; the guard keeps loaded data from changing the
-        ' mode.
-        If _Loading Then Exit Sub
         ' Monthy reacted to...
         Select Case cboEveryMonthy.SelectedIndex
             Case 0  'January
@@ -150,6 +147,9 @@ Public Class recurrence_Yearly
             Case 11 'December
                 numEveryDay.Properties.MaxValue = 31
         End Select
+        ' Editing any field selects its own option; the guard keeps loaded data from changing the
+        ' mode.
+        If _Loading Then Exit Sub
         optEvery.Checked = True
     End Sub
 

@@ -278,6 +278,82 @@ Public Class RecurReminderAnalyzerTests
     End Sub
 
     ''' <summary>
+    ''' A weekly pattern that makes the next task two weeks after completion keeps no weekdays; opened
+    ''' again and confirmed, it is taken as it stands, with no call to tick a day.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job43_RecurrenceEditorTakesAWeeklyRegenerationAgain()
+        Dim info As New RecurringInfo
+        info.RecurrenceType = eRecurrenceType.Weekly
+        info.Range = eRecurrenceRange.NoEndDate
+        info.StartDate = New Date(2026, 12, 16)
+        info.Weekly = New WeeklyRecurring
+        info.Weekly.IsRegenNewTask = True
+        info.Weekly.RegenNewTaskInterval = 2
+
+        Dim frm As New RecurrenceEditor
+        Try
+            frm.LoadRecurrence(info, info.StartDate)
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            Using answers As New DialogAnswers
+                ' A warning, if one comes, is answered so that the test fails instead of waiting.
+                answers.AddOK()
+                frm.cmdOK.PerformClick()
+                System.Windows.Forms.Application.DoEvents()
+                Assert.AreEqual(1, answers.Pending, "OK asked for a weekday")
+            End Using
+            Assert.AreEqual(System.Windows.Forms.DialogResult.OK, frm.DialogResult)
+            Assert.IsTrue(info.Weekly.IsRegenNewTask)
+            Assert.AreEqual(2, info.Weekly.RegenNewTaskInterval)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The yearly day follows the month of a stored pattern: "every 10 April" lets the day go up to
+    ''' the 30th only, and "every 29 February" (kept in a leap year) still opens on the yearly pattern.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job43_RecurrenceEditorKeepsTheYearlyDayInItsMonth()
+        Dim info As New RecurringInfo
+        info.RecurrenceType = eRecurrenceType.Yearly
+        info.Range = eRecurrenceRange.NoEndDate
+        info.StartDate = New Date(2027, 4, 10)
+        info.Yearly = New YearlyRecurring
+        info.Yearly.IsMonth = True
+        info.Yearly.MonthNumber = 4
+        info.Yearly.Interval = 10
+
+        Dim frm As New RecurrenceEditor
+        Try
+            frm.LoadRecurrence(info, info.StartDate)
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            Assert.AreEqual(30D, Member(frm.recurrence_Yearly1, "numEveryDay").Properties.MaxValue)
+        Finally
+            frm.Dispose()
+        End Try
+
+        info.StartDate = New Date(2028, 2, 29)
+        info.Yearly.MonthNumber = 2
+        info.Yearly.Interval = 29
+        frm = New RecurrenceEditor
+        Try
+            frm.LoadRecurrence(info, info.StartDate)
+            frm.Show()
+            System.Windows.Forms.Application.DoEvents()
+            Assert.IsTrue(frm.recurrence_Yearly1.Visible, "the stored pattern did not load")
+            frm.cmdOK.PerformClick()
+            Assert.AreEqual(eRecurrenceType.Yearly, info.RecurrenceType)
+            Assert.AreEqual(2, info.Yearly.MonthNumber)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' An End by date before the start is refused (the dialog stays open); Remove answers Abort.
     ''' </summary>
     <Test()> _
