@@ -133,12 +133,13 @@ Partial Public Class FormCaption
                         e.Graphics.DrawImage(Me.FillBackgroundImage, mp)
 
                     Case BackGroundImageStyle.Stretch
-                        If Me._ImageFlipped = True Then
+                        If Me.FillBackgroundImageAngle <> System.Drawing.RotateFlipType.RotateNoneFlipNone Then
                             ' A clone is rotated so that FillBackgroundImage keeps its own
                             ' orientation across paints.
                             Dim TempImage As Image = DirectCast(Me.FillBackgroundImage.Clone(), Image)
                             TempImage.RotateFlip(Me.FillBackgroundImageAngle)
                             e.Graphics.DrawImage(TempImage, ControlRectangle)
+                            TempImage.Dispose()
                         Else
                             e.Graphics.DrawImage(Me.FillBackgroundImage, ControlRectangle)
                         End If
@@ -374,7 +375,7 @@ Partial Public Class FormCaption
         End Get
         Set(ByVal Value As System.Drawing.RotateFlipType)
             Me._FillBackgroundImageAngle = Value
-            ' This marks the next Stretch paint to apply the rotation.
+            ' This flag is cleared again after the next paint.
             Me._ImageFlipped = True
             Me.Invalidate()
         End Set
@@ -535,9 +536,13 @@ Partial Public Class FormCaption
             If e.Button = Windows.Forms.MouseButtons.Left Then
 
                 ' The drag strip spans the top margin and header, from x 0 to _StartingPoint.X -
-                ' 4, so presses on the buttons never start a drag. With Width 200 and HeaderHeight
-                ' 24, _StartingPoint.X is 178 and the strip is 174 wide.
+                ' 4, or to the collapse button's left edge when that is less, so presses on the
+                ' buttons never start a drag. With Width 200 and HeaderHeight 24, _StartingPoint.X
+                ' is 178 and the strip is at most 174 wide.
                 Dim TrayRectangle As New Rectangle(0, 0, Me.Width - (Me.Width - Me._StartingPoint.X + 4), Me.HeaderHeight + Me.TopMargin)
+                If Not Me._CollapseRectangle.IsEmpty Then
+                    TrayRectangle.Width = Math.Min(TrayRectangle.Width, Me._CollapseRectangle.X)
+                End If
                 If TrayRectangle.IntersectsWith(New Rectangle(e.X, e.Y, 1, 1)) = True Then
                     ' The mouse capture taken on mouse down is released so that the form can take
                     ' over the press.
@@ -713,6 +718,8 @@ Partial Public Class FormCaption
                 Exit For
             End If
         Next
+        RemoveHandler e.Control.KeyPress, AddressOf Me.HandleEnterKey
+        RemoveHandler e.Control.GotFocus, AddressOf Me.ControlHasFocus
         MyBase.OnControlRemoved(e)
     End Sub
 
