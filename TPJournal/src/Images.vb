@@ -35,12 +35,13 @@ Public Class Images
     LargeIcon = 0
   End Enum
   Private Declare Auto Function SHGetFileInfo Lib "shell32" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlagsn As SHGFI) As Integer
-  Private Structure SHFILEINFO
+  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+  <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> Private Structure SHFILEINFO
     Public hIcon As IntPtr  ' handle to the icon that represents the file
     Public iIcon As Int32  ' index of the icon image within the system image list
     Public dwAttributes As Int32 ' Specifies a set of SFGAO_XXX attribute values
-    <MarshalAs(UnmanagedType.LPStr)> Public szDisplayName As String  ' the display name of the file
-    <MarshalAs(UnmanagedType.LPStr)> Public szTypeName As String  ' the string that describes the type of file
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String  ' the display name of the file
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String  ' the string that describes the type of file
     Public Sub New(ByVal B As Boolean)
       hIcon = IntPtr.Zero
       iIcon = 0
@@ -57,7 +58,7 @@ Public Class Images
   ''' open because the image may read from it later. A missing file throws here.
   ''' </summary>
   Shared Function GetImageFromStream(ByVal filePath As String) As Image
-    Dim fs As New System.IO.FileStream(filePath, System.IO.FileMode.Open) ' Stream to stream file
+    Dim fs As New System.IO.FileStream(filePath, System.IO.FileMode.Open, System.IO.FileAccess.Read) ' Stream to stream file
     Dim br As New BinaryReader(fs) ' Binary reader
     Dim imageBytes() As Byte = br.ReadBytes(CInt(fs.Length)) ' Read all bytes
     br.Close() ' Close binary reader stream
@@ -203,9 +204,12 @@ Public Class Images
   End Function
   Sub SaveImageToDisk(ByVal fileName As String)
     Dim bw As New BinaryWriter(New FileStream(fileName, FileMode.CreateNew))
-    Dim imageBytes() As Byte = Nothing
-    bw.Write(imageBytes)
-    bw.Close()
+    Try
+      Dim imageBytes() As Byte = Nothing
+      bw.Write(imageBytes)
+    Finally
+      bw.Close()
+    End Try
   End Sub
   Public Shared Function GetDefaultIcon(ByVal Path As String, _
                                Optional ByVal IconSize As IconSize = IconSize.SmallIcon, _
@@ -226,7 +230,8 @@ Public Class Images
 
 
     Dim ico As Icon = Nothing
-    ico = Icon.FromHandle(shfi.hIcon)
+    ico = CType(Icon.FromHandle(shfi.hIcon).Clone(), Icon)
+    DestroyIcon(shfi.hIcon)
 
     ' An empty path skips saving. FileMode.Create overwrites an existing file.
     If SaveIconPath <> "" Then
@@ -238,13 +243,19 @@ Public Class Images
     Return ico
   End Function
   ''' <summary>
-  ''' The bitmap copy can be disposed right away because the icon wraps the separate HICON from
+  ''' The bitmap copy can be disposed right away because the icon holds its own copy of the HICON from
   ''' GetHicon.
   ''' </summary>
   Public Shared Function ImageToIcon(ByVal SourceImage As Image) As Icon
     Dim MyBitmap As Bitmap
     MyBitmap = New Bitmap(SourceImage)
-    ImageToIcon = System.Drawing.Icon.FromHandle(MyBitmap.GetHicon)
+    Dim hIcon As IntPtr = MyBitmap.GetHicon
+    ImageToIcon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), Icon)
+    Try
+      DestroyIcon(hIcon)
+    Catch ex As DllNotFoundException ' no user32 under Mono: the handle is left as before
+    Catch ex As EntryPointNotFoundException
+    End Try
     MyBitmap.Dispose()
   End Function
 
