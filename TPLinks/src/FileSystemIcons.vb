@@ -9,6 +9,14 @@ Public Class FileSystemIcons
 
     Private theShell32 As New Shell32()
 
+    Private Shared Function TakeIcon(ByVal hIcon As IntPtr) As Icon
+        Dim wrapped As Icon = Icon.FromHandle(hIcon)
+        Dim owned As Icon = CType(wrapped.Clone(), Icon)
+        wrapped.Dispose()
+        User32.FreeIcon(hIcon)
+        Return owned
+    End Function
+
     Public Sub GetFileIconFromFilename(ByVal filename As String, ByRef largeIcon As Icon, ByRef smallIcon As Icon, ByRef fileType As String)
         ' Only the text from the last dot is used, so "report.final.docx" gives ".docx". A
         ' name without a dot leaves all three ByRef outputs unchanged.
@@ -32,7 +40,7 @@ Public Class FileSystemIcons
                     Or Convert.ToInt32(Shell32.SHGFI_ICON)))
 
         ' Store the large icon
-        largeIcon = Icon.FromHandle(shfi.hIcon)
+        largeIcon = TakeIcon(shfi.hIcon)
 
         ' Get the small icon
         Dim shfiSmall As Shell32.SHFILEINFO = New Shell32.SHFILEINFO()
@@ -47,7 +55,7 @@ Public Class FileSystemIcons
                     Or Convert.ToInt32(Shell32.SHGFI_USEFILEATTRIBUTES)))
 
         ' Store the small icon
-        smallIcon = Icon.FromHandle(shfi.hIcon)
+        smallIcon = TakeIcon(shfi.hIcon)
         ' The type name comes only from the second call, the only one that requests
         ' SHGFI_TYPENAME.
         fileType = shfi.szTypeName
