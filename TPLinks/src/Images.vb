@@ -32,7 +32,7 @@ Public Class Images
         Dim bt() As Byte = Nothing
         Dim fs As System.IO.FileStream
         Dim br As System.IO.BinaryReader
-        fs = New System.IO.FileStream(filePath, IO.FileMode.Open)
+        fs = New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
         br = New System.IO.BinaryReader(fs)
         ' CInt limits this to Integer.MaxValue bytes; longer files throw OverflowException.
         bt = br.ReadBytes(CInt(fs.Length))
@@ -168,12 +168,12 @@ Public Class Images
     End Function
 
 
-    Private Structure SHFILEINFO
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> Private Structure SHFILEINFO
         Public hIcon As IntPtr ' : icon  
         Public iIcon As Integer ' : icoIndex  
         Public dwAttributes As Integer ' : SFGAO_ flags  
-        <MarshalAs(UnmanagedType.LPStr)> Public szDisplayName As String
-        <MarshalAs(UnmanagedType.LPStr)> Public szTypeName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
 
         ''' <summary>
         ''' A VB structure can't declare a parameterless Sub New. The unused Boolean only gives
@@ -239,9 +239,13 @@ Public Class Images
         Dim fs As IO.FileStream
         Dim br As IO.BinaryWriter
         fs = New IO.FileStream(fileName, IO.FileMode.CreateNew)
-        br = New IO.BinaryWriter(fs)
-        br.Write(bt)
-        br.Close()
+        Try
+            br = New IO.BinaryWriter(fs)
+            br.Write(bt)
+            br.Close()
+        Finally
+            fs.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' IconSize is added to the flags. Icon Or UseFileAttributes is &amp;H110, and SmallIcon
@@ -256,7 +260,8 @@ Public Class Images
         uFlags = SHGFI.Icon Or SHGFI.UseFileAttributes
         uFlags += IconSize
         SHGetFileInfo(Path, 256, shinfo, cbFileInfo, uFlags)
-        icon = icon.FromHandle(shinfo.hIcon)
+        icon = CType(icon.FromHandle(shinfo.hIcon).Clone(), Icon)
+        User32.FreeIcon(shinfo.hIcon)
         ' An empty SaveIconPath skips saving. FileMode.Create overwrites an existing file.
         If SaveIconPath <> "" Then
             Dim fs As New FileStream(SaveIconPath, FileMode.Create)
@@ -267,13 +272,14 @@ Public Class Images
     End Function
 
     ''' <summary>
-    ''' The Icon doesn't own the handle from GetHicon. Disposing the Icon leaves that handle;
-    ''' only DestroyIcon frees it.
+    ''' The Icon doesn't own the handle from GetHicon, so it is cloned and the handle freed.
     ''' </summary>
     Public Shared Function ImageToIcon(ByVal SourceImage As Image) As Icon
         Dim bmp As New Bitmap(SourceImage)
         Dim tempIcon As Icon
-        tempIcon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+        Dim hIcon As IntPtr = bmp.GetHicon
+        tempIcon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), Icon)
+        User32.FreeIcon(hIcon)
         bmp.Dispose()
         Return tempIcon
     End Function
