@@ -51,6 +51,10 @@ Public Class ApplicationOptions
         _BackColorAsBackColor = CBool([Global].applicationSettings.DefaultItem("TASK_BACKCOLOR_FIRST", True))
     End Sub
 
+    Private Sub ApplicationOptions_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
+    End Sub
+
     Private Sub SetValue()
 
         [Global].applicationSettings.Item("OPEN_LAST_DATABASE_ON_STARTUP") = chkDatabaseOpenOnStartup.Checked

@@ -23,6 +23,13 @@ Public Class DocumentEditor
         End If
     End Sub
 
+    Private Sub DocumentEditor_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler CategoryManager.CategoriesUpdated, AddressOf Me.CategoriesUpdatedHandler
+        RemoveHandler DocumentManager.DocumentDeleted, AddressOf Me.DocumentDeletedHandler
+        RemoveHandler OptionsManager.LookAndFeelChanged, AddressOf LookAndFeelChangedHandler
+        RemoveHandler DataManager.DatabaseChanged, AddressOf DatabaseChangedHandler
+    End Sub
+
     Private Sub DatabaseChangedHandler(ByVal databaseName As String, ByVal opened As Boolean)
         ' The category list is rebuilt only when a named database is opened, not when one closes.
         If opened AndAlso Not databaseName Is Nothing Then
