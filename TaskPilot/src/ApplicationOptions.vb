@@ -51,6 +51,10 @@ Public Class ApplicationOptions
         _BackColorAsBackColor = CBool([Global].applicationSettings.DefaultItem("TASK_BACKCOLOR_FIRST", True))
     End Sub
 
+    Private Sub ApplicationOptions_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler OptionsManager.OptionsChanged, AddressOf OptionsChangedHandler
+    End Sub
+
     Private Sub SetValue()
 
         [Global].applicationSettings.Item("OPEN_LAST_DATABASE_ON_STARTUP") = chkDatabaseOpenOnStartup.Checked
@@ -112,9 +116,9 @@ Public Class ApplicationOptions
         _LookAndFeel = cboLookAndFeel.SelectedIndex
 
         If [Global].applicationSettings.DefaultItem("TASK_BACKCOLOR_FIRST", True) = True Then
-            [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = False
-        Else
             [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = True
+        Else
+            [Global].applicationSettings.Item("TASK_BACKCOLOR_FIRST") = False
         End If
 
         [Global].applicationSettings.Item("SHOW_FOLDER_TASK_COUNT") = chkDisplayTaskCount.Checked
@@ -226,7 +230,7 @@ Public Class ApplicationOptions
                 ' The Run key is created when absent and then reopened for writing. blnRes is true
                 ' only when a writable key was obtained.
                 If regWindowsStartup Is Nothing Then
-                    regLocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+                    regLocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
                     regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 
                     If regWindowsStartup IsNot Nothing Then
@@ -249,6 +253,7 @@ Public Class ApplicationOptions
                         chkStartup.Checked = True
                     End If
                 End If
+                If regWindowsStartup IsNot Nothing Then regWindowsStartup.Close()
 
 
             Catch ex As Exception
@@ -321,6 +326,7 @@ Public Class ApplicationOptions
             regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 
             regWindowsStartup.SetValue("TaskPilot", [Global].appInfo.CurrentApplicationPath)
+            regWindowsStartup.Close()
 
 
         Catch ex As Exception
@@ -335,7 +341,8 @@ Public Class ApplicationOptions
 
             regLocalMachine = Microsoft.Win32.Registry.CurrentUser
             regWindowsStartup = regLocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
-            regWindowsStartup.DeleteValue("TaskPilot")
+            regWindowsStartup.DeleteValue("TaskPilot", False)
+            regWindowsStartup.Close()
 
 
         Catch ex As Exception
