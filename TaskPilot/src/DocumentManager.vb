@@ -108,12 +108,12 @@ Public Class DocumentManager
                     .IsNew = True
                 End With
                 Using dce As New DocumentEditorForm(currentDocument)
-                ' Nothing is saved unless the editor returns OK; cancelling discards the document.
-                If dce.ShowDialog(parentForm) = Windows.Forms.DialogResult.OK Then
-                    currentDocument.IsNew = False
-                    DB4.Instance().Save(currentDocument)
-                    Return currentDocument
-                End If
+                    ' Nothing is saved unless the editor returns OK; cancelling discards the document.
+                    If dce.ShowDialog(parentForm) = Windows.Forms.DialogResult.OK Then
+                        currentDocument.IsNew = False
+                        DB4.Instance().Save(currentDocument)
+                        Return currentDocument
+                    End If
                 End Using
 
             End If
@@ -174,11 +174,10 @@ Public Class DocumentManager
         Try
             Dim buf() As Byte
             Using s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim br As New System.IO.BinaryReader(s)
-            ' The whole file is read into memory. The Long length is converted to Integer, so
-            ' files of 2 GB or more fail here.
-            buf = br.ReadBytes(s.Length)
-            s.Close()
+                Dim br As New System.IO.BinaryReader(s)
+                ' The whole file is read into memory. The Long length is converted to Integer, so
+                ' files of 2 GB or more fail here.
+                buf = br.ReadBytes(s.Length)
             End Using
             With currentDocument
                 .FileCreated = damFile.CreationTime
@@ -218,9 +217,8 @@ Public Class DocumentManager
 
             Dim buf() As Byte
             Using s As New System.IO.FileStream(filePath, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim br As New System.IO.BinaryReader(s)
-            buf = br.ReadBytes(s.Length)
-            s.Close()
+                Dim br As New System.IO.BinaryReader(s)
+                buf = br.ReadBytes(s.Length)
             End Using
             Dim currentDocument As New Document()
             With currentDocument

@@ -61,7 +61,6 @@ Public Class Helper
             ' while writing.
             Using fileStream As New FileStream(path, FileMode.Create, FileAccess.Write, FileShare.None)
                 binaryFormatter.Serialize(fileStream, objectToSave)
-                fileStream.Close()
             End Using
         Catch
             Throw
@@ -77,7 +76,6 @@ Public Class Helper
             Using fileStream As New FileStream(path, FileMode.Open, FileAccess.Read)
                 Dim objectToSerialize As Object
                 objectToSerialize = binaryFormatter.Deserialize(fileStream)
-                fileStream.Close()
                 Return objectToSerialize
             End Using
         Catch ex As Exception
