@@ -1712,6 +1712,7 @@ Partial Public Class ProjectTree
             TextSize = e.Graphics.MeasureString(Text, TextFont)
             e.Graphics.DrawString(CountText, TextFont, New SolidBrush(Options.SHOW_FOLDER_TASK_COUNT_COLOR), New RectangleF(e.Bounds.X + 4 + TextSize.Width, e.Bounds.Y, Math.Max(0, e.Bounds.Width - 4 - TextSize.Width), e.Bounds.Height), Format)
         End If
+        If Style <> FontStyle.Regular Then TextFont.Dispose()
 
         e.Handled = True
     End Sub

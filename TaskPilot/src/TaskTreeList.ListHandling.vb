@@ -2211,6 +2211,23 @@ Partial Public Class TaskTreeList
 #Region " Row style "
 
     ''' <summary>
+    ''' The list's font in each style the rows ask for, made once for the font shown: a font made
+    ''' for every row on every paint was left to the finalizer, whose freeing of it on its own
+    ''' thread crashed Mono's drawing library while this thread drew.
+    ''' </summary>
+    Private _StyledFonts As New Dictionary(Of FontStyle, Font)
+    Private _StyledFontsOf As Font
+
+    Private Function StyledFont(ByVal style As FontStyle) As Font
+        If _StyledFontsOf IsNot treeList1.Font Then
+            _StyledFonts.Clear()
+            _StyledFontsOf = treeList1.Font
+        End If
+        If Not _StyledFonts.ContainsKey(style) Then _StyledFonts(style) = New Font(treeList1.Font, style)
+        Return _StyledFonts(style)
+    End Function
+
+    ''' <summary>
     ''' Each row shows its task's formatting; completed tasks are struck out or greyed and
     ''' overdue ones red, as the options say.
     ''' </summary>
@@ -2222,7 +2239,7 @@ Partial Public Class TaskTreeList
         If t.Italic Then style = style Or FontStyle.Italic
         Dim mgr As TaskManager = TaskManager.Instance
         If t.Checked AndAlso mgr.LineOutChecked Then style = style Or FontStyle.Strikeout
-        If style <> FontStyle.Regular Then e.Appearance.Font = New Font(treeList1.Font, style)
+        If style <> FontStyle.Regular Then e.Appearance.Font = StyledFont(style)
         If t.BackColorValue <> 0 Then e.Appearance.BackColor = Color.FromArgb(t.BackColorValue)
         If t.Checked AndAlso mgr.GrayChecked Then
             e.Appearance.ForeColor = SystemColors.GrayText

@@ -60,7 +60,7 @@ namespace DevExpress.XtraBars {
 			strip.Items.Clear();
 			foreach(LinkPersistInfo info in this) {
 				if(info.Item == null) continue;
-				if(info.BeginGroup && strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator());
+				if(info.BeginGroup && strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator { Font = strip.Font });
 				strip.Items.Add(info.Item.CreateLink(strip, info));
 			}
 		}
@@ -124,8 +124,14 @@ namespace DevExpress.XtraBars {
 		protected IList<ToolStripItem> Links { get { return links; } }
 		protected static bool IsMenu(ToolStrip owner) { return owner is ToolStripDropDown || owner is MenuStrip; }
 
+		/// <summary>
+		/// Makes the link, with its strip's font: Mono's ToolStripItem makes a new font on each read
+		/// of a Font never set, and such fonts, freed by the finalizer while this thread draws, crashed
+		/// the drawing library.
+		/// </summary>
 		internal ToolStripItem CreateLink(ToolStrip owner, LinkPersistInfo info) {
 			ToolStripItem t = CreateItem(owner, info);
+			t.Font = owner.Font;
 			t.Tag = info;
 			links.Add(t);
 			t.Disposed += delegate { links.Remove(t); };
@@ -341,6 +347,7 @@ namespace DevExpress.XtraBars {
 					int index = i;
 					ToolStripItem t = IsMenu(o) ? (ToolStripItem)new ToolStripMenuItem(Strings[i]) : new ToolStripButton(Strings[i]);
 					t.Enabled = Enabled;
+					t.Font = o.Font;
 					t.Click += delegate { if(ListItemClick != null) ListItemClick(this, new ListItemClickEventArgs(index)); };
 					o.Items.Insert(at + 1 + i, t);
 					made.Add(t);
