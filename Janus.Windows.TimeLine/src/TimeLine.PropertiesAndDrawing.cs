@@ -801,7 +801,7 @@ namespace Janus.Windows.TimeLine
 
             if (item.Selected)
             {
-                if (!this.ContainsFocus && hideSelection != HideSelection.NoHighlight)
+                if (!this.ContainsFocus)
                 {
                     if (this.hideSelection == HideSelection.HighlightInactive)
                         format_style = format_style.Merge(selectedInactiveFormatStyle);
@@ -1075,6 +1075,7 @@ namespace Janus.Windows.TimeLine
 
             if (level > 0)
                 g.DrawLine(pen, clientRectangle.Left + pxIndent, top, clientRectangle.Left + pxIndent, dBottom);
+            pen.Dispose();
         }
 
         #endregion 

@@ -619,8 +619,9 @@ Partial Public Class FormCaption
         End Get
 
         Set(ByVal Value As CollapsePosition)
+            ' A repeated value changes nothing, so a second collapse keeps what the first recorded.
+            If Me._CollapsedMode = Value Then Exit Property
             Me._CollapsedMode = Value
-            ' This runs on every assignment, including one that repeats the current value.
             Me.ProcessCollapseChange()
             Me.Invalidate()
         End Set
@@ -665,8 +666,9 @@ Partial Public Class FormCaption
             Else
                 'Assigns all child nodes' current properties to new variables.
                 For Each items As ChildControl In Me._ChildControls
-                    ' Visibility must be read before Hide, because Hide sets Visible to False.
-                    items.CurrentVisibleValue = items.Control.Visible
+                    ' Visibility must be read before Hide, because Hide sets Visible to False. While
+                    ' this control is not shown, every child reads False, so each counts as visible.
+                    items.CurrentVisibleValue = items.Control.Visible OrElse Not Me.Visible
                     items.Control.Hide()
                 Next
 

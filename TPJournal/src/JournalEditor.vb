@@ -299,6 +299,11 @@ Public Class JournalEditor
 
         stopTime = GetDuration(tmr)
         If stopTime = DateTime.MinValue Then Exit Sub
+        ' A time that does not parse keeps the dialog open before any item is made or changed.
+        If Not DateTime.TryParse(cboTime.Text, StartTime) Then
+            cboTime.Focus()
+            Exit Sub
+        End If
 
         ' some validation
         If _journal Is Nothing Then
@@ -310,8 +315,8 @@ Public Class JournalEditor
         With _journal
             .Subject = txtSubject.Text.Trim
             .EntryType = cboEntryType.Text.Trim
-            ' Throws FormatException if the time text does not parse. Only its hour and minute are
-            ' kept, the date comes from dtStart, and seconds are zeroed.
+            ' The time text was checked above. Only its hour and minute are kept, the date comes
+            ' from dtStart, and seconds are zeroed.
             StartTime = DateTime.Parse(cboTime.Text)
             .StartTime = New DateTime(dtStart.DateTime.Year, dtStart.DateTime.Month, dtStart.DateTime.Day, StartTime.Hour, StartTime.Minute, 0)
             ' The span was measured from dtStart.DateTime; the stop follows the start built above.

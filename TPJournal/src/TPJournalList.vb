@@ -136,7 +136,7 @@ Public Class TPJournalList
     End Property
 
     Public Sub LoadPlugin(ByVal mainApplication As IMainApplication, ByVal pluginFolderPath As String, ByVal data As ITaskPilotData, ByVal lookAndFeel As TaskLookAndFeel, ByVal OutlookManager As IOutlookManager) Implements ITaskPilotPlugin.LoadPlugin
-        _PluginData = mainApplication
+        _PluginData = data
         _MainApplication = mainApplication
     End Sub
 

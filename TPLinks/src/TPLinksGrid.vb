@@ -129,20 +129,23 @@ Public Class TPLinksGrid
             Else
                 Dim link As LinkItem = viewMain.GetRow(viewMain.FocusedRowHandle)
 
-                Select Case link.LinkType
-                    Case eLinkType.Internet '0
-                        popupEdit.DropDownControl = Me.containerLink
-                        btnEditLink.DropDownControl = Me.containerLink
-                        Me.txtDescription.Text = link.Description
-                        Me.editURL.Text = link.Name
-                        containerLink.Tag = link
-                    Case eLinkType.File, eLinkType.Folder '1, 10
-                        popupEdit.DropDownControl = Me.containerLinkFile
-                        btnEditLink.DropDownControl = Me.containerLinkFile
-                        Me.txtDescriptionFile.Text = link.Description
-                        Me.editFile.Text = link.Name
-                        containerLinkFile.Tag = link
-                End Select
+                ' A group row has no link, and leaves the edit boxes as they are.
+                If link IsNot Nothing Then
+                    Select Case link.LinkType
+                        Case eLinkType.Internet '0
+                            popupEdit.DropDownControl = Me.containerLink
+                            btnEditLink.DropDownControl = Me.containerLink
+                            Me.txtDescription.Text = link.Description
+                            Me.editURL.Text = link.Name
+                            containerLink.Tag = link
+                        Case eLinkType.File, eLinkType.Folder '1, 10
+                            popupEdit.DropDownControl = Me.containerLinkFile
+                            btnEditLink.DropDownControl = Me.containerLinkFile
+                            Me.txtDescriptionFile.Text = link.Description
+                            Me.editFile.Text = link.Name
+                            containerLinkFile.Tag = link
+                    End Select
+                End If
                 Dim mylink As QUAVELOR.TaskPilotPlugin.ILink
                 mylink = CurrentLink()
                 If mylink Is Nothing Then
@@ -913,13 +916,13 @@ Public Class TPLinksGrid
     End Sub
 
     ''' <summary>
-    ''' _PluginData and _MainApplication both come from mainApplication. The drag-and-drop info
-    ''' panel is shown only on this path.
+    ''' _PluginData comes from data and _MainApplication from mainApplication. The drag-and-drop
+    ''' info panel is shown only on this path.
     ''' </summary>
     Public Sub LoadPlugin(ByVal mainApplication As QUAVELOR.TaskPilotPlugin.IMainApplication, ByVal pluginFolderPath As String, ByVal data As QUAVELOR.TaskPilotPlugin.ITaskPilotData, ByVal lookAndFeel As QUAVELOR.TaskPilotPlugin.TaskLookAndFeel, ByVal OutlookManager As QUAVELOR.TaskPilotPlugin.IOutlookManager) Implements QUAVELOR.TaskPilotPlugin.ITaskPilotPlugin.LoadPlugin
 
         _OutlookManager = OutlookManager
-        _PluginData = mainApplication
+        _PluginData = data
         _MainApplication = mainApplication
         pnlInfo.Visible = True
         If mainApplication IsNot Nothing Then

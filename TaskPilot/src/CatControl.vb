@@ -43,7 +43,7 @@ Public Class CatControl
         End Get
         Set(ByVal value As Boolean)
             _IconButtonVisible = value
-            txtCategory.Properties.Buttons(1).Visible = value
+            txtCategory.Properties.Buttons(BTN_ICON).Visible = value
         End Set
     End Property
     Public Sub SetFocus()

@@ -456,13 +456,15 @@ Public Class AppDB4
         _DBPath = [Global].appInfo.Path & "TaskPilot.tpa"
         db = Db4o.OpenFile(_DBPath)
         _Closed = False
+      Catch ex As IO.IOException
+        ' A locked or unreadable file is kept as it is, and the store stays closed.
       Catch ex As Exception
         ' couldn't open file.  It could be due to the version mismatch 
         ' since db4o is still in beta.  so delete old file
         If IO.File.Exists(_DBPath) Then
-          ' After a failed open, the existing file is deleted and a new empty one is created, so
-          ' every stored object is lost. If no file existed, there is no retry and the store stays
-          ' closed.
+          ' A file that is not a store of this version is deleted and a new empty one is created,
+          ' so every object stored in it is lost. If no file existed, there is no retry and the
+          ' store stays closed.
           Try
             IO.File.Delete(_DBPath)
           Catch ex2 As Exception

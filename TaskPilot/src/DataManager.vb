@@ -151,6 +151,7 @@ Public Class DataManager
             If frm.ShowDialog(parentForm) <> Windows.Forms.DialogResult.OK Then
                 frm.Close()
                 frm.Dispose()
+                GlobalVariables.CancelReminderPopup = False
                 Return ' ** User clicked cancel
             End If
             frm.Close()
@@ -471,10 +472,17 @@ Public Class DataManager
             Try
                 File.Copy(GlobalVariables.DBPath, newfn, True)
             Catch ex As Exception
-                ' do nothing for now
+                ' A file already at newfn is not the copy, so it is not opened below.
+                newfn = Nothing
             End Try
 
             If Not File.Exists(newfn) Then
+                ' The current database is opened again, with its settings, and the views load its
+                ' objects anew, so the work goes on in it.
+                DB4.Instance.Open(GlobalVariables.DBPath)
+                GlobalVariables.DBSettings = DB4.Instance.GetDatabaseSettings
+                ResetStructure()
+                RaiseEvent DatabaseChanged(GlobalVariables.DBName, True)
                 CType(parentForm, BaseForm).ShowMessageDialog("Unable to Save Database to another location.", "Save As Error", MessageBoxIcon.Warning, MessageBoxButtons.OK, False, False, False, Nothing, False)
                 GlobalVariables.CancelReminderPopup = False
                 Return
@@ -741,7 +749,8 @@ Public Class DataManager
                     End If
                     File.Copy(GlobalVariables.DBPath, newfn)
                 Catch ex As Exception
-                    ' do nothing for now
+                    ' A file left at newfn is not the copy, so the failure is told below.
+                    newfn = Nothing
                 End Try
 
                 ' The file was closed only to be copied: it is opened again, with its settings, and

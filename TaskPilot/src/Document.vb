@@ -705,7 +705,10 @@ Public Class Document
 
             End If
 
-        Catch
+        Catch ex As System.Exception
+
+            MessageBox.Show(ex.Message, "Error Saving File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+
         End Try
 
 

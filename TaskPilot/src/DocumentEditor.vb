@@ -849,8 +849,10 @@ Public Class DocumentEditor
                 Dim filenames() As String = e.Data.GetData(DataFormats.FileDrop)
                 For Each filename As String In filenames
                     ' Each dropped file is stored at once under _BaseItem, using its file name as
-                    ' the title.
-                    DocumentManager.Instance().SaveDocument(filename, _BaseItem, Nothing, Me.FindForm(), System.IO.Path.GetFileName(filename), True)
+                    ' the title. Under a new base item it is not stored yet: it joins the list, and
+                    ' Saved stores it along with its owner, as an added document is.
+                    Dim doc As Document = DocumentManager.Instance().SaveDocument(filename, _BaseItem, Nothing, Me.FindForm(), System.IO.Path.GetFileName(filename), True)
+                    If Not doc Is Nothing AndAlso doc.IsNew Then _Docs.Add(doc)
                     docsAdded = True
                 Next
             End If
@@ -864,8 +866,8 @@ Public Class DocumentEditor
             End If
         End If
         If docsAdded Then
-            ' Dropped items are stored by the managers and not added to _Docs, so the list is
-            ' reloaded.
+            ' Dropped items are stored by the managers, and only those of a new base item are
+            ' added to _Docs, so the list is reloaded.
             Me.FillDocuments()
         End If
     End Sub

@@ -324,36 +324,35 @@ Public Class OutlookManager
     End Function
     Public Function GetSelectedOutlookItems(ByRef OutlookItemTypeValue As OutlookItemType) As System.Collections.ArrayList Implements QUAVELOR.TaskPilotPlugin.IOutlookManager.GetSelectedOutlookItems
         Dim arr As New ArrayList()
-        ' The cast for each selected item follows the current folder's default type, not the
-        ' item's own type. A selected item of another type throws, and nothing here catches it.
-        ' For other folder types the list comes back empty and OutlookItemTypeValue is left
-        ' unchanged.
+        ' Only selected items of the current folder's default type are taken; an item of another
+        ' type, such as a meeting request in a mail folder, is left out. For other folder types
+        ' the list comes back empty and OutlookItemTypeValue is left unchanged.
         Select Case OutlookApp.ActiveExplorer.CurrentFolder.DefaultItemType
             Case OlItemType.olAppointmentItem
-                For Each item As AppointmentItem In OutlookApp.ActiveExplorer.Selection
-                    arr.Add(item)
+                For Each item As Object In OutlookApp.ActiveExplorer.Selection
+                    If TypeOf item Is AppointmentItem Then arr.Add(item)
                 Next
                 OutlookItemTypeValue = OutlookItemType.AppointmentItem
             Case OlItemType.olMailItem
-                For Each item As MailItem In OutlookApp.ActiveExplorer.Selection
-                    arr.Add(item)
+                For Each item As Object In OutlookApp.ActiveExplorer.Selection
+                    If TypeOf item Is MailItem Then arr.Add(item)
                 Next
                 OutlookItemTypeValue = OutlookItemType.MailItem
             Case OlItemType.olTaskItem
-                For Each item As TaskItem In OutlookApp.ActiveExplorer.Selection
-                    arr.Add(item)
+                For Each item As Object In OutlookApp.ActiveExplorer.Selection
+                    If TypeOf item Is TaskItem Then arr.Add(item)
                 Next
 
                 OutlookItemTypeValue = OutlookItemType.TaskItem
             Case OlItemType.olContactItem
-                For Each item As ContactItem In OutlookApp.ActiveExplorer.Selection
-                    arr.Add(item)
+                For Each item As Object In OutlookApp.ActiveExplorer.Selection
+                    If TypeOf item Is ContactItem Then arr.Add(item)
 
                 Next
                 OutlookItemTypeValue = OutlookItemType.ContactItem
             Case OlItemType.olJournalItem
-                For Each item As JournalItem In OutlookApp.ActiveExplorer.Selection
-                    arr.Add(item)
+                For Each item As Object In OutlookApp.ActiveExplorer.Selection
+                    If TypeOf item Is JournalItem Then arr.Add(item)
 
                 Next
 

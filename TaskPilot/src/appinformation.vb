@@ -127,7 +127,7 @@ Public Class AppInformation
                 Dim vString As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
                 Dim stringArray() As String = (vString.Split("."))
                 Dim versionLabel As String = stringArray(0) & "." & stringArray(1)
-                Return Decimal.Parse(versionLabel)
+                Return Decimal.Parse(versionLabel, Globalization.CultureInfo.InvariantCulture)
             Catch ex As Exception
 
             End Try
@@ -154,7 +154,7 @@ Public Class AppInformation
         Get
             Dim vString As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
             Dim stringArray() As String = (vString.Split("."))
-            Return Convert.ToInt32(Decimal.Parse(stringArray(2)))
+            Return Convert.ToInt32(Decimal.Parse(stringArray(3)))
         End Get
     End Property
 
@@ -162,7 +162,7 @@ Public Class AppInformation
         Get
             Dim vString As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
             Dim stringArray() As String = (vString.Split("."))
-            Return Convert.ToInt32(Decimal.Parse(stringArray(3)))
+            Return Convert.ToInt32(Decimal.Parse(stringArray(2)))
         End Get
     End Property
 

@@ -5,7 +5,7 @@ Namespace TaskPilotTextMessaging
 ''' XmlSerializer fills these public fields from elements in this namespace; elements in another
 ''' namespace are ignored.
 ''' </summary>
-<XmlTypeAttribute(Namespace:="http://www.tasks.example/TaskPilotWS/TextMessaging")> _
+<XmlTypeAttribute(Namespace:="http://www.taskservice.example/TaskPilotWS/TextMessaging")> _
 Public Class SMSResults
     Public ErrorMessage As String
     Public SignOnResults As SMSSignOnResults
