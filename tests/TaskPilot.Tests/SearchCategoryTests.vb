@@ -250,6 +250,7 @@ Public Class SearchCategoryTests
     <Test()> _
     Public Sub Job55_AddRenameDeleteAndReorderCategories()
         Dim updated As New ArrayList
+        Dim iconShown As Boolean = True
         Dim listener As CategoryManager.CategoriesUpdatedEventHandler = Sub(catType As eCategoryType) updated.Add(catType)
         AddHandler CategoryManager.CategoriesUpdated, listener
         Try
@@ -259,6 +260,9 @@ Public Class SearchCategoryTests
                                                    d.txtAdd.Text = "Errands"
                                                    GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(d.txtAdd, New Object() {New KeyPressEventArgs(ChrW(13))})
                                                    Dim home As CatControl = Row(d, "Home")
+                                                   home.IconButtonVisible = False
+                                                   iconShown = home.txtCategory.Properties.Buttons(0).Visible
+                                                   home.IconButtonVisible = True
                                                    ClickRowButton(home, "edit")
                                                    home.txtCategory.Text = "House"
                                                    ClickRowButton(home, "save")
@@ -275,6 +279,7 @@ Public Class SearchCategoryTests
         Finally
             RemoveHandler CategoryManager.CategoriesUpdated, listener
         End Try
+        Assert.IsFalse(iconShown, "IconButtonVisible False left the icon button shown")
         Assert.AreEqual(1, updated.Count)
         Assert.AreEqual(eCategoryType.Category, updated(0))
         ' The sort mode is stored with the list's definition.

@@ -628,6 +628,15 @@ Public Class ToolsAndHelpTests
     ''' service.
     ''' </summary>
     <Test()> _
+    Public Sub TextMessagingResultsAreReadInTheServicesNamespace()
+        ' The reply's elements are in the one namespace of the service, which its result enums carry.
+        Dim reply As String = "<SMSResults xmlns:s=""http://www.taskservice.example/TaskPilotWS/TextMessaging""><s:ResponseCode>3</s:ResponseCode><s:SendMessageResults>MessageSentAsRegisteredUser</s:SendMessageResults></SMSResults>"
+        Dim results As TaskPilot.TaskPilotTextMessaging.SMSResults = CType(New Xml.Serialization.XmlSerializer(GetType(TaskPilot.TaskPilotTextMessaging.SMSResults)).Deserialize(New StringReader(reply)), TaskPilot.TaskPilotTextMessaging.SMSResults)
+        Assert.AreEqual(3, results.ResponseCode)
+        Assert.AreEqual(TaskPilot.TaskPilotTextMessaging.SMSSendTextMessageResults.MessageSentAsRegisteredUser, results.SendMessageResults)
+    End Sub
+
+    <Test()> _
     Public Sub FeedbackAndErrorReportsReachTheServiceAndAreKept()
         Dim port As Integer = StartLocalService()
         [Global].applicationSettings.Item("SUPPORT_SERVICE_URL") = "http://localhost:" & port & "/TaskPilotWS/taskpilot.asmx"
