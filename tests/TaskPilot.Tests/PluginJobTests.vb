@@ -191,6 +191,14 @@ Public Class PluginJobTests
         Return CType(Member(_Journal, "timeLine1"), Janus.Windows.TimeLine.TimeLine)
     End Function
 
+    Private Shared Function Snapshot(ByVal c As System.Windows.Forms.Control) As String
+        Using b As New System.Drawing.Bitmap(c.Width, c.Height), s As New IO.MemoryStream
+            c.DrawToBitmap(b, New System.Drawing.Rectangle(0, 0, c.Width, c.Height))
+            b.Save(s, System.Drawing.Imaging.ImageFormat.Png)
+            Return Convert.ToBase64String(s.ToArray())
+        End Using
+    End Function
+
     Private Function OpenJournalEditor() As TPJournal.JournalEditor
         For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
             If TypeOf f Is TPJournal.JournalEditor AndAlso f.Visible Then Return CType(f, TPJournal.JournalEditor)
@@ -258,23 +266,36 @@ Public Class PluginJobTests
         CType(Member(editor, "txtDescription"), System.Windows.Forms.Control).Text = "Seedlings on Friday"
         CType(Member(editor, "cboEntryType"), System.Windows.Forms.Control).Text = "Meeting"
         CType(Member(editor, "dtStart"), DevExpress.XtraEditors.DateEdit).DateTime = New Date(2026, 3, 2)
-        CType(Member(editor, "cboTime"), System.Windows.Forms.Control).Text = New Date(2026, 3, 2, 9, 30, 0).ToShortTimeString()
         CType(Member(editor, "cboDuration"), System.Windows.Forms.Control).Text = "2 hrs"
+        ' A time that does not parse keeps the editor open and adds nothing; put right, OK adds it.
+        Dim time As System.Windows.Forms.Control = CType(Member(editor, "cboTime"), System.Windows.Forms.Control)
+        time.Text = "abc"
+        CType(Member(editor, "cmdOK"), System.Windows.Forms.Button).PerformClick()
+        Assert.IsTrue(editor.Visible)
+        Assert.AreEqual(0, TimeLine().Items.Count)
+        time.Text = New Date(2026, 3, 2, 9, 30, 0).ToShortTimeString()
         CType(Member(editor, "cmdOK"), System.Windows.Forms.Button).PerformClick()
         Assert.IsFalse(editor.Visible)
         Assert.AreEqual(1, TimeLine().Items.Count)
 
-        ' A double click on the entry opens the editor on it.
-        Invoke(_Journal, "EditJournalItem", TimeLine().Items(0).DataRow)
+        ' A double click on the entry opens the editor on it; a bad time changes nothing of it.
+        Dim entry As TPJournal.JournalItem = CType(TimeLine().Items(0).DataRow, TPJournal.JournalItem)
+        Invoke(_Journal, "EditJournalItem", entry)
         editor = OpenJournalEditor()
         Assert.AreEqual("Called the nursery", CType(Member(editor, "txtSubject"), System.Windows.Forms.Control).Text)
         CType(Member(editor, "txtSubject"), System.Windows.Forms.Control).Text = "Called the nursery back"
+        time = CType(Member(editor, "cboTime"), System.Windows.Forms.Control)
+        Dim shown As String = time.Text
+        time.Text = "abc"
+        CType(Member(editor, "cmdOK"), System.Windows.Forms.Button).PerformClick()
+        Assert.AreEqual("Called the nursery", entry.Subject)
+        time.Text = shown
         CType(Member(editor, "cmdOK"), System.Windows.Forms.Button).PerformClick()
 
         Reopen()
         Dim entries() As Object = Stored(GetType(TPJournal.JournalItem), folder.UID)
         Assert.AreEqual(1, entries.Length)
-        Dim entry As TPJournal.JournalItem = CType(entries(0), TPJournal.JournalItem)
+        entry = CType(entries(0), TPJournal.JournalItem)
         Assert.AreEqual("Called the nursery back", entry.Subject)
         Assert.AreEqual("Green Ltd", entry.Company)
         Assert.AreEqual("Seedlings on Friday", entry.Notes)
@@ -313,6 +334,11 @@ Public Class PluginJobTests
         Click(_Journal, "btmMoveFirst")
         Dim item As Janus.Windows.TimeLine.TimeLineItem = tl.CurrentItem
         Assert.AreEqual(early.UID, CType(item.DataRow, TPJournal.JournalItem).UID)
+        ' With NoHighlight the timeline, without focus, draws its selected entry as an unselected one.
+        tl.HideSelection = Janus.Windows.TimeLine.HideSelection.NoHighlight
+        Dim selected As String = Snapshot(tl)
+        tl.CurrentItem = Nothing
+        Assert.IsTrue(selected = Snapshot(tl), "the selected entry was highlighted")
 
 
         ' Delete removes the entry chosen on the timeline.
@@ -429,6 +455,12 @@ Public Class PluginJobTests
         Dim copied() As String = CType(System.Windows.Forms.Clipboard.GetDataObject().GetData(System.Windows.Forms.DataFormats.FileDrop), String())
         Assert.AreEqual(New String() {planB}, copied)
 
+        ' Grouped by Type, a focused group row holds no link: there is nothing to edit or delete.
+        CType(Member(_Links, "colLinkType"), DevExpress.XtraGrid.Columns.GridColumn).GroupIndex = 0
+        view.FocusedRowHandle = view.GetVisibleRowHandle(0)
+        Assert.IsTrue(view.IsGroupRow(view.FocusedRowHandle))
+        Assert.IsFalse(CType(Member(_Links, "btnDelete"), DevExpress.XtraBars.BarItem).Enabled)
+
         Reopen()
         Dim link As TPLinks.LinkItem = CType(Stored(GetType(TPLinks.LinkItem), folder.UID)(0), TPLinks.LinkItem)
         Assert.AreEqual(planB, link.Name)
@@ -441,6 +473,56 @@ Public Class PluginJobTests
         Reopen()
         Assert.AreEqual(0, Stored(GetType(TPLinks.LinkItem), folder.UID).Length)
         Host.GetItem(_Links, "SHOW_PREVIEW") = preview
+    End Sub
+
+    ''' <summary>
+    ''' The plug-ins read their entries and links through the data service they are given, which
+    ''' need not be their host.
+    ''' </summary>
+    <Test()> _
+    Public Sub PluginsReadThroughTheDataServiceTheyAreGiven()
+        Dim folder As Global.TaskPilot.Project = NewFolder("Garden")
+        SaveJournal("Dug the beds", New Date(2026, 3, 2, 9, 0, 0), folder.UID)
+        SaveLink(IO.Path.Combine(_Folder, "plan.txt"), folder.UID)
+        Dim journal As New TPJournal.TPJournalList
+        Dim links As New TPLinks.TPLinksGrid
+        Try
+            journal.LoadPlugin(Nothing, _Folder, Global.TaskPilot.DB4.Instance, Nothing, Nothing)
+            links.LoadPlugin(Nothing, _Folder, Global.TaskPilot.DB4.Instance, Nothing, Nothing)
+            journal.FolderChanged(folder)
+            links.FolderChanged(folder)
+            Assert.AreEqual(1, journal.ItemCount)
+            Assert.AreEqual(1, links.ItemCount)
+        Finally
+            journal.Dispose()
+            links.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The caption of the journal editor shows its children again on Expanded, also after it was
+    ''' collapsed before it was shown, or twice.
+    ''' </summary>
+    <Test()> _
+    Public Sub CaptionShowsItsChildrenAgainWhenExpanded()
+        Dim form As New System.Windows.Forms.Form
+        Dim caption As New TPJournal.FormCaption
+        Dim child As New System.Windows.Forms.Label
+        caption.Dock = System.Windows.Forms.DockStyle.Top
+        caption.Controls.Add(child)
+        form.Controls.Add(caption)
+        Try
+            caption.CollapsedMode = Global.TaskPilot.CollapsePosition.Collapsed
+            caption.CollapsedMode = Global.TaskPilot.CollapsePosition.Expanded
+            form.Show()
+            Assert.IsTrue(child.Visible, "collapsed before it was shown")
+            caption.CollapsedMode = Global.TaskPilot.CollapsePosition.Collapsed
+            caption.CollapsedMode = Global.TaskPilot.CollapsePosition.Collapsed
+            caption.CollapsedMode = Global.TaskPilot.CollapsePosition.Expanded
+            Assert.IsTrue(child.Visible, "collapsed twice")
+        Finally
+            form.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
