@@ -51,7 +51,7 @@ Public Class AttachmentOutlookTests
     ''' <summary>
     ''' The Outlook file: a store with an Inbox (shown, its mail selected) and a Tasks folder.
     ''' </summary>
-    Private Function WriteOutlook(ByVal mail As XElement, ByVal task As XElement) As String
+    Private Function WriteOutlook(ByVal mail As Object, ByVal task As XElement) As String
         Dim path As String = IO.Path.Combine(IO.Path.Combine(IO.Path.Combine(_Folder, "config"), "Outlook"), "Outlook.xml")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
         Dim doc As New XDocument(New XElement("Outlook", _
@@ -90,16 +90,26 @@ Public Class AttachmentOutlookTests
         Return t
     End Function
 
+    ''' <summary>The user's drag on the attachments grid: DragEnter sets the effect, then DragDrop.</summary>
+    Private Shared Sub Drop(ByVal editor As Global.TaskPilot.DocumentEditor, ByVal data As System.Windows.Forms.DataObject)
+        Dim e As New System.Windows.Forms.DragEventArgs(data, 0, 0, 0, System.Windows.Forms.DragDropEffects.All, System.Windows.Forms.DragDropEffects.None)
+        For Each name As String In New String() {"OnDragEnter", "OnDragDrop"}
+            GetType(System.Windows.Forms.Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(editor.GridControl1, New Object() {e})
+        Next
+    End Sub
+
 #End Region
 
     ''' <summary>
     ''' Job 56: a file and an Outlook mail dropped on a task's attachments grid are stored with
-    ''' their bytes under the task.
+    ''' their bytes under the task; of the Outlook selection only the mail is taken (find 17). A
+    ''' file dropped in the editor of a new task is listed and stored with the task (find 14).
     ''' </summary>
     <Test()> _
     Public Sub DroppedFileAndMailAreStoredWithTheirBytes()
-        WriteOutlook(New XElement("Item", New XAttribute("Class", "MailItem"), New XAttribute("Selected", "true"), _
-                        New XElement("Subject", "Seeds (order)?"), New XElement("Body", "Two packets")), Nothing)
+        WriteOutlook(New XElement() {New XElement("Item", New XAttribute("Class", "MailItem"), New XAttribute("Selected", "true"), _
+                        New XElement("Subject", "Seeds (order)?"), New XElement("Body", "Two packets")), _
+                     New XElement("Item", New XAttribute("Class", "PostItem"), New XAttribute("Selected", "true"), New XElement("Subject", "Notice"))}, Nothing)
         Dim t As Global.TaskPilot.Task = NewTask("Sow beans")
         Dim file As String = IO.Path.Combine(_Folder, "plan.txt")
         Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes("row 1: beans" & vbLf & "row 2: peas")
@@ -110,17 +120,24 @@ Public Class AttachmentOutlookTests
         AddHandler editor.DocumentCountChanged, Sub(count As Integer) counts.Add(count)
         editor.LoadItem(t)
         editor.StartLoading()
-        Dim drop As MethodInfo = GetType(Global.TaskPilot.DocumentEditor).GetMethod("GridControl1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic)
         Dim files As New System.Windows.Forms.DataObject(System.Windows.Forms.DataFormats.FileDrop, New String() {file})
-        drop.Invoke(editor, New Object() {editor, New System.Windows.Forms.DragEventArgs(files, 0, 0, 0, System.Windows.Forms.DragDropEffects.Copy, System.Windows.Forms.DragDropEffects.Copy)})
-        Dim mail As New System.Windows.Forms.DataObject("RenPrivateMessages", New IO.MemoryStream(New Byte() {0}))
-        drop.Invoke(editor, New Object() {editor, New System.Windows.Forms.DragEventArgs(mail, 0, 0, 0, System.Windows.Forms.DragDropEffects.Copy, System.Windows.Forms.DragDropEffects.Copy)})
+        Drop(editor, files)
+        Drop(editor, New System.Windows.Forms.DataObject("RenPrivateMessages", New IO.MemoryStream(New Byte() {0})))
         editor.Dispose()
         Assert.AreEqual(2, counts(counts.Count - 1))
+
+        Dim fresh As New Global.TaskPilot.Task With {.Name = "Stake peas", .IsNew = True, .FolderUID = _Project.UID}
+        Dim taskEditor As New Global.TaskPilot.TaskEditor
+        taskEditor.LoadTask(fresh)
+        Drop(taskEditor.documentEditor1, files)
+        Assert.AreEqual(1, taskEditor.documentEditor1.grdDocs.RowCount)
+        taskEditor.Save()
+        taskEditor.Dispose()
 
         Reopen()
         Dim docs As Global.TaskPilot.DocumentCollection = Global.TaskPilot.DocumentManager.Instance.GetAllDocs(t.UID)
         Assert.AreEqual(2, docs.Count)
+        Assert.AreEqual(1, Global.TaskPilot.DocumentManager.Instance.GetAllDocs(fresh.UID).Count)
         Dim byName As New Dictionary(Of String, Global.TaskPilot.Document)
         For Each d As Global.TaskPilot.Document In docs
             byName(d.FileName) = d
@@ -199,6 +216,31 @@ Public Class AttachmentOutlookTests
         Global.TaskPilot.DocumentManager.Instance.DeleteDocument(stored)
         Reopen()
         Assert.AreEqual(0, Global.TaskPilot.DocumentManager.Instance.GetAllDocs(t.UID).Count)
+    End Sub
+
+    ''' <summary>
+    ''' Find 12: when the viewer of an opened attachment closes and the user agrees to update it,
+    ''' a copy still locked by the viewer is not read, and the user is told so.
+    ''' </summary>
+    <Test()> _
+    Public Sub LockedCopyOfAnEditedAttachmentIsReported()
+        Dim file As String = IO.Path.Combine(_Folder, "ties.txt")
+        IO.File.WriteAllText(file, "twine")
+        Dim doc As Global.TaskPilot.Document = Global.TaskPilot.DocumentManager.Instance.SaveDocument(file, NewTask("Tie tomatoes"), Nothing, Nothing, Nothing, True)
+        ' The copy the viewer was started on, changed since, and still held by it.
+        Dim viewer As New Process
+        viewer.StartInfo.FileName = file
+        IO.File.WriteAllText(file, "wire")
+        Dim caption As String = Nothing
+        Using answers As New DialogAnswers, held As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+            answers.AddOK()
+            answers.Add(Of System.Windows.Forms.Form)(Sub(f)
+                                                          caption = f.Text
+                                                          f.Close()
+                                                      End Sub)
+            GetType(Global.TaskPilot.Document).GetMethod("OnProcessExited", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(doc, New Object() {viewer, EventArgs.Empty})
+        End Using
+        Assert.AreEqual("Error Saving File", caption)
     End Sub
 
     ''' <summary>
