@@ -102,8 +102,8 @@ Public Class AttachmentOutlookTests
 
     ''' <summary>
     ''' Job 56: a file and an Outlook mail dropped on a task's attachments grid are stored with
-    ''' their bytes under the task; of the Outlook selection only the mail is taken (find 17). A
-    ''' file dropped in the editor of a new task is listed and stored with the task (find 14).
+    ''' their bytes under the task; of the Outlook selection only the mail is taken. A file dropped
+    ''' in the editor of a new task is listed and stored with the task.
     ''' </summary>
     <Test()> _
     Public Sub DroppedFileAndMailAreStoredWithTheirBytes()
@@ -219,7 +219,7 @@ Public Class AttachmentOutlookTests
     End Sub
 
     ''' <summary>
-    ''' Find 12: when the viewer of an opened attachment closes and the user agrees to update it,
+    ''' When the viewer of an opened attachment closes and the user agrees to update it,
     ''' a copy still locked by the viewer is not read, and the user is told so.
     ''' </summary>
     <Test()> _
