@@ -453,6 +453,34 @@ Public Class DatabaseJobTests
         OpenThroughDataManager(file)
         Assert.GreaterOrEqual([Global].appInfo.VersionMajorMinor, 2.44D, "the program's version makes every open rebuild the file")
         Assert.AreEqual(1, DB4.Instance.GetItems(GetType(CategoryListDef)).Length)
+        ' Also where the decimal separator is a comma.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Assert.AreEqual(2.44D, [Global].appInfo.VersionMajorMinor)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The program's own store (feedback items) on a file it cannot open, locked, is kept as it is,
+    ''' not replaced by an empty one.
+    ''' </summary>
+    <Test()> _
+    Public Sub TheProgramsStoreOnALockedFileIsKept()
+        Dim file As String = [Global].appInfo.Path & "TaskPilot.tpa"
+        AppDB4.Instance.Open()
+        AppDB4.Instance.Close()
+        Dim before() As Byte = System.IO.File.ReadAllBytes(file)
+        Try
+            Using New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.None)
+                AppDB4.Instance.Open()
+            End Using
+            CollectionAssert.AreEqual(before, System.IO.File.ReadAllBytes(file), "the file was replaced")
+        Finally
+            AppDB4.Instance.Open()
+        End Try
     End Sub
 
     ' ---- 4. Open Sample ----------------------------------------------------------------------
@@ -500,6 +528,12 @@ Public Class DatabaseJobTests
         Dim file As String = _Data.PathOf("Props.tpt")
         _Data.MakeDatabase(file, "Before", "Folder", "Task")
         OpenThroughDataManager(file)
+        Using answers As New DialogAnswers
+            answers.Add(Of DBProperties)(Sub(d) DialogAnswers.Press(d.cmdCancel))
+            DataManager.Instance.Properties(Nothing)
+            Assert.AreEqual(0, answers.Pending, "the properties dialog did not open")
+        End Using
+        Assert.IsFalse(GlobalVariables.CancelReminderPopup, "Cancel left the reminders held back")
 
         Dim icon As New Bitmap(16, 16)
         icon.SetPixel(3, 4, Color.Red)
@@ -1007,6 +1041,25 @@ Public Class DatabaseMainWindowTests
         Finally
             If System.IO.File.Exists(template) Then System.IO.File.Delete(template)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Save As whose copy fails (a name too long for the file system) tells so, and the work goes
+    ''' on in the database, open again.
+    ''' </summary>
+    <Test()> _
+    Public Sub Job05_SaveAsWhoseCopyFailsKeepsTheDatabaseOpen()
+        Dim file As String = _Data.PathOf("Last.tpt")
+        _Window.OpenDatabase(file)
+        Using answers As New DialogAnswers
+            answers.AddFile(_Data.PathOf(New String("x"c, 300) & ".tpt"))
+            answers.AddOK()
+            DataManager.Instance.SaveAs(_Window)
+            Assert.AreEqual(0, answers.Pending, "no failure message")
+        End Using
+        Assert.IsFalse(DB4.Instance.Closed, "the database was left closed")
+        Assert.AreEqual(file, DB4.Instance.FileName)
+        CollectionAssert.AreEqual(New String() {"Task"}, DatabaseJobTests.NamesInOpenDatabase())
     End Sub
 
     <Test()> _
